@@ -22,7 +22,7 @@ Partial Public Class S04F_HoaDonBan
             Dim sl As Double
             Dim k As Integer
             If dr("LoaiKMai") = "KMHoaDon" Then
-                MdBanHang.obj.Add_NewCommand("S07S_TinhChietKhauHoaDon", cmdType.StoredProcedure)
+                MdBanHang.obj.Add_NewCommand("S07S_TinhChietKhauHoaDon", cmdType.proc)
                 MdBanHang.obj.Add_MyParametersCommand("@MaKM", SqlDbType.NVarChar, dr("ID1"))
                 ' The displayed amount carries thousand separators, so they are stripped before
                 ' CDbl; "1,250,000" becomes 1250000.
@@ -75,7 +75,7 @@ Partial Public Class S04F_HoaDonBan
                 Next
 
                 'Tính khuyến mãi tặng hàng  *********************************
-                MdBanHang.obj.Add_NewCommand("S07S_LayChietKhauHangTangHang", cmdType.StoredProcedure)
+                MdBanHang.obj.Add_NewCommand("S07S_LayChietKhauHangTangHang", cmdType.proc)
                 MdBanHang.obj.Add_MyParametersCommand("@MaKM", SqlDbType.NVarChar, dr("ID1"))
                 dtLy = MdBanHang.obj.ExecCommand_ReturnTable(MdBanHang.obj.Get_NewCommand())
                 dtKMai = dtLy.Clone
@@ -205,7 +205,7 @@ Partial Public Class S04F_HoaDonBan
                 ' Loads the first open bill found for the table.
                 GetData(drBanDat(0)("ID1"), dtInfo, dtItem, dtReturnInfo, dtReturnItem, False)
                 If dtInfo.Rows.Count > 0 Then
-                    mode = Status_Form.EditMode
+                    mode = Status_Form.Edit
                     SetDataControl()
                     txtAreaName.aaText = txtChonBan.aaField3
                     txtTienTraLai.aaText = 0

@@ -25,7 +25,7 @@ Partial Public Class S04F_HoaDonBan
         ' When neither load returns a header row, the controls keep their old values, but the
         ' refresh below still runs.
         If dtInfo.Rows.Count > 0 Then
-            mode = CStatus_Form.Status_Form._Edit
+            mode = CStatus_Form.Status_Form.Edit
             SetDataControl()
             txtAreaName.aaText = TenKV
             txtTienTraLai.aaText = 0

@@ -14,11 +14,11 @@ Partial Public Class S04F_HoaDonBan
     Private Sub LayThamSoHeThong()
         Try
             'Gọi giá trị hệ thống của S00_DanhMuc
-            obj.Add_NewCommand("Select * from S00T_HeThong where isnull(Field1,0) = 1", cmdType.TextCommand)
+            obj.Add_NewCommand("Select * from S00T_HeThong where isnull(Field1,0) = 1", cmdType.text)
             dtThamSoHeThong = obj.ExecCommand_ReturnTable(obj.Get_NewCommand)
 
             'Lấy giá trị mặc định inputform cá nhân
-            obj.Add_NewCommand("Select * from sys_GiaTriMacDinh where FormName = @FormName", cmdType.TextCommand)
+            obj.Add_NewCommand("Select * from sys_GiaTriMacDinh where FormName = @FormName", cmdType.text)
             obj.Add_MyParametersCommand("@FormName", SqlDbType.NVarChar, Me.Name)
             dtGiaTriMacDinh = obj.ExecCommand_ReturnTable(obj.Get_NewCommand)
 
@@ -199,7 +199,7 @@ Partial Public Class S04F_HoaDonBan
 
     Private Function GetListBan() As DataTable
         Try
-            obj.Add_NewCommand("S00S_GetList_KhuVuc_Ban", cmdType.StoreProcedure)
+            obj.Add_NewCommand("S00S_GetList_KhuVuc_Ban", cmdType.proc)
             obj.Add_MyParametersCommand("@lang", SqlDbType.NVarChar, lg)
 
             Return obj.ExecCommand_ReturnTable(obj.Get_NewCommand)
@@ -358,7 +358,7 @@ Partial Public Class S04F_HoaDonBan
 
     Private Function GetListHangHoaNhomHang() As DataTable
         Try
-            obj.Add_NewCommand("S00S_GetList_HangHoaNhomHang", cmdType.StoreProcedure)
+            obj.Add_NewCommand("S00S_GetList_HangHoaNhomHang", cmdType.proc)
             obj.Add_MyParametersCommand("@lang", SqlDbType.NVarChar, lg)
 
             Return obj.ExecCommand_ReturnTable(obj.Get_NewCommand)

@@ -30,14 +30,14 @@ Partial Public Class S04F_HoaDonBan
                 For idem = 0 To 5
                     aaGetMaDVCS()
 
-                    obj.Add_NewCommand("Select top 1 * from S04T_HOADONBAN_INFO_tmp where ID1 = @ID1", CmdType.ComText)
+                    obj.Add_NewCommand("Select top 1 * from S04T_HOADONBAN_INFO_tmp where ID1 = @ID1", CmdType.text)
                     obj.Add_MyParametersCommand("@ID1", SqlDbType.NVarChar, txtID1.aaText)
                     tIn = obj.ExecCommand_ReturnTable(obj.Get_NewCommand)
 
                     If tIn.Rows.Count > 0 Then
                         aaTangMaDVCS()
                     ElseIf tIn.Rows.Count = 0 Then
-                        obj.Add_NewCommand("Select top 1 * from S04T_HOADONBAN_INFO where ID1 = @ID1", CmdType.ComText)
+                        obj.Add_NewCommand("Select top 1 * from S04T_HOADONBAN_INFO where ID1 = @ID1", CmdType.text)
                         obj.Add_MyParametersCommand("@ID1", SqlDbType.NVarChar, txtID2.aaText)
                         tOut = obj.ExecCommand_ReturnTable(obj.Get_NewCommand)
                         If tOut.Rows.Count > 0 Then
@@ -70,17 +70,17 @@ Partial Public Class S04F_HoaDonBan
 
                     ' The header is inserted alone first, because its identity value is needed to
                     ' build the final ID1 for the items.
-                    obj.Add_NewCommand("select * from S04T_HOADONBAN_INFO_tmp", CmdType.ComText)
+                    obj.Add_NewCommand("select * from S04T_HOADONBAN_INFO_tmp", CmdType.text)
                     obj.UpdateTable(obj.Get_NewCommand, dtInfo)
 
-                    obj.Add_NewCommand("select IDENT_CURRENT('S04T_HOADONBAN_INFO_tmp')", CmdType.ComText)
+                    obj.Add_NewCommand("select IDENT_CURRENT('S04T_HOADONBAN_INFO_tmp')", CmdType.text)
                     intIDTuTang = obj.ExecCommand_Scalar(obj.Get_NewCommand)
                     obj.CommitTransaction()
 
                     obj.BeginTransaction()
                     ' Re-reads the header just inserted so dtInfo holds the server-assigned
                     ' IDTuTang. This replaces the dtInfo table object that was there before.
-                    obj.Add_NewCommand("Select top 1 * from S04T_HOADONBAN_INFO_tmp where IDTuTang = @IDTuTang", CmdType.ComText)
+                    obj.Add_NewCommand("Select top 1 * from S04T_HOADONBAN_INFO_tmp where IDTuTang = @IDTuTang", CmdType.text)
                     obj.Add_MyParametersCommand("@IDTuTang", SqlDbType.BigInt, intIDTuTang)
                     dtInfo = obj.ExecCommand_ReturnTable(obj.Get_NewCommand)
 
@@ -125,16 +125,16 @@ Partial Public Class S04F_HoaDonBan
 
 
                     ' The header is saved before the items, and the bill before the return slip.
-                    obj.Add_NewCommand("select * from S04T_HOADONBAN_INFO_tmp", CmdType.ComText)
+                    obj.Add_NewCommand("select * from S04T_HOADONBAN_INFO_tmp", CmdType.text)
                     obj.UpdateTable(obj.Get_NewCommand, dtInfo)
 
-                    obj.Add_NewCommand("select * from S04T_HOADONBAN_ITEM_tmp", CmdType.ComText)
+                    obj.Add_NewCommand("select * from S04T_HOADONBAN_ITEM_tmp", CmdType.text)
                     obj.UpdateTable(obj.Get_NewCommand, dtItem)
 
-                    obj.Add_NewCommand("select * from S04T_PhieuTraHangKH_INFO_tmp", CmdType.ComText)
+                    obj.Add_NewCommand("select * from S04T_PhieuTraHangKH_INFO_tmp", CmdType.text)
                     obj.UpdateTable(obj.Get_NewCommand, dtReturnInfo)
 
-                    obj.Add_NewCommand("select * from S04T_PhieuTraHangKH_ITEM_tmp", CmdType.ComText)
+                    obj.Add_NewCommand("select * from S04T_PhieuTraHangKH_ITEM_tmp", CmdType.text)
                     obj.UpdateTable(obj.Get_NewCommand, dtReturnItem)
 
                     aaTangMaDVCS()
@@ -182,16 +182,16 @@ Partial Public Class S04F_HoaDonBan
 
                     obj.BeginTransaction()
 
-                    obj.Add_NewCommand("select * from S04T_HOADONBAN_INFO_tmp", CmdType.ComText)
+                    obj.Add_NewCommand("select * from S04T_HOADONBAN_INFO_tmp", CmdType.text)
                     obj.UpdateTable(obj.Get_NewCommand, dtInfo)
 
-                    obj.Add_NewCommand("select * from S04T_HOADONBAN_ITEM_tmp", CmdType.ComText)
+                    obj.Add_NewCommand("select * from S04T_HOADONBAN_ITEM_tmp", CmdType.text)
                     obj.UpdateTable(obj.Get_NewCommand, dtItem)
 
-                    obj.Add_NewCommand("select * from S04T_PhieuTraHangKH_INFO_tmp", CmdType.ComText)
+                    obj.Add_NewCommand("select * from S04T_PhieuTraHangKH_INFO_tmp", CmdType.text)
                     obj.UpdateTable(obj.Get_NewCommand, dtReturnInfo)
 
-                    obj.Add_NewCommand("select * from S04T_PhieuTraHangKH_ITEM_tmp", CmdType.ComText)
+                    obj.Add_NewCommand("select * from S04T_PhieuTraHangKH_ITEM_tmp", CmdType.text)
                     obj.UpdateTable(obj.Get_NewCommand, dtReturnItem)
                     If dtInfo.Rows(0)("TrangThai") <> 2 Then
                         If InHoaDon = True Then
@@ -271,11 +271,11 @@ Partial Public Class S04F_HoaDonBan
         Try
             obj.BeginTransaction()
 
-            obj.Add_NewCommand("delete S04T_HOADONBAN_ITEM_tmp where ID1 = @ID1", CmdType.ComText)
+            obj.Add_NewCommand("delete S04T_HOADONBAN_ITEM_tmp where ID1 = @ID1", CmdType.text)
             obj.Add_MyParametersCommand("@ID1", SqlDbType.NVarChar, If(ID1, ""))
             obj.ExecCommand_Scalar(obj.Get_NewCommand)
 
-            obj.Add_NewCommand("delete S04T_HOADONBAN_INFO_tmp where ID1 = @ID1", CmdType.ComText)
+            obj.Add_NewCommand("delete S04T_HOADONBAN_INFO_tmp where ID1 = @ID1", CmdType.text)
             obj.Add_MyParametersCommand("@ID1", SqlDbType.NVarChar, If(ID1, ""))
             obj.ExecCommand_Scalar(obj.Get_NewCommand)
 
@@ -388,7 +388,7 @@ Partial Public Class S04F_HoaDonBan
     Public Function GetData_TienGio(ByVal ID1 As String, ByVal lang As String, Optional ByVal Reprint As Integer = 0) As DataTable
         Try
             Dim dt As DataTable
-            obj.Add_NewCommand("S04S_GetData_TienGio_Print", CmdType.StoredProcedure)
+            obj.Add_NewCommand("S04S_GetData_TienGio_Print", CmdType.proc)
             obj.Add_MyParametersCommand("@ID1", SqlDbType.NVarChar, ID1)
             obj.Add_MyParametersCommand("@lang", SqlDbType.NVarChar, lang)
             obj.Add_MyParametersCommand("@Reprint", SqlDbType.Int, Reprint)

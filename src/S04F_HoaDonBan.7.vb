@@ -1,3 +1,4 @@
+Imports sys_InheritsForm.CStatus_Form
 Imports C1.Win.C1FlexGrid
 Imports sys_ConData.clsTamTinh
 Imports S04_BanHang.MdBanHang

@@ -44,7 +44,7 @@ Partial Public Class S04F_HoaDonBan
             GetData("Nothing", dtInfo, dtItem, dtReturnInfo, dtReturnItem, False)
             If dtInfo.Rows.Count = 0 Then
                 RefreshDataControl()
-                mode = Status_Form.Status_NewMode
+                mode = Status_Form.AddNew
                 drInfo = dtInfo.NewRow
 
                 aaGetMaDVCS()
@@ -216,13 +216,13 @@ Partial Public Class S04F_HoaDonBan
                 ' counter. If all six collide, the loop ends and the last candidate is kept.
                 Do
                     aaGetCounter()
-                    obj.Add_NewCommand("Select top 1 * from S04T_HOADONBAN_INFO_tmp where ID2 = @ID2 and TrangThai = 2", cmdType.CommandText)
+                    obj.Add_NewCommand("Select top 1 * from S04T_HOADONBAN_INFO_tmp where ID2 = @ID2 and TrangThai = 2", cmdType.text)
                     obj.Add_MyParametersCommand("@ID2", SqlDbType.NVarChar, txtID2.aaText)
                     dt1 = obj.ExecCommand_ReturnTable(obj.Get_NewCommand)
                     If dt1.Rows.Count > 0 Then 'Nếu đã tồn tại 1 hóa đơn với số này thì tăng lên
                         aaTangCounter()
                     ElseIf dt1.Rows.Count = 0 Then 'RÕ ràng số hóa đơn trong bảng Tmp chưa có thì lồng câu điều kiện vào tiếp, lấy số hóa đơn trong bảng chính xem có chưa
-                        obj.Add_NewCommand("Select top 1 * from S04T_HOADONBAN_INFO where ID2 = @ID2", cmdType.CommandText)
+                        obj.Add_NewCommand("Select top 1 * from S04T_HOADONBAN_INFO where ID2 = @ID2", cmdType.text)
                         obj.Add_MyParametersCommand("@ID2", SqlDbType.NVarChar, txtID2.aaText)
                         dt2 = obj.ExecCommand_ReturnTable(obj.Get_NewCommand)
                         If dt2.Rows.Count <= 0 Then

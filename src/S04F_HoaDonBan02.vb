@@ -22,7 +22,7 @@ Partial Public Class S04F_HoaDonBan
         MdBanHang.lg = "v"
         ' The security object takes obj, strUser and lg, so those must be assigned first.
         MdBanHang.sec = New sg_Sercurity.sg_Sercurity(MdBanHang.obj, MdBanHang.strUser, MdBanHang.lg)
-        mode = sys_InheritsForm.CStatus_Form.Status_Form.Add_New
+        mode = sys_InheritsForm.CStatus_Form.Status_Form.AddNew
         counter = New sys_COUNTER.sys_cCounter(MdBanHang.obj)
         MdBanHang.objDanhMuc = New S00_DanhMuc.S00C_DanhMuc(MdBanHang.obj, MdBanHang.lg)
 
@@ -41,7 +41,7 @@ Partial Public Class S04F_HoaDonBan
         MdBanHang.sec = sec_
         MdBanHang.strUser = User
         MdBanHang.lg = lang
-        mode = sys_InheritsForm.CStatus_Form.Status_Form.Add_New
+        mode = sys_InheritsForm.CStatus_Form.Status_Form.AddNew
         counter = New sys_COUNTER.sys_cCounter(MdBanHang.obj)
         MdBanHang.objDanhMuc = New S00_DanhMuc.S00C_DanhMuc(MdBanHang.obj, MdBanHang.lg)
 
@@ -76,7 +76,7 @@ Partial Public Class S04F_HoaDonBan
             KhoiTaoTableKhuyenMaiTangHang()
             dtCTKM = CTKM.LayChuongTrinhKM(Date.Now)
 
-            MdBanHang.obj.Add_NewCommand("S07S_LayChietKhauHangHoa", sys_ConData.sys_ConData.cmdType.StoredProcedure)
+            MdBanHang.obj.Add_NewCommand("S07S_LayChietKhauHangHoa", sys_ConData.sys_ConData.cmdType.proc)
             MdBanHang.obj.Add_MyParametersCommand("@MaKM", SqlDbType.NVarChar, "")
             dtChietKhauHangHoa = MdBanHang.obj.ExecCommand_ReturnTable(MdBanHang.obj.Get_NewCommand)
 

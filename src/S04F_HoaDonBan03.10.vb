@@ -64,7 +64,7 @@ Partial Public Class S04F_HoaDonBan03
 
             ' Promotions are fetched once, for the date the form loads.
             dtCTKM = CTKM.LayChuongTrinhKM(Date.Now)
-            obj.Add_NewCommand("S07S_LayChietKhauHangHoa", sys_ConData.sys_ConData.cmdType.StoredProcedure)
+            obj.Add_NewCommand("S07S_LayChietKhauHangHoa", sys_ConData.sys_ConData.cmdType.proc)
             obj.Add_MyParametersCommand("@MaKM", SqlDbType.NVarChar, "")
             dtChietKhauHangHoa = obj.ExecCommand_ReturnTable(obj.Get_NewCommand)
 

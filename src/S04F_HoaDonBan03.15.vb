@@ -373,7 +373,7 @@ Partial Public Class S04F_HoaDonBan03
             ' Only invoice-level promotions change the bill; the other two types do nothing when
             ' selected.
             If dr("LoaiKMai") = "KMHoaDon" Then
-                MdBanHang.obj.Add_NewCommand("S07S_TinhChietKhauHoaDon", cmdType.StoreProcedure)
+                MdBanHang.obj.Add_NewCommand("S07S_TinhChietKhauHoaDon", cmdType.proc)
                 MdBanHang.obj.Add_MyParametersCommand("@MaKM", SqlDbType.NVarChar, dr("ID1"))
                 ' Commas are stripped so a shown total like "1,250,000" reaches the procedure as
                 ' 1250000.

@@ -13,7 +13,7 @@ Partial Public Class S04F_HoaDonBan03
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
 
-        mode = sys_InheritsForm.CStatus_Form.Status_Form.Create
+        mode = sys_InheritsForm.CStatus_Form.Status_Form.AddNew
 
         'Khởi tạo bộ kết nối dữ liệu
         MdBanHang.obj = New sys_ConData.sys_ConData()
@@ -38,7 +38,7 @@ Partial Public Class S04F_HoaDonBan03
 
         'Khởi tạo bộ kết nối dữ liệu
         MdBanHang.obj = New sys_ConData.sys_ConData()
-        mode = sys_InheritsForm.CStatus_Form.Status_Form.Create
+        mode = sys_InheritsForm.CStatus_Form.Status_Form.AddNew
         MdBanHang.lg = "v"
 
         ' strUser and lg are set before sg_Sercurity is built, because that object is given both
@@ -128,9 +128,9 @@ Partial Public Class S04F_HoaDonBan03
             ' them.
             SetUpForm()
 
-            If mode = sys_InheritsForm.CStatus_Form.Status_Form.Create Then
+            If mode = sys_InheritsForm.CStatus_Form.Status_Form.AddNew Then
                 Me.Newmode()
-            ElseIf mode = sys_InheritsForm.CStatus_Form.Status_Form.Update Then
+            ElseIf mode = sys_InheritsForm.CStatus_Form.Status_Form.Edit Then
                 Me.EditMode()
             End If
             lblUser.Text = "Người dùng: " & NVThuNgan

@@ -68,7 +68,7 @@ Partial Public Class S04F_HoaDonBanSi
 
     Private Function GetLocationKH(ByVal MaKH As String) As DataTable
         Try
-            obj.Add_NewCommand("S00S_GetLocationKH_ByID", cmdType.StoredProcedure)
+            obj.Add_NewCommand("S00S_GetLocationKH_ByID", cmdType.proc)
             obj.Add_MyParametersCommand("@MaKH", SqlDbType.NVarChar, MaKH)
             Return obj.ExecCommand_ReturnTable(obj.Get_NewCommand())
         Catch ex As Exception

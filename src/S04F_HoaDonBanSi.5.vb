@@ -104,7 +104,7 @@ Partial Public Class S04F_HoaDonBanSi
     Private Sub NewMode()
         Try
             RefreshDataControl()
-            mode = CStatus_Form.Status_Form.NewMode
+            mode = CStatus_Form.Status_Form.AddNew
             dtInfo.Rows.Clear()
             dtItem.Rows.Clear()
             Call SetEnableControl(True)
@@ -129,7 +129,7 @@ Partial Public Class S04F_HoaDonBanSi
                 EnableButton(False, True, True, False, False, True)
             ElseIf dtInfo.Rows.Count > 0 Then
                 drInfo = dtInfo.Rows(0)
-                mode = CStatus_Form.Status_Form.EditMode
+                mode = CStatus_Form.Status_Form.Edit
                 SetDataControl()
                 SetEnableControl(True)
                 EnableButton(False, True, True, False, False, True)
@@ -160,7 +160,7 @@ Partial Public Class S04F_HoaDonBanSi
             Call LoadOneItem(strID1, lg)
             If dtInfo.Rows.Count > 0 Then
                 drInfo = dtInfo.Rows(0)
-                mode = CStatus_Form.Status_Form.ReadOnlyMode ' chế độ chỉ đọc
+                mode = CStatus_Form.Status_Form.ReadOnly ' chế độ chỉ đọc
                 SetDataControl()
                 SetEnableControl(False)
                 EnableButton(True, True, False, True, True, False)
@@ -176,7 +176,7 @@ Partial Public Class S04F_HoaDonBanSi
     ''' </summary>
     Private Sub EditMode()
         Try
-            mode = CStatus_Form.Status_Form.EditMode
+            mode = CStatus_Form.Status_Form.Edit
             Call LoadOneItem(strID1, lg)
 
             SetDataControl()
@@ -219,7 +219,7 @@ Partial Public Class S04F_HoaDonBanSi
 
     Private Sub S04F_HoaDonBanSi_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Only New and Edit modes ask before closing, and answering No cancels the close.
-        If ((mode = CStatus_Form.Status_Form.NewMode) Or (mode = CStatus_Form.Status_Form.EditMode)) Then
+        If ((mode = CStatus_Form.Status_Form.AddNew) Or (mode = CStatus_Form.Status_Form.Edit)) Then
             If MessageBox.Show(IIf(lg.ToLower = "v", MsgCloseV, MsgCloseE), IIf(lg.ToLower = "v", MsgTitleV, MsgTitleE), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
                 e.Cancel = True
             End If

@@ -114,23 +114,23 @@ Public Class S04F_TachBan
             ' rows. Errors here are shown, not thrown.
             dtInfo1.Rows.Clear()
             dtItem1.Rows.Clear()
-            obj.Add_NewCommand("S04S_GetData_HoaDonBan_Info_Tmp", sys_ConData.sys_ConData.cmdType.StoreProcudure)
+            obj.Add_NewCommand("S04S_GetData_HoaDonBan_Info_Tmp", sys_ConData.sys_ConData.cmdType.proc)
             obj.Add_MyParametersCommand("@ID1", SqlDbType.NVarChar, ID1)
             obj.Add_MyParametersCommand("@lang", SqlDbType.NVarChar, lg)
 
             dtInfo1 = obj.ExecCommand_ReturnTable(obj.Get_NewCommand)
 
-            obj.Add_NewCommand("S04S_GetData_HoaDonBan_Item_Tmp", sys_ConData.sys_ConData.cmdType.StoreProcudure)
+            obj.Add_NewCommand("S04S_GetData_HoaDonBan_Item_Tmp", sys_ConData.sys_ConData.cmdType.proc)
             obj.Add_MyParametersCommand("@ID1", SqlDbType.NVarChar, ID1)
             obj.Add_MyParametersCommand("@lang", SqlDbType.NVarChar, lg)
             dtItem1 = obj.ExecCommand_ReturnTable(obj.Get_NewCommand)
 
-            obj.Add_NewCommand("S04S_GetData_KHTraHang_Info_Tmp", sys_ConData.sys_ConData.cmdType.StoreProcudure)
+            obj.Add_NewCommand("S04S_GetData_KHTraHang_Info_Tmp", sys_ConData.sys_ConData.cmdType.proc)
             obj.Add_MyParametersCommand("@ID1", SqlDbType.NVarChar, ID1)
             obj.Add_MyParametersCommand("@lang", SqlDbType.NVarChar, lg)
             dtReturnInfo1 = obj.ExecCommand_ReturnTable(obj.Get_NewCommand)
 
-            obj.Add_NewCommand("S04S_GetData_KHTraHang_Item_Tmp", sys_ConData.sys_ConData.cmdType.StoreProcudure)
+            obj.Add_NewCommand("S04S_GetData_KHTraHang_Item_Tmp", sys_ConData.sys_ConData.cmdType.proc)
             obj.Add_MyParametersCommand("@ID1", SqlDbType.NVarChar, ID1)
             obj.Add_MyParametersCommand("@lang", SqlDbType.NVarChar, lg)
             dtReturnItem1 = obj.ExecCommand_ReturnTable(obj.Get_NewCommand)
@@ -149,24 +149,24 @@ Public Class S04F_TachBan
         Try
             dtInfo2.Rows.Clear()
             dtItem2.Rows.Clear()
-            obj.Add_NewCommand("S00S_GetData_HoaDonBan_Info_Temp", sys_ConData.sys_ConData.cmdType.StoreProcudure)
+            obj.Add_NewCommand("S00S_GetData_HoaDonBan_Info_Temp", sys_ConData.sys_ConData.cmdType.proc)
             obj.Add_MyParametersCommand("@TableID", SqlDbType.NVarChar, MaBan)
             obj.Add_MyParametersCommand("@AreaID", SqlDbType.NVarChar, MaKV)
             dtInfo2 = obj.ExecCommand_ReturnTable(obj.Get_NewCommand)
 
-            obj.Add_NewCommand("CF01S_GetData_HoaDonBan_Item_Temp", sys_ConData.sys_ConData.cmdType.StoreProcudure)
+            obj.Add_NewCommand("CF01S_GetData_HoaDonBan_Item_Temp", sys_ConData.sys_ConData.cmdType.proc)
             obj.Add_MyParametersCommand("@TableID", SqlDbType.NVarChar, MaBan)
             obj.Add_MyParametersCommand("@AreaID", SqlDbType.NVarChar, MaKV)
             obj.Add_MyParametersCommand("@lang", SqlDbType.NVarChar, lg)
             dtItem2 = obj.ExecCommand_ReturnTable(obj.Get_NewCommand)
 
-            obj.Add_NewCommand("CF01S_GetData_KHTraHang_Item_Temp", sys_ConData.sys_ConData.cmdType.StoreProcudure)
+            obj.Add_NewCommand("CF01S_GetData_KHTraHang_Item_Temp", sys_ConData.sys_ConData.cmdType.proc)
             obj.Add_MyParametersCommand("@TableID", SqlDbType.NVarChar, MaBan)
             obj.Add_MyParametersCommand("@AreaID", SqlDbType.NVarChar, MaKV)
             obj.Add_MyParametersCommand("@lang", SqlDbType.NVarChar, lg)
             dtReturnItem2 = obj.ExecCommand_ReturnTable(obj.Get_NewCommand)
 
-            obj.Add_NewCommand("S00S_GetData_KHTraHang_Info_Temp", sys_ConData.sys_ConData.cmdType.StoreProcudure)
+            obj.Add_NewCommand("S00S_GetData_KHTraHang_Info_Temp", sys_ConData.sys_ConData.cmdType.proc)
             obj.Add_MyParametersCommand("@TableID", SqlDbType.NVarChar, MaBan)
             obj.Add_MyParametersCommand("@AreaID", SqlDbType.NVarChar, MaKV)
             dtReturnInfo2 = obj.ExecCommand_ReturnTable(obj.Get_NewCommand)
@@ -178,7 +178,7 @@ Public Class S04F_TachBan
 
     Private Function GetDataBanChuaInHoaDon(ByVal KhuVuc As String, ByVal MaPhieu As String) As DataTable
         Try
-            obj.Add_NewCommand("S00S_GetListBan_ChuaInHoaDon", sys_ConData.sys_ConData.cmdType.StoreProcudure)
+            obj.Add_NewCommand("S00S_GetListBan_ChuaInHoaDon", sys_ConData.sys_ConData.cmdType.proc)
             obj.Add_MyParametersCommand("@MaKV", SqlDbType.NVarChar, KhuVuc)
             obj.Add_MyParametersCommand("@MaPhieu", SqlDbType.NVarChar, MaPhieu)
             Return obj.ExecCommand_ReturnTable(obj.Get_NewCommand)
@@ -619,7 +619,7 @@ Public Class S04F_TachBan
 
                 obj.BeginTransaction()
 
-                obj.Add_NewCommand("Select * from S04T_HOADONBAN_INFO_tmp", sys_ConData.sys_ConData.cmdType.TextCommand)
+                obj.Add_NewCommand("Select * from S04T_HOADONBAN_INFO_tmp", sys_ConData.sys_ConData.cmdType.text)
                 obj.UpdateTable(obj.Get_NewCommand, dtInfo1)
 
                 For Each dr In dtItem2.Rows
@@ -634,12 +634,12 @@ Public Class S04F_TachBan
                 Next
                 ' Must run before the insert below, or the newly inserted rows would be deleted
                 ' along with the old ones.
-                obj.Add_NewCommand("Delete S04T_HOADONBAN_ITEM_tmp where ID1 = @ID1", sys_ConData.sys_ConData.cmdType.TextCommand)
+                obj.Add_NewCommand("Delete S04T_HOADONBAN_ITEM_tmp where ID1 = @ID1", sys_ConData.sys_ConData.cmdType.text)
                 obj.Add_MyParametersCommand("@ID1", SqlDbType.NVarChar, dtInfo1.Rows(0)("ID1"))
                 obj.ExecCommand_ReturnTable(obj.Get_NewCommand)
 
 
-                obj.Add_NewCommand("Select * from S04T_HOADONBAN_ITEM_tmp", sys_ConData.sys_ConData.cmdType.TextCommand)
+                obj.Add_NewCommand("Select * from S04T_HOADONBAN_ITEM_tmp", sys_ConData.sys_ConData.cmdType.text)
                 obj.UpdateTable(obj.Get_NewCommand, dtItem2)
                 obj.CommitTransaction()
 
@@ -693,35 +693,35 @@ Public Class S04F_TachBan
 
                 obj.BeginTransaction()
 
-                obj.Add_NewCommand("Select * from S04T_HOADONBAN_INFO_tmp", sys_ConData.sys_ConData.cmdType.TextCommand)
+                obj.Add_NewCommand("Select * from S04T_HOADONBAN_INFO_tmp", sys_ConData.sys_ConData.cmdType.text)
                 obj.UpdateTable(obj.Get_NewCommand, dtInfo2)
 
-                obj.Add_NewCommand("Select * from S04T_HOADONBAN_ITEM_tmp", sys_ConData.sys_ConData.cmdType.TextCommand)
+                obj.Add_NewCommand("Select * from S04T_HOADONBAN_ITEM_tmp", sys_ConData.sys_ConData.cmdType.text)
                 obj.UpdateTable(obj.Get_NewCommand, dtItem2)
 
-                obj.Add_NewCommand("Select * from S04T_PhieuTraHangKH_INFO_tmp", sys_ConData.sys_ConData.cmdType.TextCommand)
+                obj.Add_NewCommand("Select * from S04T_PhieuTraHangKH_INFO_tmp", sys_ConData.sys_ConData.cmdType.text)
                 obj.UpdateTable(obj.Get_NewCommand, dtReturnInfo2)
 
-                obj.Add_NewCommand("Select * from S04T_PhieuTraHangKH_ITEM_tmp", sys_ConData.sys_ConData.cmdType.TextCommand)
+                obj.Add_NewCommand("Select * from S04T_PhieuTraHangKH_ITEM_tmp", sys_ConData.sys_ConData.cmdType.text)
                 obj.UpdateTable(obj.Get_NewCommand, dtReturnItem2)
 
                 ' The source bill's return slips, items and header are deleted only after the
                 ' target has been written. All of this runs in the transaction that the Catch
                 ' below rolls back.
-                obj.Add_NewCommand("Delete S04T_PhieuTraHangKH_ITEM_tmp where ID1 = @ID1", sys_ConData.sys_ConData.cmdType.TextCommand)
+                obj.Add_NewCommand("Delete S04T_PhieuTraHangKH_ITEM_tmp where ID1 = @ID1", sys_ConData.sys_ConData.cmdType.text)
                 obj.Add_MyParametersCommand("@ID1", SqlDbType.NVarChar, strMaPhieu)
                 obj.ExecCommand_NoReturn(obj.Get_NewCommand)
 
-                obj.Add_NewCommand("Delete S04T_PhieuTraHangKH_INFO_tmp where ID1 = @ID1", sys_ConData.sys_ConData.cmdType.TextCommand)
+                obj.Add_NewCommand("Delete S04T_PhieuTraHangKH_INFO_tmp where ID1 = @ID1", sys_ConData.sys_ConData.cmdType.text)
                 obj.Add_MyParametersCommand("@ID1", SqlDbType.NVarChar, strMaPhieu)
                 obj.ExecCommand_NoReturn(obj.Get_NewCommand)
 
 
-                obj.Add_NewCommand("Delete S04T_HOADONBAN_ITEM_tmp where ID1 = @ID1", sys_ConData.sys_ConData.cmdType.TextCommand)
+                obj.Add_NewCommand("Delete S04T_HOADONBAN_ITEM_tmp where ID1 = @ID1", sys_ConData.sys_ConData.cmdType.text)
                 obj.Add_MyParametersCommand("@ID1", SqlDbType.NVarChar, strMaPhieu)
                 obj.ExecCommand_NoReturn(obj.Get_NewCommand)
 
-                obj.Add_NewCommand("Delete S04T_HOADONBAN_INFO_tmp where ID1 = @ID1", sys_ConData.sys_ConData.cmdType.TextCommand)
+                obj.Add_NewCommand("Delete S04T_HOADONBAN_INFO_tmp where ID1 = @ID1", sys_ConData.sys_ConData.cmdType.text)
                 obj.Add_MyParametersCommand("@ID1", SqlDbType.NVarChar, strMaPhieu)
                 obj.ExecCommand_NoReturn(obj.Get_NewCommand)
 
@@ -773,28 +773,28 @@ Public Class S04F_TachBan
 
                 obj.BeginTransaction()
 
-                obj.Add_NewCommand("Select * from S04T_HOADONBAN_INFO_tmp", sys_ConData.sys_ConData.cmdType.TextCommand)
+                obj.Add_NewCommand("Select * from S04T_HOADONBAN_INFO_tmp", sys_ConData.sys_ConData.cmdType.text)
                 ' The source header is saved first, then its items are replaced.
                 obj.UpdateTable(obj.Get_NewCommand, dtInfo1)
 
-                obj.Add_NewCommand("Delete S04T_HOADONBAN_ITEM_tmp where ID1 = @ID1", sys_ConData.sys_ConData.cmdType.TextCommand)
+                obj.Add_NewCommand("Delete S04T_HOADONBAN_ITEM_tmp where ID1 = @ID1", sys_ConData.sys_ConData.cmdType.text)
                 obj.Add_MyParametersCommand("@ID1", SqlDbType.NVarChar, strMaPhieu)
                 obj.ExecCommand_NoReturn(obj.Get_NewCommand)
 
-                obj.Add_NewCommand("Select * from S04T_HOADONBAN_ITEM_tmp", sys_ConData.sys_ConData.cmdType.TextCommand)
+                obj.Add_NewCommand("Select * from S04T_HOADONBAN_ITEM_tmp", sys_ConData.sys_ConData.cmdType.text)
                 obj.UpdateTable(obj.Get_NewCommand, dtItem1)
 
                 If bAdd = True Then
-                    obj.Add_NewCommand("Select * from S04T_HOADONBAN_INFO_tmp", sys_ConData.sys_ConData.cmdType.TextCommand)
+                    obj.Add_NewCommand("Select * from S04T_HOADONBAN_INFO_tmp", sys_ConData.sys_ConData.cmdType.text)
                     obj.UpdateTable(obj.Get_NewCommand, dtInfo2)
 
                     ' Reads back the bill just inserted by its identity value and appends that
                     ' value to ID1, so code ABC with IDTuTang 57 becomes ABC_57. The target items
                     ' are re-pointed to this ID1 before the update below stores it.
-                    obj.Add_NewCommand("select IDENT_CURRENT('S04T_HOADONBAN_INFO_tmp')", sys_ConData.sys_ConData.cmdType.TextCommand)
+                    obj.Add_NewCommand("select IDENT_CURRENT('S04T_HOADONBAN_INFO_tmp')", sys_ConData.sys_ConData.cmdType.text)
                     intIDTuTang = obj.ExecCommand_Scalar(obj.Get_NewCommand)
 
-                    obj.Add_NewCommand("Select top 1 * from S04T_HOADONBAN_INFO_tmp where IDTuTang = @IDTuTang", sys_ConData.sys_ConData.cmdType.TextCommand)
+                    obj.Add_NewCommand("Select top 1 * from S04T_HOADONBAN_INFO_tmp where IDTuTang = @IDTuTang", sys_ConData.sys_ConData.cmdType.text)
                     obj.Add_MyParametersCommand("@IDTuTang", SqlDbType.BigInt, intIDTuTang)
                     dtInfo2 = obj.ExecCommand_ReturnTable(obj.Get_NewCommand)
                     aaGetMaDVCS()
@@ -809,10 +809,10 @@ Public Class S04F_TachBan
                     aaTangMaDVCS()
                 End If
 
-                obj.Add_NewCommand("Select * from S04T_HOADONBAN_INFO_tmp", sys_ConData.sys_ConData.cmdType.TextCommand)
+                obj.Add_NewCommand("Select * from S04T_HOADONBAN_INFO_tmp", sys_ConData.sys_ConData.cmdType.text)
                 obj.UpdateTable(obj.Get_NewCommand, dtInfo2)
 
-                obj.Add_NewCommand("Select * from S04T_HOADONBAN_ITEM_tmp", sys_ConData.sys_ConData.cmdType.TextCommand)
+                obj.Add_NewCommand("Select * from S04T_HOADONBAN_ITEM_tmp", sys_ConData.sys_ConData.cmdType.text)
                 obj.UpdateTable(obj.Get_NewCommand, dtItem2)
 
                 obj.CommitTransaction()

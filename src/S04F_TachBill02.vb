@@ -60,24 +60,24 @@ Public Class S04F_TachBill02
         txtID2.aaText = strMaPhieu2
         txtID1.aaText = strMaPhieu
         With o
-            .Add_NewCommand("S00S_GetData_HoaDonBan_Info_Temp", sys_ConData.sys_ConData.cmdType.StoredProcedure)
+            .Add_NewCommand("S00S_GetData_HoaDonBan_Info_Temp", sys_ConData.sys_ConData.cmdType.proc)
             .Add_MyParametersCommand("@TableID", SqlDbType.NVarChar, strBan)
             .Add_MyParametersCommand("@AreaID", SqlDbType.NVarChar, strKhuVuc)
             dtInfo = .ExecCommand_ReturnTable(.Get_NewCommand)
 
-            .Add_NewCommand("CF01S_GetData_HoaDonBan_Item_Temp", sys_ConData.sys_ConData.cmdType.StoredProcedure)
+            .Add_NewCommand("CF01S_GetData_HoaDonBan_Item_Temp", sys_ConData.sys_ConData.cmdType.proc)
             .Add_MyParametersCommand("@TableID", SqlDbType.NVarChar, strBan)
             .Add_MyParametersCommand("@AreaID", SqlDbType.NVarChar, strKhuVuc)
             .Add_MyParametersCommand("@lang", SqlDbType.NVarChar, lg)
             dtItem = .ExecCommand_ReturnTable(.Get_NewCommand)
 
-            .Add_NewCommand("CF01S_GetData_KHTraHang_Item_Temp", sys_ConData.sys_ConData.cmdType.StoredProcedure)
+            .Add_NewCommand("CF01S_GetData_KHTraHang_Item_Temp", sys_ConData.sys_ConData.cmdType.proc)
             .Add_MyParametersCommand("@TableID", SqlDbType.NVarChar, strBan)
             .Add_MyParametersCommand("@AreaID", SqlDbType.NVarChar, strKhuVuc)
             .Add_MyParametersCommand("@lang", SqlDbType.NVarChar, lg)
             dtReturn_Item = .ExecCommand_ReturnTable(.Get_NewCommand)
 
-            .Add_NewCommand("S00S_GetData_KHTraHang_Info_Temp", sys_ConData.sys_ConData.cmdType.StoredProcedure)
+            .Add_NewCommand("S00S_GetData_KHTraHang_Info_Temp", sys_ConData.sys_ConData.cmdType.proc)
             .Add_MyParametersCommand("@TableID", SqlDbType.NVarChar, strBan)
             .Add_MyParametersCommand("@AreaID", SqlDbType.NVarChar, strKhuVuc)
             dtReturn_Info = .ExecCommand_ReturnTable(.Get_NewCommand)
@@ -402,13 +402,13 @@ Public Class S04F_TachBill02
                 ' The header, items and return header are written in one transaction, so either
                 ' all three change or none do.
                 With o
-                    .Add_NewCommand("Select * from S04T_HOADONBAN_INFO_tmp", sys_ConData.sys_ConData.cmdType.TextCommand)
+                    .Add_NewCommand("Select * from S04T_HOADONBAN_INFO_tmp", sys_ConData.sys_ConData.cmdType.text)
                     .UpdateTable(.Get_NewCommand, dtInfo)
 
-                    .Add_NewCommand("Select * from S04T_HOADONBAN_ITEM_tmp", sys_ConData.sys_ConData.cmdType.TextCommand)
+                    .Add_NewCommand("Select * from S04T_HOADONBAN_ITEM_tmp", sys_ConData.sys_ConData.cmdType.text)
                     .UpdateTable(.Get_NewCommand, dtItem)
 
-                    .Add_NewCommand("Select * from S04T_PhieuTraHangKH_INFO_tmp", sys_ConData.sys_ConData.cmdType.TextCommand)
+                    .Add_NewCommand("Select * from S04T_PhieuTraHangKH_INFO_tmp", sys_ConData.sys_ConData.cmdType.text)
                     .UpdateTable(.Get_NewCommand, dtReturn_Info)
 
                     .CommitTransaction()

@@ -1,0 +1,69 @@
+' Replacement for sys_InheritsForm.Template_4, the maker's base form of every screen, written for
+' this project from its callers (the original library can't be had). The derived designers place
+' btnF1, btnF11 and btnESC, so they exist and sit in Controls before InitializeComponent runs.
+Namespace sys_InheritsForm
+
+    Public Class Template_4
+        Inherits System.Windows.Forms.Form
+
+        ' Raised while the form closes, so each screen can keep its grid layouts.
+        Public Event aaSaveFormatGrids(ByVal sender As Object, ByVal e As EventArgs)
+
+        Protected WithEvents btnF1 As Button
+        Protected WithEvents btnF11 As Button
+        Protected WithEvents btnESC As Button
+
+        Public Sub New()
+            btnF1 = New Button With {.Name = "btnF1", .Text = "?", .Size = New Size(22, 20), .TabStop = False}
+            btnF11 = New Button With {.Name = "btnF11", .Text = "□", .Size = New Size(22, 20), .TabStop = False}
+            btnESC = New Button With {.Name = "btnESC", .Text = "Thoát", .Size = New Size(65, 25)}
+            Me.Controls.Add(btnF1)
+            Me.Controls.Add(btnF11)
+            Me.Controls.Add(btnESC)
+            Me.KeyPreview = True
+        End Sub
+
+        ' F1: the keys every screen shares.
+        Private Sub btnF1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnF1.Click
+            MessageBox.Show(Me.Text & vbCrLf & vbCrLf & "F1: Trợ giúp" & vbCrLf & "F11: Phóng to / thu nhỏ" & vbCrLf & "Esc: Thoát", _
+                            "Trợ giúp", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        End Sub
+
+        ' F11: full size and back.
+        Private Sub btnF11_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnF11.Click
+            If Me.WindowState = FormWindowState.Maximized Then
+                Me.WindowState = FormWindowState.Normal
+            Else
+                Me.WindowState = FormWindowState.Maximized
+            End If
+        End Sub
+
+        Private Sub btnESC_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnESC.Click
+            Me.Close()
+        End Sub
+
+        ' F1, F11 and Esc work their button when it is shown and enabled. Keys a focused control
+        ' takes for itself (a grid cell editor's Esc) never get here, and a screen that hides
+        ' btnESC handles Esc in its own KeyDown.
+        Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
+            Dim btn As Button = Nothing
+            Select Case keyData
+                Case Keys.F1 : btn = btnF1
+                Case Keys.F11 : btn = btnF11
+                Case Keys.Escape : btn = btnESC
+            End Select
+            If btn IsNot Nothing AndAlso btn.Visible AndAlso btn.Enabled Then
+                btn.PerformClick()
+                Return True
+            End If
+            Return MyBase.ProcessDialogKey(keyData)
+        End Function
+
+        Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
+            MyBase.OnFormClosing(e)
+            If Not e.Cancel Then RaiseEvent aaSaveFormatGrids(Me, EventArgs.Empty)
+        End Sub
+
+    End Class
+
+End Namespace

@@ -1,0 +1,17 @@
+#!/usr/bin/env bash
+# Installs what is needed on a Debian machine (as root), starts MariaDB, loads the database,
+# builds everything and runs the tests under Xvfb.
+set -euo pipefail
+cd "$(dirname "$0")"
+need=""
+for p in mono-complete xvfb xauth mariadb-server; do
+  dpkg -s "$p" >/dev/null 2>&1 || need="$need $p"
+done
+if [ -n "$need" ]; then
+  apt-get update -qq
+  DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $need >/dev/null
+fi
+bash ./start-db.sh
+bash src/db/load.sh
+dotnet build tests/S04BanHang.Tests -c Release -nologo -v q
+xvfb-run -a -s "-screen 0 1280x1024x24" dotnet test tests/S04BanHang.Tests -c Release --no-build -nologo
