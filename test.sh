@@ -14,4 +14,4 @@ fi
 bash ./start-db.sh
 bash src/db/load.sh
 dotnet build tests/S04BanHang.Tests -c Release -nologo -v q
-xvfb-run -a -s "-screen 0 1280x1024x24" dotnet test tests/S04BanHang.Tests -c Release --no-build -nologo
+MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" dotnet test tests/S04BanHang.Tests -c Release --no-build -nologo

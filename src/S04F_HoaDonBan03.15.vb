@@ -82,7 +82,7 @@ Partial Public Class S04F_HoaDonBan03
                     If dtItem.Rows(i)("SoLuong") > 1 Then
                         dtItem.Rows(i)("SoLuong") = dtItem.Rows(i)("SoLuong") - txtSoLuongTra.aaText
                         check_true = True
-                        trangthai = Math.Abs(txtSoLuongTra.aaText)
+                        trangthai = Math.Abs(CDbl(txtSoLuongTra.aaText))
                         Dim TienHang_itm As Double = dtItem.Rows(i)("SoLuong") * IIf(IsDBNull(dtItem.Rows(i)("GiaBan")), 0, dtItem.Rows(i)("GiaBan"))
                         Dim TienCK_itm As Double = (TienHang_itm * dtItem.Rows(i)("CK")) / 100
                         dtItem.Rows(i)("TienCK") = TienCK_itm
@@ -92,7 +92,7 @@ Partial Public Class S04F_HoaDonBan03
 
                     ElseIf dtItem.Rows(i)("SoLuong") <= 1 Then
                         dr = dtItem.Rows(i)
-                        trangthai = Math.Abs(txtSoLuongTra.aaText)
+                        trangthai = Math.Abs(CDbl(txtSoLuongTra.aaText))
                         Dim TienHang_itm As Double = dtItem.Rows(i)("SoLuong") * IIf(IsDBNull(dtItem.Rows(i)("GiaBan")), 0, dtItem.Rows(i)("GiaBan"))
                         Dim TienCK_itm As Double = (TienHang_itm * dtItem.Rows(i)("CK")) / 100
                         dtItem.Rows(i)("TienCK") = TienCK_itm
@@ -148,7 +148,7 @@ Partial Public Class S04F_HoaDonBan03
                             ' line.
                             If dtReturn_Item.Rows(row)("MaHang") = DishID_TraMon And IIf(IsDBNull(dtReturn_Item.Rows(row)("GiaBan")), 0, dtReturn_Item.Rows(row)("GiaBan")) = Price_TraMon And dtReturn_Item.Rows(row)("TrangThai") <> 3 Then 'Neu dong nay duoc nhap truoc do.
 
-                                dtReturn_Item.Rows(row)("SoLuong") += Math.Abs(txtSoLuongTra.aaText)
+                                dtReturn_Item.Rows(row)("SoLuong") += Math.Abs(CDbl(txtSoLuongTra.aaText))
 
                                 If Not check_true Then
                                     dtItem.Rows(i)("SoLuong") = dtItem.Rows(i)("SoLuong") - txtSoLuongTra.aaText
@@ -168,7 +168,7 @@ Partial Public Class S04F_HoaDonBan03
                             drE("ID1") = txtID1.aaText
                             drE("MaHang") = DishID_TraMon
                             drE("TenHang") = DishName_TraMon
-                            drE("SoLuong") = Math.Abs(txtSoLuongTra.aaText)
+                            drE("SoLuong") = Math.Abs(CDbl(txtSoLuongTra.aaText))
                             If Not check_true Then
                                 dtItem.Rows(i)("SoLuong") = dtItem.Rows(i)("SoLuong") - txtSoLuongTra.aaText
                             End If

@@ -62,7 +62,7 @@ Partial Public Class S04F_HoaDonBan
                     RowItem = dtItem.Rows.IndexOf(arrDr_2(0))
                     ' The 0.001 margin absorbs Double rounding. For example, a row holding 2
                     ' accepts a return of 2.0005 but refuses 2.01.
-                    If Math.Abs(txtQty.aaText) > CDbl(dtItem.Rows(RowItem)("SoLuong")) + 0.001 Then
+                    If Math.Abs(CDbl(txtQty.aaText)) > CDbl(dtItem.Rows(RowItem)("SoLuong")) + 0.001 Then
                         MessageBox.Show("Số lượng nhập trả không được lớn hơn số lượng hiện có(Chưa in chế biến & hóa đơn).", "RalneTix", _
                                         MessageBoxButtons.OK, MessageBoxIcon.Information)
                         txtQty.Focus()
@@ -81,7 +81,7 @@ Partial Public Class S04F_HoaDonBan
 
                             drReturnItem("ID1") = txtID1.aaText
                             drReturnItem("MaHang") = txtDishID.aaValueCode
-                            drReturnItem("SoLuong") = Math.Abs(txtQty.aaText)
+                            drReturnItem("SoLuong") = Math.Abs(CDbl(txtQty.aaText))
                             ' The refund uses the price charged on the bill row. Return rows carry
                             ' no discount, so ThanhTien always equals TienHang.
                             drReturnItem("GiaBan") = dtItem.Rows(RowItem)("GiaBan")
@@ -102,7 +102,7 @@ Partial Public Class S04F_HoaDonBan
                             RowReturnItem = dtReturnItem.Rows.IndexOf(arrDrReturnItem(0))
                             ' On a merge, TienHang is recomputed from the new total quantity and
                             ' the price stored on the return row, not from the current bill row.
-                            dtReturnItem.Rows(RowReturnItem)("SoLuong") = dtReturnItem.Rows(RowReturnItem)("SoLuong") + Math.Abs(txtQty.aaText)
+                            dtReturnItem.Rows(RowReturnItem)("SoLuong") = dtReturnItem.Rows(RowReturnItem)("SoLuong") + Math.Abs(CDbl(txtQty.aaText))
                             dtReturnItem.Rows(RowReturnItem)("TienHang") = dtReturnItem.Rows(RowReturnItem)("SoLuong") * dtReturnItem.Rows(RowReturnItem)("GiaBan")
                             dtReturnItem.Rows(RowReturnItem)("ThanhTien") = dtReturnItem.Rows(RowReturnItem)("TienHang")
                         End If
@@ -184,7 +184,7 @@ Partial Public Class S04F_HoaDonBan
                     End If
 
                     RowItem = dtItem.Rows.IndexOf(arrDr_1(0))
-                    If Math.Abs(txtQty.aaText) > CDbl(dtItem.Rows(RowItem)("SoLuong")) + 0.001 Then
+                    If Math.Abs(CDbl(txtQty.aaText)) > CDbl(dtItem.Rows(RowItem)("SoLuong")) + 0.001 Then
                         MessageBox.Show("Số lượng nhập trả không được lớn hơn số lượng đã in Chế biến.", "RalneTix", _
                                         MessageBoxButtons.OK, MessageBoxIcon.Information)
                         txtQty.Focus()
@@ -199,7 +199,7 @@ Partial Public Class S04F_HoaDonBan
 
                         drReturnItem("ID1") = txtID1.aaText
                         drReturnItem("MaHang") = txtDishID.aaValueCode
-                        drReturnItem("SoLuong") = Math.Abs(txtQty.aaText)
+                        drReturnItem("SoLuong") = Math.Abs(CDbl(txtQty.aaText))
                         drReturnItem("GiaBan") = arrDr_1(0)("GiaBan")
                         drReturnItem("GiaVon") = 0
                         drReturnItem("GiaTruoc") = 0
@@ -220,7 +220,7 @@ Partial Public Class S04F_HoaDonBan
 
                     ElseIf arrDrReturnItem.Length > 0 Then
                         RowReturnItem = dtReturnItem.Rows.IndexOf(arrDrReturnItem(0))
-                        dtReturnItem.Rows(RowReturnItem)("SoLuong") = dtReturnItem.Rows(RowReturnItem)("SoLuong") + Math.Abs(txtQty.aaText)
+                        dtReturnItem.Rows(RowReturnItem)("SoLuong") = dtReturnItem.Rows(RowReturnItem)("SoLuong") + Math.Abs(CDbl(txtQty.aaText))
                         dtReturnItem.Rows(RowReturnItem)("TienHang") = dtReturnItem.Rows(RowReturnItem)("SoLuong") * dtReturnItem.Rows(RowReturnItem)("GiaBan")
                         dtReturnItem.Rows(RowReturnItem)("ThanhTien") = dtReturnItem.Rows(RowReturnItem)("TienHang")
                     End If
@@ -282,7 +282,7 @@ Partial Public Class S04F_HoaDonBan
                     End If
 
                     RowItem = dtItem.Rows.IndexOf(arrDr_0(0))
-                    If Math.Abs(txtQty.aaText) > CDbl(dtItem.Rows(RowItem)("SoLuong")) + 0.001 Then
+                    If Math.Abs(CDbl(txtQty.aaText)) > CDbl(dtItem.Rows(RowItem)("SoLuong")) + 0.001 Then
                         MessageBox.Show("Số lượng nhập trả không được lớn hơn số lượng đã in Hóa đơn.", "RalneTix", _
                                                                             MessageBoxButtons.OK, MessageBoxIcon.Information)
                         txtQty.Focus()
@@ -297,7 +297,7 @@ Partial Public Class S04F_HoaDonBan
 
                         drReturnItem("ID1") = txtID1.aaText
                         drReturnItem("MaHang") = txtDishID.aaValueCode
-                        drReturnItem("SoLuong") = Math.Abs(txtQty.aaText)
+                        drReturnItem("SoLuong") = Math.Abs(CDbl(txtQty.aaText))
                         drReturnItem("GiaBan") = arrDr_0(0)("GiaBan")
                         drReturnItem("GiaVon") = 0
                         drReturnItem("GiaTruoc") = 0
@@ -315,7 +315,7 @@ Partial Public Class S04F_HoaDonBan
 
                     ElseIf arrDrReturnItem.Length > 0 Then
                         RowReturnItem = dtReturnItem.Rows.IndexOf(arrDrReturnItem(0))
-                        dtReturnItem.Rows(RowReturnItem)("SoLuong") = dtReturnItem.Rows(RowReturnItem)("SoLuong") + Math.Abs(txtQty.aaText)
+                        dtReturnItem.Rows(RowReturnItem)("SoLuong") = dtReturnItem.Rows(RowReturnItem)("SoLuong") + Math.Abs(CDbl(txtQty.aaText))
                         dtReturnItem.Rows(RowReturnItem)("TienHang") = dtReturnItem.Rows(RowReturnItem)("SoLuong") * dtReturnItem.Rows(RowReturnItem)("GiaBan")
                         dtReturnItem.Rows(RowReturnItem)("ThanhTien") = dtReturnItem.Rows(RowReturnItem)("TienHang")
                     End If

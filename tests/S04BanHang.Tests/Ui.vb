@@ -1,0 +1,92 @@
+Imports System.Reflection
+Imports System.Threading
+
+''' <summary>Runs test code on one long-lived UI thread with a message loop, and answers the
+''' message boxes and dialogs the screens open, recording their text.</summary>
+Public Module Ui
+    ''' <summary>Text of every message box shown, in order.</summary>
+    Public ReadOnly Messages As New List(Of String)
+    ''' <summary>Answers for the next message boxes; with none queued a box is answered Cancel.</summary>
+    Public ReadOnly Answers As New Queue(Of DialogResult)
+    ''' <summary>Called with each other modal dialog the program opens (search and filter windows).</summary>
+    Public DialogHandler As Action(Of Form)
+
+    Private host As Form
+    Private ReadOnly boxType As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.MessageBox+MessageBoxForm")
+    Private ReadOnly handled As New HashSet(Of Form)
+
+    Private Sub Start()
+        CopyRunTimeFiles()
+        Dim ready As New ManualResetEvent(False)
+        Dim t As New Thread(Sub()
+                                host = New Form()
+                                Dim h = host.Handle
+                                Dim tm As New Windows.Forms.Timer With {.Interval = 100}
+                                AddHandler tm.Tick, AddressOf Tick
+                                tm.Start()
+                                ready.Set()
+                                Application.Run()
+                            End Sub)
+        t.SetApartmentState(ApartmentState.STA)
+        t.IsBackground = True
+        t.Start()
+        ready.WaitOne()
+    End Sub
+
+    ''' <summary>The program opens its run-time files next to the running exe, which under the test
+    ''' runner is the test host; they are copied there from the build output.</summary>
+    Private Sub CopyRunTimeFiles()
+        Dim src = AppDomain.CurrentDomain.BaseDirectory, dst = Application.StartupPath
+        If IO.Path.GetFullPath(src).TrimEnd("/"c) = IO.Path.GetFullPath(dst).TrimEnd("/"c) Then Exit Sub
+        For Each f In IO.Directory.GetFiles(src, "*.*", IO.SearchOption.AllDirectories)
+            Dim rel = f.Substring(src.Length).TrimStart("/"c)
+            If rel.StartsWith("BaoCao") OrElse rel.StartsWith("xml") Then
+                IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(IO.Path.Combine(dst, rel)))
+                IO.File.Copy(f, IO.Path.Combine(dst, rel), True)
+            End If
+        Next
+    End Sub
+
+    Private Sub Tick(sender As Object, e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If f.GetType() Is boxType Then
+                Messages.Add(CStr(boxType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                f.DialogResult = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.Cancel)
+            ElseIf f.Modal AndAlso Not handled.Contains(f) AndAlso DialogHandler IsNot Nothing Then
+                handled.Add(f)
+                DialogHandler(f)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Runs a on the UI thread and waits; an exception it throws is thrown here.</summary>
+    Public Sub Run(ByVal a As Action)
+        If host Is Nothing Then Start()
+        Dim err As Exception = Nothing
+        host.Invoke(Sub()
+                        Messages.Clear()
+                        Answers.Clear()
+                        DialogHandler = Nothing
+                        Try
+                            a()
+                        Catch ex As Exception
+                            err = ex
+                        End Try
+                    End Sub)
+        If err IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(err).Throw()
+    End Sub
+
+    ''' <summary>Lets the screen handle its pending events.</summary>
+    Public Sub Pump(Optional ByVal times As Integer = 5)
+        For i = 1 To times
+            Application.DoEvents()
+        Next
+    End Sub
+
+    ''' <summary>Shows a screen as the program does and lets it load.</summary>
+    Public Function Open(Of T As Form)(ByVal f As T) As T
+        f.Show()
+        Pump()
+        Return f
+    End Function
+End Module
