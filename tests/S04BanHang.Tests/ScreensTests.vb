@@ -14,14 +14,7 @@ Public Class ScreensTests
             Function() New S04F_HoaDonBan(), Function() New S04F_HoaDonBan03(), Function() New S04F_HoaDonBanSi(),
             Function() New S04F_ChiTietHoaDonBan(), Function() New S04F_KetChuyenCaLamViec(),
             Function() New S04F_DKL_HoaDonBanLe(), Function() New S04F_DKL_HoaDonBanSi()}
-        For Each make In makers
-            Ui.Run(Sub()
-                       Dim f = Open(make())
-                       Assert.True(f.Visible, f.Name)
-                       Assert.True(Messages.Count = 0, f.Name & ": " & String.Join(" | ", Messages))
-                       f.Close()
-                   End Sub)
-        Next
+        OpenEach(makers)
     End Sub
 
     <Fact>
@@ -33,6 +26,10 @@ Public Class ScreensTests
             Function() New S04F_TachBan(New DataTable, o, New sg_Sercurity.sg_Sercurity(o, "admin", "v"), "TKV3", "S1", "T_SCR", "admin", "v"),
             Function() New S04F_TachBill(o, info, item, rInfo, rItem),
             Function() New S04F_TachBill02("T_SCR", "T_SCR", "TKV3", "S1", o, "admin", "v")}
+        OpenEach(makers)
+    End Sub
+
+    Private Sub OpenEach(ByVal makers As List(Of Func(Of Form)))
         For Each make In makers
             Ui.Run(Sub()
                        Dim f = Open(make())
