@@ -88,7 +88,7 @@ Namespace C1.Win.C1FlexGrid
                 _source = value
                 _view = If(TryCast(value, DataView), TryCast(value, DataTable)?.DefaultView)
                 If _view IsNot Nothing Then AddHandler _view.ListChanged, AddressOf ListChanged
-                BuildCols()
+                BuildCols(False)
                 BuildRows(False)
                 _row = If(Rows.Count > Rows.Fixed, Rows.Fixed, -1)
                 _col = If(Cols.Count > Cols.Fixed, Cols.Fixed, -1)
@@ -97,18 +97,24 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Private Sub BuildCols()
-            Dim fixedCols As List(Of Column) = Cols.List.Take(Cols.Fixed).ToList()
+        ''' <summary>The fixed columns, then one per table column (the data columns kept when keepData).</summary>
+        Private Sub BuildCols(keepData As Boolean)
+            Dim fixedCols As List(Of Column) = Cols.List.Where(Function(c) c.DataColumn Is Nothing).Take(Cols.Fixed).ToList()
             While fixedCols.Count < Cols.Fixed
                 fixedCols.Add(New Column(Me, Nothing))
             End While
+            Dim dataCols As List(Of Column) = Cols.List.Where(Function(c) c.DataColumn IsNot Nothing).ToList()
+            If Not keepData Then
+                dataCols.Clear()
+                If _view IsNot Nothing Then
+                    For Each dc As DataColumn In _view.Table.Columns
+                        dataCols.Add(New Column(Me, dc))
+                    Next
+                End If
+            End If
             Cols.List.Clear()
             Cols.List.AddRange(fixedCols)
-            If _view IsNot Nothing Then
-                For Each dc As DataColumn In _view.Table.Columns
-                    Cols.List.Add(New Column(Me, dc))
-                Next
-            End If
+            Cols.List.AddRange(dataCols)
         End Sub
 
         ''' <summary>Fixed rows, then the view's rows. Keeping reuses the Row of each DataRow; node rows go.</summary>
@@ -149,7 +155,7 @@ Namespace C1.Win.C1FlexGrid
         ''' <summary>Rows.Fixed or Cols.Fixed changed: a bound grid rebuilds its rows or columns.</summary>
         Friend Sub FixedChanged()
             If _view IsNot Nothing Then
-                BuildCols()
+                BuildCols(True)
                 BuildRows(True)
             Else
                 If Rows.Count < Rows.Fixed Then Rows.Count = Rows.Fixed
