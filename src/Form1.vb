@@ -52,6 +52,12 @@ Public Class Form1
         obj.Show()
     End Sub
 
+    Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
+        Dim Ofrm As New S04F_HoaDonBan03
+        Ofrm.Show()
+
+    End Sub
+
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
