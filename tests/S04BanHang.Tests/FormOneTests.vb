@@ -72,6 +72,7 @@ Public Class FormOneTests
                    Dim bk = Open(New S04F_BK_HoaDonBanLe)
                    Assert.Equal(bk.g.Rows.Fixed + 1, bk.g.Rows.Count)
                    Assert.Equal("P5HD1", bk.g(bk.g.Rows.Fixed, "ID1"))
+                   Assert.Equal("Khách P5 một", bk.g(bk.g.Rows.Fixed, "TenKH"))
                    bk.btnF6.PerformClick()
                    Pump()
                    Dim ct = Opened(Of S04F_ChiTietHoaDonBan)()
