@@ -35,7 +35,9 @@ Namespace sys_Utility
                 Dim f As String = FieldName(ctrl, dr)
                 If f IsNot Nothing Then
                     If TypeOf ctrl Is sg_TextBox Then
-                        dr(f) = CType(ctrl, sg_TextBox).aaText
+                        ' An empty box stores 0 in a number column (a cleared count box).
+                        Dim s As String = CType(ctrl, sg_TextBox).aaText
+                        dr(f) = If(s = "" AndAlso dr.Table.Columns(f).DataType IsNot GetType(String), CObj(0), s)
                     ElseIf TypeOf ctrl Is sg_ComboTwoCol Then
                         dr(f) = CType(ctrl, sg_ComboTwoCol).aaValueCode
                     ElseIf TypeOf ctrl Is sg_CheckBox Then

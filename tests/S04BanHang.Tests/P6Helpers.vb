@@ -1,0 +1,67 @@
+Imports System.Reflection
+Imports S04_BanHang
+
+''' <summary>Part 6's helpers: a floor area of its own (P6KV, tables P6B1-P6B4, printer P6MayIn)
+''' and the screens' private handlers, called as their controls' events would call them.</summary>
+Public Module P6Helpers
+    Public ReadOnly EnterKey As New KeyEventArgs(Keys.Enter)
+
+    Public Sub SeedP6Area()
+        UseModuleConnection()
+        ClearBills("P6KV")
+        Exec("delete from S00T_Ban where MaKV = 'P6KV'")
+        Exec("delete from S00T_KhuVuc where MaKV = 'P6KV'")
+        Exec("insert into S00T_KhuVuc (MaKV, TenKV_V, TenKV_E, STTu, SuDung, MayIn) values ('P6KV', 'Khu P6', 'Area P6', 96, 1, 'P6MayIn')")
+        For i = 1 To 4
+            Exec("insert into S00T_Ban (MaKV, MaBan, STTu, SuDung) values ('P6KV', @p0, @p1, 1)", "P6B" & i, i)
+        Next
+    End Sub
+
+    ''' <summary>An open bill on a P6 table with one line; the header takes the given columns.</summary>
+    Public Sub SeedP6Bill(ByVal ID1 As String, ByVal MaBan As String, ByVal sets As String, ParamArray values() As Object)
+        SeedOpenBill(ID1, "P6KV", MaBan, "CF01")
+        If sets <> "" Then Exec("update S04T_HOADONBAN_INFO_tmp set " & sets & " where ID1 = '" & ID1 & "'", values)
+    End Sub
+
+    Public Function CallPrivate(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
+        Dim m = target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
+        Try
+            Return m.Invoke(target, args)
+        Catch ex As TargetInvocationException
+            Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex.InnerException).Throw()
+            Return Nothing
+        End Try
+    End Function
+
+    ''' <summary>Picks a table by its code in the quick-pick box and Enter.</summary>
+    Public Sub PickTable(ByVal f As Form, ByVal MaBan As String)
+        Dim box As sg_Controls.sg_AutoComplateTextBox = f.Controls.Find("txtChonBan", True)(0)
+        box.aaValueCode = MaBan
+        box.Focus()
+        CallPrivate(f, "txtChonBan_aaKeyDown", box, EnterKey)
+        CallPrivate(f, "txtChonBan_aaKeyUp", box, EnterKey)
+        Pump()
+    End Sub
+
+    ''' <summary>Types a dish code and a quantity and presses Enter in the quantity box.</summary>
+    Public Sub AddDish(ByVal f As Form, ByVal MaHang As String, ByVal qty As Double)
+        Dim dish As sg_Controls.sg_AutoComplateTextBox = f.Controls.Find("txtDishID", True)(0)
+        Dim q As sg_Controls.sg_TextBox = f.Controls.Find("txtQty", True)(0)
+        dish.aaValueCode = MaHang
+        dish.aaText = MaHang
+        q.aaText = qty
+        CallPrivate(f, "txtQty_aaKeyDown", q, EnterKey)
+        CallPrivate(f, "txtQty_aaKeyUp", q, EnterKey)
+        Pump()
+    End Sub
+
+    ''' <summary>What the report stand-in printed for the P6 printer and the template.</summary>
+    Public Function PrintedText(ByVal report As String) As String
+        Dim p = IO.Path.Combine(Application.StartupPath, "Printed", "P6MayIn - " & report & ".txt")
+        Return If(IO.File.Exists(p), IO.File.ReadAllText(p), "")
+    End Function
+
+    Public Sub ClearPrinted(ByVal report As String)
+        IO.File.Delete(IO.Path.Combine(Application.StartupPath, "Printed", "P6MayIn - " & report & ".txt"))
+    End Sub
+End Module
