@@ -21,7 +21,7 @@ Public Class S04F_ChiTietHoaDonBan
         InitializeComponent()
         obj = objData
         sec = objSec
-        objDanhMuc = New S00_DanhMuc.S00C_DanhMuc(obj, lg)
+        objDanhMuc = New S00_DanhMuc.S00C_DanhMuc(obj, strLang)
         lg = strLang
         strUser = User
         mode = Status_Form.View
@@ -35,7 +35,7 @@ Public Class S04F_ChiTietHoaDonBan
         strID1 = ID1
         obj = objData
         sec = objSec
-        objDanhMuc = New S00_DanhMuc.S00C_DanhMuc(obj, lg)
+        objDanhMuc = New S00_DanhMuc.S00C_DanhMuc(obj, strLang)
         lg = strLang
         strUser = User
         ' ReadOnly makes the Load handler load and show the invoice strID1.

@@ -54,6 +54,7 @@ Partial Public Class S04F_HoaDonBan
                 Else
                     ' TienCK stays as entered, so a quantity or price change rescales the percent
                     ' instead of the amount.
+                    tienck = gItem(gItem.Row, "TienCK")
                     gItem(gItem.Row, "CK") = gItem(gItem.Row, "TienCK") * 100 / tientra
                 End If
                 gItem(gItem.Row, "ThanhTien") = tientra - tienck

@@ -259,15 +259,15 @@ Partial Public Class S04F_HoaDonBan
     ''' </summary>
     Private Sub pnlTaoMon_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlTaoMon.MouseDown
         kt = True
-        TaoMon_y = e.Y
-        TaoMon_x = e.X
+        pnl_y = e.Y
+        pnl_x = e.X
     End Sub
     Private Sub pnlTaoMon_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlTaoMon.MouseMove
         If kt Then
             ' sender is late-bound. Top and Left are resolved at run time on the panel raising the
             ' event.
-            sender.Top += e.Y - TaoMon_y
-            sender.Left += e.X - TaoMon_x
+            sender.Top += e.Y - pnl_y
+            sender.Left += e.X - pnl_x
         End If
     End Sub
     Private Sub pnlTaoMon_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlTaoMon.MouseUp
@@ -276,13 +276,13 @@ Partial Public Class S04F_HoaDonBan
 
     Private Sub pnlGopBan_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlGopBan.MouseDown
         kt = True
-        GopBan_y = e.Y
-        GopBan_x = e.X
+        pnl_y = e.Y
+        pnl_x = e.X
     End Sub
     Private Sub pnlGopBan_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlGopBan.MouseMove
         If kt Then
-            sender.Top += e.Y - GopBan_y
-            sender.Left += e.X - GopBan_x
+            sender.Top += e.Y - pnl_y
+            sender.Left += e.X - pnl_x
         End If
     End Sub
     Private Sub pnlGopBan_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlGopBan.MouseUp
@@ -291,13 +291,13 @@ Partial Public Class S04F_HoaDonBan
 
     Private Sub pnlTraMon_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlTraMon.MouseDown
         kt = True
-        TraMon_y = e.Y
-        TraMon_x = e.X
+        pnl_y = e.Y
+        pnl_x = e.X
     End Sub
     Private Sub pnlTraMon_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlTraMon.MouseMove
         If kt Then
-            sender.Top += e.Y - TraMon_y
-            sender.Left += e.X - TraMon_x
+            sender.Top += e.Y - pnl_y
+            sender.Left += e.X - pnl_x
         End If
     End Sub
     Private Sub pnlTraMon_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlTraMon.MouseUp
@@ -306,13 +306,13 @@ Partial Public Class S04F_HoaDonBan
 
     Private Sub pnlTienGio_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlTienGio.MouseDown
         kt = True
-        TinhGio_y = e.Y
-        TinhGio_x = e.X
+        pnl_y = e.Y
+        pnl_x = e.X
     End Sub
     Private Sub pnlTienGio_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlTienGio.MouseMove
         If kt Then
-            sender.Top += e.Y - TinhGio_y
-            sender.Left += e.X - TinhGio_x
+            sender.Top += e.Y - pnl_y
+            sender.Left += e.X - pnl_x
         End If
     End Sub
     Private Sub pnlTienGio_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlTienGio.MouseUp
@@ -320,13 +320,13 @@ Partial Public Class S04F_HoaDonBan
     End Sub
     Private Sub panTheVip_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles panTheVip.MouseDown
         kt = True
-        TheVip_y = e.Y
-        TheVip_x = e.X
+        pnl_y = e.Y
+        pnl_x = e.X
     End Sub
     Private Sub panTheVip_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles panTheVip.MouseMove
         If kt Then
-            sender.Top += e.Y - TheVip_y
-            sender.Left += e.X - TheVip_x
+            sender.Top += e.Y - pnl_y
+            sender.Left += e.X - pnl_x
         End If
     End Sub
     Private Sub panTheVip_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles panTheVip.MouseUp
@@ -336,13 +336,13 @@ Partial Public Class S04F_HoaDonBan
 
     Private Sub pnlMoRong_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlMoRong.MouseDown
         kt = True
-        MoRong_y = e.Y
-        MoRong_x = e.X
+        pnl_y = e.Y
+        pnl_x = e.X
     End Sub
     Private Sub pnlMoRong_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlMoRong.MouseMove
         If kt Then
-            sender.Top += e.Y - MoRong_y
-            sender.Left += e.X - MoRong_x
+            sender.Top += e.Y - pnl_y
+            sender.Left += e.X - pnl_x
         End If
     End Sub
     Private Sub pnlMoRong_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlMoRong.MouseUp

@@ -163,7 +163,7 @@ Partial Public Class S04F_HoaDonBan
     Private SoLuongTra_x As Integer
     Private SoLuongTra_y As Integer
 
-    Private dtPosition As DataTable
+    Private dtPosition As New DataTable
 
     ''' <summary>
     ''' Boolean fields start False, so each flag reads as off until code sets it.

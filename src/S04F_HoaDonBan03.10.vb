@@ -257,8 +257,8 @@ Partial Public Class S04F_HoaDonBan03
         Try
             Dim dt As New DataTable
             ' Only rows 1, 2, 3 and 5 are read; rows 0 and 4 are ignored.
-            If IO.File.Exists(Application.StartupPath & " \xmlFileCauHinh.xml") Then
-                dt.ReadXml(Application.StartupPath & " \xmlFileCauHinh.xml")
+            If IO.File.Exists(Application.StartupPath & "\xmlFileCauHinh.xml") Then
+                dt.ReadXml(Application.StartupPath & "\xmlFileCauHinh.xml")
                 isRefreshTable = dt.Rows(1)("Value")
                 isAutoRefresh = dt.Rows(2)("Value")
                 isThoiGanRefresh = dt.Rows(3)("Value")

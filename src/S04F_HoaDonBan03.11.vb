@@ -247,7 +247,7 @@ Partial Public Class S04F_HoaDonBan03
                         row("SoLuong") = r("SoGio")
                         row("GiaBan") = r("DonGia")
                         row("CK") = 0
-                        row("TienCK") = row("SoLuong") * row("GiaBan")
+                        row("TienCK") = 0
                         row("TienHang") = r("SoTien")
                         row("ThanhTien") = row("TienHang") - row("TienCK")
                         row("GhiChu") = r("GhiChu")

@@ -308,7 +308,6 @@ Partial Public Class S04F_HoaDonBan03
 #Region "Thanh toán"
 
     Private Sub txtField4_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtField4.GotFocus
-        txtField4.aaText = 123
     End Sub
     Private Sub txtTienKhachDua_aaTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtField4.Validated
         Try

@@ -37,7 +37,7 @@ Partial Public Class S04F_HoaDonBan03
         txtGioRa.aaText = CInt(txtGioRa.aaText) Mod 24
         txtPhutRa.aaText = CInt(txtPhutRa.aaText) Mod 60
 
-        dtTinhGio = TinhTienGio(txtMaKV.aaText, LayMaTinhGio, dtpNgayVao1.aaValue, CInt(txtGioVao1.aaText), CInt(txtPhutVao1.aaText), Now, Now.Hour, Now.Minute)
+        dtTinhGio = TinhTienGio(txtMaKV.aaText, LayMaTinhGio, dtpNgayVao1.aaValue, CInt(txtGioVao1.aaText), CInt(txtPhutVao1.aaText), dtpNgayRa.aaValue, CInt(txtGioRa.aaText), CInt(txtPhutRa.aaText))
 
         ' Only lines whose MaHang equals the first row's MaGio are removed. This stops the old
         ' time charge and the new one from both staying on the bill.

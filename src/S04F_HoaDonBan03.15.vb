@@ -381,8 +381,8 @@ Partial Public Class S04F_HoaDonBan03
                 Dim dt As DataTable = MdBanHang.obj.ExecCommand_ReturnTable(MdBanHang.obj.Get_NewCommand)
                 ' The result is applied only when the procedure returns exactly one row. STCK
                 ' False means CK is a percentage, and True means TienCK is a fixed amount.
-                ' chkSTTien is set to match, and the discount handler is run directly to apply the
-                ' new value.
+                ' chkSTTien is set to match, and the matching handler (percent or amount) is run
+                ' directly to apply the new value.
                 If dt.Rows.Count = 1 Then
                     If dt.Rows(0)("STCK") = False Then
                         txtCK.aaText = dt.Rows(0)("CK")
@@ -391,7 +391,7 @@ Partial Public Class S04F_HoaDonBan03
                     ElseIf dt.Rows(0)("STCK") = True Then
                         txtTienCK.aaText = dt.Rows(0)("TienCK")
                         chkSTTien.Checked = True
-                        txtDiscount_Leave(Nothing, Nothing)
+                        txtDiscAmount_Leave(Nothing, Nothing)
                     End If
                 End If
             ElseIf dr("LoaiKMai") = "KMMaHang" Then

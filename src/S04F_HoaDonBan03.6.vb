@@ -328,7 +328,7 @@ Partial Public Class S04F_HoaDonBan03
         End Try
     End Sub
 
-    Private Sub txtDishID_aaKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtDishID_aaKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtDishID.aaKeyDown
         Try
             If e.KeyCode = Keys.Enter Then
                 Dim dr() As DataRow = dtDish.Select("MaHang='" & txtDishID.aaValueCode & "'")

@@ -64,7 +64,7 @@ Partial Public Class S04F_HoaDonBanSi
         InitializeComponent()
         obj = objData
         sec = objSec
-        objDanhMuc = New S00_DanhMuc.S00C_DanhMuc(obj, lg)
+        objDanhMuc = New S00_DanhMuc.S00C_DanhMuc(obj, strLang)
         lg = strLang
         strUser = User
         mode = 0
@@ -87,7 +87,7 @@ Partial Public Class S04F_HoaDonBanSi
         strID1 = ID1
         obj = objData
         sec = objSec
-        objDanhMuc = New S00_DanhMuc.S00C_DanhMuc(obj, lg)
+        objDanhMuc = New S00_DanhMuc.S00C_DanhMuc(obj, strLang)
         lg = strLang
         strUser = User
         mode = 4

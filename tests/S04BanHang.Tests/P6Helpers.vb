@@ -43,6 +43,22 @@ Public Module P6Helpers
         Pump()
     End Sub
 
+    ''' <summary>Clicks a P6 table's cell on the floor map.</summary>
+    Public Sub ClickTable(ByVal f As Form, ByVal MaBan As String)
+        Dim g As C1.Win.C1FlexGrid.C1FlexGrid = f.Controls.Find("gTable", True)(0)
+        For i = g.Rows.Fixed To g.Rows.Count - 1
+            For j = 0 To g.Cols.Count - 1
+                If Not g.Rows(i).IsNode AndAlso Convert.ToString(g(i, "MaKV")) = "P6KV" AndAlso Convert.ToString(g(i, j)) = MaBan Then
+                    g.Row = i : g.Col = j
+                    CallPrivate(f, "gTable_MouseDown", g, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                    Pump()
+                    Return
+                End If
+            Next
+        Next
+        Throw New ArgumentException(MaBan & " is not on the map")
+    End Sub
+
     ''' <summary>Types a dish code and a quantity and presses Enter in the quantity box.</summary>
     Public Sub AddDish(ByVal f As Form, ByVal MaHang As String, ByVal qty As Double)
         Dim dish As sg_Controls.sg_AutoComplateTextBox = f.Controls.Find("txtDishID", True)(0)
