@@ -135,7 +135,7 @@ Partial Public Class S04F_HoaDonBan03
             ' Phuong Xa Chuyen Den Phuong Xa B Thue Nguoi Dung Thay Doi Gia
             If lblKhuVucChon.Text <> cboKhuVucChuyen.aaValueCode Then
                 Dim iCheck As Boolean = False
-                For Each r As DataRow In dtItem.Rows
+                For Each r As DataRow In dtItem.Select("MaHang <> 'TienGio' and MaHang <> 'TienGio2'")
                     If GetPrice(r.Item("MaHang"), cboKhuVucChuyen.aaValueCode, Now.Hour, Now.Minute) <> r.Item("GiaBan") Then
                         iCheck = True
                         Exit For
@@ -147,7 +147,7 @@ Partial Public Class S04F_HoaDonBan03
                 ' ThanhTien 90000.
                 If iCheck Then
                     If MessageBox.Show("Bạn có muốn tính giá theo khu vực mới ?", "Thong Bao", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
-                        For Each r As DataRow In dtItem.Rows
+                        For Each r As DataRow In dtItem.Select("MaHang <> 'TienGio' and MaHang <> 'TienGio2'")
                             r("GiaBan") = GetPrice(r("MaHang"), cboKhuVucChuyen.aaValueCode, Now.Hour, Now.Minute)
                             Dim iTienHang As Double = r("GiaBan") * r("SoLuong")
                             r("TienCK") = iTienHang * r("CK") / 100
@@ -237,7 +237,7 @@ Partial Public Class S04F_HoaDonBan03
             ' Hours used so far are billed as separate TienGio2 rows on the bill that was moved.
             If isTinhTienGio = 1 AndAlso chkTinhGio.Checked Then
                 Dim dtTinhTienGio As New DataTable
-                dtTinhTienGio = TinhTienGio(txtMaKV.aaText, LayMaTinhGio, dtpNgayVao1.aaValue, CInt(txtGioVao1.aaText), CInt(txtPhutVao1.aaText), Now, Now.Hour, Now.Minute)
+                dtTinhTienGio = TinhTienGio(strMaKhuVuc_Old, LayMaTinhGio, dtpNgayVao1.aaValue, CInt(txtGioVao1.aaText), CInt(txtPhutVao1.aaText), Now, Now.Hour, Now.Minute)
                 If dtTinhTienGio.Rows.Count > 0 Then
                     Dim row As DataRow
                     For Each r As DataRow In dtTinhTienGio.Rows

@@ -369,7 +369,7 @@ Public Class S04F_TachBill
                 dtItemLeft.Rows(rowChuyenLeft)("SoLuong") += 1
 
                 '*** Giảm số lượng ở bên right
-                drRight = dtItemRight.Select("MaHang = '" & gRight(gRight.Row, "MaHang") & "' and GiaBan = " & gRight(gRight.Row, "GiaBan") & "")
+                drRight = dtItemRight.Select("MaHang = '" & gRight(gRight.Row, "MaHang") & "' and GiaBan = " & gRight(gRight.Row, "GiaBan") & " and Bill = " & gRight(gRight.Row, "Bill"))
                 rowChuyenRight = dtItemRight.Rows.IndexOf(drRight(0))
                 dtItemRight.Rows(rowChuyenRight)("SoLuong") -= 1
                 dtItemRight.Rows(rowChuyenRight)("TienHang") = dtItemRight.Rows(rowChuyenRight)("SoLuong") * dtItemRight.Rows(rowChuyenRight)("GiaBan")
@@ -432,7 +432,7 @@ Public Class S04F_TachBill
                 dtItemLeft.Rows(rowChuyenLeft)("SoLuong") += gRight(gRight.Row, "SoLuong")
 
                 '*** Giảm số lượng ở bên right
-                drRight = dtItemRight.Select("MaHang = '" & gRight(gRight.Row, "MaHang") & "' and GiaBan = " & gRight(gRight.Row, "GiaBan") & "")
+                drRight = dtItemRight.Select("MaHang = '" & gRight(gRight.Row, "MaHang") & "' and GiaBan = " & gRight(gRight.Row, "GiaBan") & " and Bill = " & gRight(gRight.Row, "Bill"))
                 rowChuyenRight = dtItemRight.Rows.IndexOf(drRight(0))
                 dtItemRight.Rows(rowChuyenRight)("SoLuong") -= gRight(gRight.Row, "SoLuong")
 

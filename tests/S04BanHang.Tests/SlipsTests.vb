@@ -123,6 +123,39 @@ Public Class SlipsTests
         Assert.Equal(CDbl(r("TienHang")), CDbl(r("ThanhTien")))
     End Sub
 
+    ''' <summary>S14, S15: moving an hourly table to another area bills the hours so far at the old
+    ''' area's rate, and re-pricing for the new area leaves the hour lines alone.</summary>
+    <Fact>
+    Public Sub MovingAnHourlyTableToAnotherArea_KeepsTheOldAreasHourRate()
+        SeedP6Bill("P6_S14", "P6B1", "TinhGio = 1, NgayVao1 = date(now() - interval 2 hour), GioVao1 = hour(now() - interval 2 hour), PhutVao1 = minute(now() - interval 2 hour)")
+        Exec("insert into S00T_GiaGio (MaKV, MaHang, TenGio, DonGia) values ('P6KV', 'TienGio', 'Giờ P6', 50000), ('P6KW', 'TienGio', 'Giờ P6 lầu', 90000)")
+        Try
+            Ui.Run(Sub()
+                       Dim f = Open(New S04F_HoaDonBan03())
+                       MdBanHang.isTinhTienGio = 1
+                       ClickTable(f, "P6B1")
+                       f.txtField2.aaText = "0"
+                       CallPrivate(f, "LnkTinhGio_Click", f.LnkTinhGio, EventArgs.Empty)
+                       CallPrivate(f, "lnkChuyenGopBan_Click", f.lnkChuyenGopBan, EventArgs.Empty)
+                       f.radChuyenBan.Checked = True
+                       f.cboKhuVucChuyen.aaValueCode = "P6KW"
+                       CallPrivate(f, "cboKhuVucChuyen_aaItemSelected", f.cboKhuVucChuyen, EventArgs.Empty)
+                       f.cboBanChuyen.aaValueCode = "P6C1"
+                       Answers.Enqueue(DialogResult.Yes)
+                       CallPrivate(f, "lnkThucHienChuyenBan_LinkClicked", f.lnkThucHienChuyenBan, Nothing)
+                       f.Close()
+                   End Sub)
+        Finally
+            MdBanHang.isTinhTienGio = 0
+            Exec("delete from S00T_GiaGio where MaKV in ('P6KV', 'P6KW')")
+        End Try
+        Dim rows = Table("select i.MaHang, i.GiaBan, i.ThanhTien from S04T_HOADONBAN_ITEM_tmp i join S04T_HOADONBAN_INFO_tmp h on h.ID1 = i.ID1 where h.MaBan = 'P6C1' and i.MaHang like 'TienGio%'")
+        Assert.Equal(2, rows.Rows.Count)
+        For Each r As DataRow In rows.Rows
+            Assert.Equal(50000.0, CDbl(r("GiaBan")))
+        Next
+    End Sub
+
     ''' <summary>S8: a promotion that takes a fixed amount off the bill keeps that amount.</summary>
     <Fact>
     Public Sub AmountPromotion_KeepsItsAmountOnTheBill()
@@ -148,6 +181,25 @@ Public Class SlipsTests
         Assert.Equal(3000.0, CDbl(Scalar("select TienCK from S04T_HOADONBAN_INFO_tmp where ID1 = 'P6_S8'")))
     End Sub
 
+    ''' <summary>S19: a kitchen ticket for a dish added to a printed bill leaves the table painted as
+    ''' printed (RoyalBlue), as the bill is.</summary>
+    <Fact>
+    Public Sub KitchenTicketOnAPrintedBill_KeepsThePrintedColour()
+        SeedP6Bill("P6_S19", "P6B1", "TrangThai = 2")
+        Exec("update S04T_HOADONBAN_ITEM_tmp set TrangThai = 2 where ID1 = 'P6_S19'")
+        Ui.Run(Sub()
+                   Dim f = Open(New S04F_HoaDonBan03())
+                   ClickTable(f, "P6B1")
+                   f.txtDishID.aaText = "NC01"
+                   CallPrivate(f.txtDishID, "tb_KeyDown", Nothing, New KeyEventArgs(Keys.Enter))
+                   CallPrivate(f, "txtQty_aaKeyDown", f.txtQty, EnterKey)
+                   f.btnInCheBien.PerformClick()
+                   Assert.Equal("2", f.txtTrangThai.aaText)
+                   Assert.Equal(Drawing.Color.RoyalBlue, TableColour(f, "P6B1"))
+                   f.Close()
+               End Sub)
+    End Sub
+
     ''' <summary>S10: a dish added by code (Enter in the dish box) and quantity gets its name.</summary>
     <Fact>
     Public Sub DishAddedByCodeAndQuantity_GetsItsName()
@@ -162,6 +214,53 @@ Public Class SlipsTests
                    f.Close()
                End Sub)
         Assert.Equal("Nước cam", Scalar("select TenHang from S04T_HOADONBAN_ITEM_tmp where ID1 = 'P6_S10' and MaHang = 'NC01'"))
+    End Sub
+
+    ''' <summary>S13: splitting a table with a percent discount gives each bill that percent of its
+    ''' own goods.</summary>
+    <Fact>
+    Public Sub SplittingATable_RecomputesAPercentDiscount()
+        SeedOpenBill("P6_S13", "P6KV", "P6B1", "CF01", "CF02")
+        Exec("update S04T_HOADONBAN_INFO_tmp set TienHang = 20000, CK = 10, TienCK = 2000, TongTien = 18000, TamUng = 18000 where ID1 = 'P6_S13'")
+        Ui.Run(Sub()
+                   Dim o = MdBanHang.obj
+                   Dim f = Open(New S04F_TachBan(New DataTable, o, New sg_Sercurity.sg_Sercurity(o, "admin", "v"), "P6KV", "P6B1", "P6_S13", "admin", "v"))
+                   f.cboMaKV02.aaValueCode = "P6KV"
+                   CallPrivate(f, "cboMaKV02_aaItemSelected", f.cboMaKV02, EventArgs.Empty)
+                   f.cboMaBan02.aaValueCode = "P6B2"
+                   CallPrivate(f, "cboMaBan02_aaItemSelected", f.cboMaBan02, EventArgs.Empty)
+                   f.gLeft.Row = 1
+                   f.btnLeft.PerformClick()
+                   f.btnF4.PerformClick()
+               End Sub)
+        For Each r As DataRow In Table("select TienHang, TienCK from S04T_HOADONBAN_INFO_tmp where MaKV = 'P6KV'").Rows
+            Assert.Equal(10000.0, CDbl(r("TienHang")))
+            Assert.Equal(1000.0, CDbl(r("TienCK")))
+        Next
+    End Sub
+
+    ''' <summary>S18: moving a line back from a numbered bill takes it from the bill selected.</summary>
+    <Fact>
+    Public Sub MovingBackFromANumberedBill_TakesTheSelectedBillsLine()
+        SeedP6Bill("P6_S18", "P6B1", "")
+        Exec("update S04T_HOADONBAN_ITEM_tmp set SoLuong = 4, TrangThai = 2 where ID1 = 'P6_S18'")
+        Ui.Run(Sub()
+                   Dim info As New DataTable, item As New DataTable, rInfo As New DataTable, rItem As New DataTable
+                   MdBanHang.GetData_SaleInvoice_Temp("P6B1", "P6KV", "v", info, item, rInfo, rItem)
+                   Dim f = Open(New S04F_TachBill(MdBanHang.obj, info, item, rInfo, rItem))
+                   For Each b In {1, 2}
+                       f.numSTTBill.Value = b : f.gLeft.Row = 1 : f.btlLeft.PerformClick()
+                   Next
+                   For Each btn In {f.btnRight, f.btnAllRight}
+                       f.gRight.Row = 2
+                       Assert.Equal(2, CInt(f.gRight(2, "Bill")))
+                       btn.PerformClick()
+                       Assert.Equal(2, f.gRight.Rows.Count)
+                       Assert.Equal(1, CInt(f.gRight(1, "Bill")))
+                       f.numSTTBill.Value = 2 : f.gLeft.Row = 1 : f.btlLeft.PerformClick()
+                   Next
+                   f.Close()
+               End Sub)
     End Sub
 
     ''' <summary>S11: the detail and wholesale screens look up their lists in the language they are
