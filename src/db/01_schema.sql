@@ -163,7 +163,7 @@ CREATE TABLE S04T_HOADONBAN_INFO (          -- sales bill header
   TrangThai INT NOT NULL DEFAULT 0,         -- 0 new, 1 kitchen-printed, 2 bill-printed
   Huy BOOLEAN NOT NULL DEFAULT FALSE,
   SiLe BOOLEAN NOT NULL DEFAULT TRUE,       -- TRUE retail, FALSE wholesale
-  Field1 INT NOT NULL DEFAULT 0,            -- times the bill was printed (F9)
+  Field1 VARCHAR(20) NOT NULL DEFAULT '0', -- times the bill was printed (F9); the text of its box, '' once cleared
   Field2 INT NOT NULL DEFAULT 0,            -- extra minutes
   Field3 DATETIME NULL,                     -- first save
   Field4 DOUBLE NOT NULL DEFAULT 0,         -- amount the customer paid
