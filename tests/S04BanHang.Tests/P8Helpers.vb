@@ -79,11 +79,29 @@ Public Module P8Helpers
     ''' <summary>A key pressed in an sg_ box: down and up on the box's own text box.</summary>
     Public Sub Key(ByVal box As Control, ByVal k As Keys)
         Dim tb = CType(box.GetType().GetProperty("tb", All).GetValue(box), TextBox)
-        Dim m = Function(n As String) GetType(Control).GetMethod(n, All, Nothing, {GetType(KeyEventArgs)}, Nothing)
-        m("OnKeyDown").Invoke(tb, {New KeyEventArgs(k)})
-        m("OnKeyUp").Invoke(tb, {New KeyEventArgs(k)})
+        KeyOn(tb, "OnKeyDown", k)
+        KeyOn(tb, "OnKeyUp", k)
         Ui.Pump()
     End Sub
+
+    Private Sub KeyOn(ByVal c As Control, ByVal method As String, ByVal k As Keys)
+        c.GetType().GetMethod(method, All, Nothing, {GetType(KeyEventArgs)}, Nothing).Invoke(c, {New KeyEventArgs(k)})
+    End Sub
+
+    ''' <summary>Types text into a grid cell and presses Enter; False when the grid refused to edit it.</summary>
+    Public Function Edit(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid, ByVal row As Integer, ByVal col As String, ByVal text As String) As Boolean
+        g.StartEditing(row, g.Cols(col).Index)
+        If g.Editor Is Nothing Then Return False
+        g.Editor.Text = text
+        KeyOn(g.Editor, "OnKeyDown", Keys.Enter)
+        Ui.Pump()
+        Return True
+    End Function
+
+    ''' <summary>The data row of the grid whose column col holds value.</summary>
+    Public Function RowOf(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid, ByVal col As String, ByVal value As String) As Integer
+        Return Enumerable.Range(g.Rows.Fixed, g.Rows.Count - g.Rows.Fixed).First(Function(r) Not g.Rows(r).IsNode AndAlso Convert.ToString(g(r, col)) = value)
+    End Function
 
     Public Sub Click(ByVal c As Control)
         If TypeOf c Is LinkLabel Then
