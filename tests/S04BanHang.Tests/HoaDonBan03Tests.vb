@@ -179,4 +179,105 @@ Public Class HoaDonBan03Tests
         Assert.Equal("P8M1:4:0", Lines(1))
         Assert.Equal(36000.0, CDbl(Head(1, "TongTien")))
     End Sub
+
+    <Fact>
+    Public Sub Job11_BillDiscountServiceChargeAndTax()
+        SeedBill("P8_J11", 1, "P8M1:2:0")
+        Ui.Run(Sub()
+                   Dim f = Screen()
+                   ChooseTable(f, 1)
+                   Enter(f.txtCK, 10)
+                   Enter(f.txtPhiPhucVu, 5)
+                   Pick(f.cboThueSuat, "10")
+                   Assert.Equal(20800.0, CDbl(f.txtTongTien.aaText))
+                   Enter(f.txtTienCK, 4000)
+                   Assert.Equal(20.0, CDbl(f.txtCK.aaText))
+                   f.Close()
+               End Sub)
+        Dim h = Db.Table("select CK, TienCK, TienPhiPhucVu, ThueSuat, TienThue, TongTien from S04T_HOADONBAN_INFO_tmp where ID1 = 'P8_J11'").Rows(0)
+        Assert.Equal("20 4000 1000 10 1600 18600", String.Join(" ", h.ItemArray))
+    End Sub
+
+    <Fact>
+    Public Sub Job12_CashGiven_ShowsTheChange()
+        SeedBill("P8_J12", 1, "P8M1:2:0")
+        Ui.Run(Sub()
+                   Dim f = Screen()
+                   ChooseTable(f, 1)
+                   f.txtField4.aaText = 50000
+                   Fire(f.txtField4, "Validated", EventArgs.Empty)
+                   Assert.Equal(30000.0, CDbl(f.txtTienTraLai.aaText))
+                   Assert.Equal(20000.0, CDbl(f.txtTamUng.aaText))
+                   ChooseTable(f, 2)
+                   f.Close()
+               End Sub)
+        Assert.Equal(50000.0, CDbl(Head(1, "Field4")))
+        Assert.Equal(20000.0, CDbl(Head(1, "TamUng")))
+        ' Focusing the box first would put 123 in it: slip S4 (txtField4_GotFocus), p6's part.
+    End Sub
+
+    <Fact>
+    Public Sub Job13_PromotionProgram_BillDiscount()
+        SeedBill("P8_J13", 1, "P8M1:2:0")
+        Exec("delete from S07T_KM_HoaDon where ID1 = 'P8KM'")
+        Exec("delete from S07T_ChuongTrinhKM where ID1 = 'P8KM'")
+        Exec("insert into S07T_ChuongTrinhKM (ID1, ID2, TenKM, LoaiKMai) values ('P8KM', 'P8KM', 'Giảm 10%', 'KMHoaDon')")
+        Exec("insert into S07T_KM_HoaDon (ID1, TuTien, STCK, CK) values ('P8KM', 10000, FALSE, 10)")
+        Try
+            Ui.Run(Sub()
+                       Dim f = Screen()
+                       ChooseTable(f, 1)
+                       Ui.DialogHandler = Sub(d) Fire(d, "KeyDown", New KeyEventArgs(Keys.Enter))
+                       Click(f.btnKMai)
+                       Assert.Equal(2000.0, CDbl(f.txtTienCK.aaText))
+                       f.Close()
+                   End Sub)
+        Finally
+            Exec("delete from S07T_ChuongTrinhKM where ID1 = 'P8KM'")
+        End Try
+        Assert.Equal(10.0, CDbl(Head(1, "CK")))
+        Assert.Equal(18000.0, CDbl(Head(1, "TongTien")))
+        ' A rule given as an amount (STCK) goes through the percent handler: slip S8, p6's part.
+    End Sub
+
+    <Fact>
+    Public Sub Job14_VipCard_ItsDiscountApplies()
+        SeedBill("P8_J14", 1, "P8M1:2:0")
+        Exec("delete from S07T_TheVip where MaThe = 'P8VIP'")
+        Exec("insert into S07T_TheVip (MaThe, TenKH, MucChietKhau) values ('P8VIP', 'Khách VIP P8', 15)")
+        Ui.Run(Sub()
+                   Dim f = Screen()
+                   ChooseTable(f, 1)
+                   Click(f.btnTheVip)
+                   Assert.True(f.panTheVip.Visible)
+                   f.txtMaTheVip1.aaText = "P8VIP"
+                   Key(f.txtMaTheVip1, Keys.Enter)
+                   Fire(f.txtMaTheVip1, "Validated", EventArgs.Empty)
+                   Assert.Equal("Khách VIP P8", f.txtTenKH1.aaText)
+                   f.Close()
+               End Sub)
+        Assert.Equal("P8VIP", Head(1, "MaTheVip"))
+        Assert.Equal(3000.0, CDbl(Head(1, "TienCK")))
+    End Sub
+
+    <Fact>
+    Public Sub Job15_Customer_AddedThroughTheLink_ThenPicked()
+        SeedBill("P8_J15", 1, "P8M1:2:0")
+        Exec("delete from S00T_KhachHang where MaKH = 'P8KH'")
+        Ui.Run(Sub()
+                   Dim f = Screen()
+                   ChooseTable(f, 1)
+                   Fire(f.cboMaKH, "aaClickAddNew", EventArgs.Empty)
+                   Dim kh = Application.OpenForms("S00F_KhachHang")
+                   CType(kh.Controls.Find("btnThem", True)(0), Button).PerformClick()
+                   Dim dt = CType(CType(kh.Controls.Find("g", True)(0), DataGridView).DataSource, DataTable)
+                   dt.Rows(dt.Rows.Count - 1)("MaKH") = "P8KH"
+                   dt.Rows(dt.Rows.Count - 1)("TenKH") = "Khách P8"
+                   CType(kh.Controls.Find("btnLuu", True)(0), Button).PerformClick()
+                   kh.Close()
+                   Pick(f.cboMaKH, "P8KH")
+                   f.Close()
+               End Sub)
+        Assert.Equal("P8KH", Head(1, "MaKH"))
+    End Sub
 End Class

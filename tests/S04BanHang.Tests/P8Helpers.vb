@@ -156,4 +156,17 @@ Public Module P8Helpers
         IO.File.Delete(p)
         Return s
     End Function
+
+    ''' <summary>The user picks the row with this code in an sg_ combo box.</summary>
+    Public Sub Pick(ByVal box As sg_Controls.sg_ComboTwoCol, ByVal code As String)
+        Dim cbo = CType(box.GetType().GetProperty("cbo", All).GetValue(box), ComboBox)
+        cbo.SelectedIndex = Enumerable.Range(0, cbo.Items.Count).First(Function(i) cbo.Items(i).ToString() = code)
+        Ui.Pump()
+    End Sub
+
+    ''' <summary>A value typed into an sg_ text box, then focus leaving it.</summary>
+    Public Sub Enter(ByVal box As sg_Controls.sg_TextBox, ByVal value As Object)
+        box.aaText = value
+        Fire(box, "Leave", EventArgs.Empty)
+    End Sub
 End Module
