@@ -280,4 +280,114 @@ Public Class HoaDonBan03Tests
                End Sub)
         Assert.Equal("P8KH", Head(1, "MaKH"))
     End Sub
+
+    <Fact>
+    Public Sub Job16_ExtendedInformation_SavedFromThePanel()
+        SeedBill("P8_J16", 1, "P8M1:2:0")
+        Ui.Run(Sub()
+                   Dim f = Screen()
+                   ChooseTable(f, 1)
+                   Fire(f, "KeyDown", New KeyEventArgs(Keys.F2))
+                   Assert.True(f.pnlMoRong.Visible)
+                   f.txtSoKhachHang.aaText = 4
+                   Pick(f.cboNVPVu, "NV03")
+                   Click(f.lnkLuuThongTin)
+                   Assert.False(f.pnlMoRong.Visible)
+                   f.Close()
+               End Sub)
+        Assert.Equal(4, CInt(Head(1, "SoKhachHang")))
+        Assert.Equal("NV03", Head(1, "NVPVu"))
+    End Sub
+
+    <Fact>
+    Public Sub Job17_HourlyBilling_StartThenCompute()
+        Exec("update S00T_HeThong set GiaTri = '1' where MaTS = 'TinhTienGio'")
+        Try
+            Ui.Run(Sub()
+                       Dim f = Screen()
+                       ChooseTable(f, 1)
+                       AddDish(f, "P8M1", 1)
+                       Ui.Answers.Enqueue(DialogResult.Yes)
+                       Click(f.chkTinhGio)
+                       Assert.True(f.chkTinhGio.Checked)
+                       Dim vao = Now.AddHours(-2)
+                       f.dtpNgayVao1.aaValue = vao.Date : f.txtGioVao1.aaText = vao.Hour : f.txtPhutVao1.aaText = vao.Minute
+                       Click(f.lnkTienGio)
+                       Assert.True(f.pnlTienGio.Visible)
+                       Click(f.LnkTinhGio)
+                       Click(f.LnkTinhGio)
+                       Assert.False(f.pnlTienGio.Visible)
+                       f.Close()
+                   End Sub)
+        Finally
+            Exec("update S00T_HeThong set GiaTri = '0' where MaTS = 'TinhTienGio'")
+        End Try
+        Assert.True(CBool(Head(1, "TinhGio")))
+        Dim g = Db.Table("select i.SoLuong, i.ThanhTien from S04T_HOADONBAN_ITEM_tmp i join S04T_HOADONBAN_INFO_tmp h on h.ID1 = i.ID1 where h.MaKV = @p0 and i.MaHang = 'TienGio'", KV)
+        Assert.Equal(1, g.Rows.Count)
+        Assert.InRange(CDbl(g.Rows(0)(0)), 2.0, 2.02)
+        Assert.InRange(CDbl(g.Rows(0)(1)), 120000.0, 121200.0)
+        ' The extra minutes (txtField2) are not passed on: slip S6, p6's part.
+    End Sub
+
+    <Fact>
+    Public Sub Job18_KitchenTicket_PrintsAndMarksTheLinesSent()
+        SeedBill("P8_J18", 1, "P8M1:2:0")
+        Printed("P8Bep - rptPhieuCheBien")
+        Ui.Run(Sub()
+                   Dim f = Screen()
+                   ChooseTable(f, 1)
+                   Fire(f, "KeyDown", New KeyEventArgs(Keys.F3))
+                   Assert.Equal("1", f.txtTrangThai.aaText)
+                   Dim p = Cell(f, 1)
+                   Assert.Equal(Drawing.Color.Tomato, f.gTable.GetCellStyle(p.Y, p.X).BackColor)
+                   f.Close()
+               End Sub)
+        Dim s = Printed("P8Bep - rptPhieuCheBien")
+        Assert.True(s.Contains("P8M1"), s)
+        Assert.Equal("P8M1:2:1", Lines(1))
+        Assert.Equal(1, CInt(Head(1, "TrangThai")))
+    End Sub
+
+    <Fact>
+    Public Sub Job19_ReturnSlip_PrintsAndMarksTheReturnsState3()
+        SeedBill("P8_J19", 1, "P8M2:2:1")
+        Printed("P8Bep - rptTraMon")
+        Ui.Run(Sub()
+                   Dim f = Screen()
+                   ChooseTable(f, 1)
+                   AddDish(f, "P8M2", -1)
+                   Click(f.lnkTraMon)
+                   Assert.True(f.pnlTraMon.Visible)
+                   Assert.True(Edit(f.gReturn, 1, "GhiChu", "nguội"))
+                   f.gReturn.Row = 1 : f.gReturn.Col = 1
+                   Click(f.LinkLabel3)
+                   Assert.False(f.pnlTraMon.Visible)
+                   f.Close()
+               End Sub)
+        Dim s = Printed("P8Bep - rptTraMon")
+        Assert.True(s.Contains("P8M2"), s)
+        Assert.Equal("P8M2:1:3", Lines(1, "S04T_PhieuTraHangKH_ITEM_tmp"))
+        Assert.Equal("nguội", Scalar("select r.GhiChu from S04T_PhieuTraHangKH_ITEM_tmp r where r.ID1 = 'P8_J19'"))
+    End Sub
+
+    <Fact>
+    Public Sub Job20_PrintTheBill_F9()
+        SeedBill("P8_J20", 1, "P8M1:2:0", "P8M2:1:1")
+        Printed("P8May - rptPhieuThanhToan")
+        Ui.Run(Sub()
+                   Dim f = Screen()
+                   ChooseTable(f, 1)
+                   Fire(f, "KeyDown", New KeyEventArgs(Keys.F9))
+                   Assert.Equal("2", f.txtTrangThai.aaText)
+                   Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+                   f.Close()
+               End Sub)
+        Dim s = Printed("P8May - rptPhieuThanhToan")
+        Assert.True(s.Contains("P8M1") AndAlso s.Contains("35,000"), s)
+        Assert.Equal("P8M1:2:2 P8M2:1:2", Lines(1))
+        Assert.Equal(2, CInt(Head(1, "TrangThai")))
+        Assert.Equal("NV01", Head(1, "MaNVLap"))
+        Assert.StartsWith("HD", Head(1, "ID2"))
+    End Sub
 End Class

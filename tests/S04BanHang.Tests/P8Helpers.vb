@@ -103,12 +103,10 @@ Public Module P8Helpers
         Return Enumerable.Range(g.Rows.Fixed, g.Rows.Count - g.Rows.Fixed).First(Function(r) Not g.Rows(r).IsNode AndAlso Convert.ToString(g(r, col)) = value)
     End Function
 
+    ''' <summary>A click: a link raises LinkClicked, then Click like any control.</summary>
     Public Sub Click(ByVal c As Control)
-        If TypeOf c Is LinkLabel Then
-            Fire(c, "LinkClicked", New LinkLabelLinkClickedEventArgs(Nothing))
-        Else
-            Fire(c, "Click", EventArgs.Empty)
-        End If
+        If TypeOf c Is LinkLabel Then Fire(c, "LinkClicked", New LinkLabelLinkClickedEventArgs(Nothing))
+        Fire(c, "Click", EventArgs.Empty)
     End Sub
 
     ''' <summary>Puts the grid's cursor on a cell and presses the mouse there.</summary>
