@@ -390,4 +390,195 @@ Public Class HoaDonBan03Tests
         Assert.Equal("NV01", Head(1, "MaNVLap"))
         Assert.StartsWith("HD", Head(1, "ID2"))
     End Sub
+
+    <Fact>
+    Public Sub Job21_PreviewThePaymentSlip()
+        SeedBill("P8_J21", 1, "P8M1:2:0")
+        Ui.Run(Sub()
+                   Dim f = Screen()
+                   ChooseTable(f, 1)
+                   Click(f.LnkSuaPhieuTT)
+                   Dim v = Application.OpenForms.OfType(Of POSReport.frmReport)().Single()
+                   Dim tables = Descendants(v).OfType(Of DataGridView)().Select(Function(g) CType(g.DataSource, DataTable)).ToList()
+                   v.Close()
+                   f.Close()
+                   Assert.Equal("S04F_HoaDonBan", v.Text)
+                   Assert.Contains("P8M1", String.Join(" ", tables(1).Rows(0).ItemArray))
+                   Assert.Contains("20,000", CStr(tables(0).Rows(0)("TongCong")))
+                   Assert.Contains(tables, Function(t) t.TableName = "ThamSo")
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Job22_PayAndClose_F4_MovesThePrintedBillToTheSavedTables()
+        SeedBill("P8_J22", 1, "P8M1:2:2")
+        SeedBill("P8_J22b", 2, "P8M1:1:0")
+        Ui.Run(Sub()
+                   Dim f = Screen()
+                   ChooseTable(f, 2)
+                   Fire(f, "KeyDown", New KeyEventArgs(Keys.F4))
+                   Assert.Contains("Bạn chưa in phiếu thanh toán!", Messages.Single())
+                   ChooseTable(f, 1)
+                   Fire(f, "KeyDown", New KeyEventArgs(Keys.F4))
+                   Assert.Equal("Lưu thành công!", Messages.Last())
+                   Assert.Equal("", f.txtID1.aaText)
+                   Dim p = Cell(f, 1)
+                   Assert.Equal(Drawing.Color.AliceBlue, f.gTable.GetCellStyle(p.Y, p.X).BackColor)
+                   f.Close()
+               End Sub)
+        Assert.Equal("", Lines(1))
+        Assert.Equal("P8M1:2:2", Lines(1, "S04T_HOADONBAN_ITEM"))
+        Assert.Equal(20000.0, CDbl(Scalar("select TamUng from S04T_HOADONBAN_INFO where ID1 = 'P8_J22'")))
+        Assert.Equal("P8M1:1:0", Lines(2))
+    End Sub
+
+    <Fact>
+    Public Sub Job23_MoveThenMergeAWholeTable()
+        SeedBill("P8_J23", 1, "P8M1:1:0")
+        SeedBill("P8_J23b", 2, "P8M1:2:0", "P8M2:1:0")
+        Exec("delete from S04T_LogChuyenGopBan where ID1 in ('P8_J23', 'P8_J23b')")
+        Ui.Run(Sub()
+                   Dim f = Screen()
+                   ChooseTable(f, 1)
+                   Click(f.lnkChuyenGopBan)
+                   Assert.True(f.pnlGopBan.Visible)
+                   Pick(f.cboKhuVucChuyen, KV)
+                   Pick(f.cboBanChuyen, "P8B3")
+                   Click(f.lnkThucHienChuyenBan)
+                   Assert.Equal("P8B3", f.txtMaBan.aaText)
+                   Click(f.lnkChuyenGopBan)
+                   f.rabGopBan.Checked = True
+                   Click(f.rabGopBan)
+                   Pick(f.cboKhuVucChuyen, KV)
+                   Pick(f.cboBanChuyen, "P8B2")
+                   Click(f.lnkThucHienChuyenBan)
+                   Assert.Equal("P8B2", f.txtMaBan.aaText)
+                   Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+                   f.Close()
+               End Sub)
+        Assert.Equal("", Lines(1))
+        Assert.Equal("", Lines(3))
+        Assert.Equal("P8M1:3:0 P8M2:1:0", Lines(2))
+        Assert.Equal(2L, CLng(Scalar("select count(*) from S04T_LogChuyenGopBan where ID1 in ('P8_J23', 'P8_J23b')")))
+    End Sub
+
+    <Fact>
+    Public Sub Job24_SplitBill_OpensTheSplitScreen_AndReloadsAfterItPrints()
+        SeedBill("P8_J24", 1, "P8M1:2:0")
+        Ui.Run(Sub()
+                   Dim f = Screen()
+                   ChooseTable(f, 1)
+                   Dim opened As Form = Nothing
+                   Ui.DialogHandler = Sub(d)
+                                          opened = d
+                                          Dim t = CType(d, S04F_TachBill02)
+                                          t.gLeft.Row = 1
+                                          Click(t.btlLeft)
+                                          Click(t.btnF9)
+                                          t.Close()
+                                      End Sub
+                   Click(f.LnkTachBill)
+                   Assert.IsType(Of S04F_TachBill02)(opened)
+                   Assert.Equal("0 2", Column(f.gItem, "TrangThai"))
+                   Assert.Equal("2", f.txtTrangThai.aaText)
+                   f.Close()
+               End Sub)
+        Assert.Equal("P8M1:1:0 P8M1:1:2", Lines(1))
+    End Sub
+
+    <Fact>
+    Public Sub Job25_CreateADishOnTheFly_GoodsCounter()
+        Exec("delete from S00T_HangHoa where TenHang_V = 'Món P8 mới'")
+        Dim so = CInt(Scalar("select SoCuoi from sys_Counter where LoaiCT = 'HangHoa'"))
+        Dim ma As String = ""
+        Try
+            Ui.Run(Sub()
+                       Dim f = Screen()
+                       Click(f.lnkTaoMonNhanh)
+                       Assert.True(f.pnlTaoMon.Visible)
+                       f.radHangHoa.Checked = True
+                       Click(f.radHangHoa)
+                       ma = f.txtMaHang.aaText
+                       Assert.StartsWith("HH", ma)
+                       f.txtTenHang_V.aaText = "Món P8 mới"
+                       f.txtDVT.aaText = "Ly"
+                       Pick(f.cboNhomHang, "P8N")
+                       Assert.True(Edit(f.gPrice, 1, "BG01", "12000"))
+                       Click(f.lnkTaoMon)
+                       Assert.Equal("Đã thêm món thành công.", Messages.Single())
+                       Assert.False(f.pnlTaoMon.Visible)
+                       RowOf(f.gDish, "MaHang", ma)
+                       f.Close()
+                   End Sub)
+            Dim h = Db.Table("select h.TenHang_V, h.NhomHang, h.LoaiHH, g.BG01 from S00T_HangHoa h join S00T_BangGia g on g.MaHang = h.MaHang where h.MaHang = @p0", ma).Rows(0)
+            Assert.Equal("Món P8 mới P8N 1 12000", String.Join(" ", h.ItemArray))
+            Assert.Equal(so + 1, CInt(Scalar("select SoCuoi from sys_Counter where LoaiCT = 'HangHoa'")))
+        Finally
+            Exec("delete from S00T_HangHoa where TenHang_V = 'Món P8 mới'")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job26_QuickReport_PrintsTheDaysSums()
+        Exec("insert into S04T_HOADONBAN_INFO (ID1, ID2, MaKV, MaBan, TrangThai, Field3, NgayLap, MaNVLap, TongTien, LoaiThanhToan) values ('P8_J26', 'P8_J26', @p0, 'P8B1', 2, now(), now(), 'NV01', 12345, 'TM')", KV)
+        Exec("insert into S04T_HOADONBAN_ITEM (ID1, MaHang, TenHang, SoLuong, ThanhTien) values ('P8_J26', 'P8M1', 'Món P8 một', 1, 12345)")
+        Printed("MacDinh - rptGetReport_Fast")
+        Ui.Run(Sub()
+                   Dim f = Screen()
+                   Ui.Answers.Enqueue(DialogResult.Yes)
+                   ' F8 reaches the report only when btnF8 shows, which waits on slip S5 (the
+                   ' xmlFileCauHinh.xml path), p6's part; the button's handler is run here.
+                   Click(f.btnF8)
+                   f.Close()
+               End Sub)
+        Dim s = Printed("MacDinh - rptGetReport_Fast")
+        Assert.Contains("[Info]", s)
+        Assert.Contains("NV01 | Quản trị", s)
+        Assert.Contains("[DiaChi]", s)
+    End Sub
+
+    <Fact>
+    Public Sub Job27_Refresh_F5_RebuildsTheFloorAndItsColours()
+        Exec("delete from S00T_Ban where MaKV = @p0 and MaBan = 'P8B5'", KV)
+        Try
+            Ui.Run(Sub()
+                       Dim f = Screen()
+                       Exec("insert into S00T_Ban (MaKV, MaBan, STTu) values (@p0, 'P8B5', 5)", KV)
+                       SeedBill("P8_J27", 4, "P8M1:1:0")
+                       Fire(f, "KeyDown", New KeyEventArgs(Keys.F5))
+                       Cell(f, 5)
+                       Dim p = Cell(f, 4)
+                       Assert.Equal(Drawing.Color.Goldenrod, f.gTable.GetCellStyle(p.Y, p.X).BackColor)
+                       f.Close()
+                   End Sub)
+        Finally
+            Exec("delete from S00T_Ban where MaKV = @p0 and MaBan = 'P8B5'", KV)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job28_Closing_SavesPanelPositionsAndGridLayouts()
+        Exec("delete from sys_DinhDangLuoi where MaLuoi like 'S04F_HoaDonBan.%'")
+        SeedBill("P8_J28", 1, "P8M1:1:0")
+        Try
+            Ui.Run(Sub()
+                       Dim f = Screen()
+                       f.pnlGopBan.Location = New Drawing.Point(37, 41)
+                       f.gItem.Cols("TenHang").Width = 123
+                       f.Close()
+                       Dim pos As New DataTable
+                       pos.ReadXml(IO.Path.Combine(Application.StartupPath, "Position.xml"))
+                       Assert.Equal("37 41", pos.Rows(0)("X") & " " & pos.Rows(0)("Y"))
+                       f = Screen()
+                       Assert.Equal(123, f.gItem.Cols("TenHang").Width)
+                       ChooseTable(f, 1)
+                       Click(f.lnkChuyenGopBan)
+                       Assert.Equal(New Drawing.Point(37, 41), f.pnlGopBan.Location)
+                       f.Close()
+                   End Sub)
+            Assert.Equal(123, CInt(Scalar("select DoRong from sys_DinhDangLuoi where MaLuoi = 'S04F_HoaDonBan.gItem' and TenCot = 'TenHang'")))
+        Finally
+            Exec("delete from sys_DinhDangLuoi where MaLuoi like 'S04F_HoaDonBan.%'")
+        End Try
+    End Sub
 End Class

@@ -167,4 +167,9 @@ Public Module P8Helpers
         box.aaText = value
         Fire(box, "Leave", EventArgs.Empty)
     End Sub
+
+    ''' <summary>The control's controls, their controls, and so on.</summary>
+    Public Function Descendants(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(Descendants(x)))
+    End Function
 End Module
