@@ -1,0 +1,99 @@
+Imports S04_BanHang
+
+''' <summary>The rules and refusals the jobs of S04F_HoaDonBan03 rest on, related cases together.</summary>
+Public Class HoaDonBan03RulesTests
+    Public Sub New()
+        SeedFloor()
+        Exec("delete from sys_PhanQuyen where UserName = 'admin' and FormName = 'S04F_HoaDonBan03'")
+    End Sub
+
+    <Fact>
+    Public Sub Returns_LimitedToWhatWasSent_NeedTheRight_AndTheLastLineFreesTheTable()
+        SeedBill("P8_R1", 1, "P8M1:1:1", "P8M2:1:2")
+        Exec("insert into sys_PhanQuyen (UserName, FormName, ControlName, ChoPhep) values ('admin', 'S04F_HoaDonBan03', 'btnChoTraMon', FALSE)")
+        Try
+            Ui.Run(Sub()
+                       Dim f = Screen()
+                       ChooseTable(f, 1)
+                       AddDish(f, "P8M1", -2)
+                       Assert.Equal("Số lượng trả không được lớn hơn số lượng đã in chế biến.", Messages.Single())
+                       Press(f.gItem, 2, 3, "MouseDoubleClick", MouseButtons.Right)
+                       Assert.Equal("P8M1:1:1 P8M2:1:2", Lines(1))
+                       AddDish(f, "P8M1", -1)
+                       f.Close()
+                   End Sub)
+        Finally
+            Exec("delete from sys_PhanQuyen where UserName = 'admin' and FormName = 'S04F_HoaDonBan03'")
+        End Try
+        Assert.Equal("P8M2:1:2", Lines(1))
+        SeedBill("P8_R1b", 2, "P8M1:1:0")
+        Ui.Run(Sub()
+                   Dim f = Screen()
+                   ChooseTable(f, 2)
+                   Press(f.gItem, 1, 3, "MouseDoubleClick", MouseButtons.Right)
+                   Dim p = Cell(f, 2)
+                   Assert.Equal(Drawing.Color.AliceBlue, f.gTable.GetCellStyle(p.Y, p.X).BackColor)
+                   Assert.Equal("", f.txtID1.aaText)
+                   f.Close()
+               End Sub)
+        Assert.Equal(0L, CLng(Scalar("select count(*) from S04T_HOADONBAN_INFO_tmp where ID1 = 'P8_R1b'")))
+    End Sub
+
+    <Fact>
+    Public Sub Printing_AHourlyTableNeedsItsHours_AReprintKeepsTheNumberAndCountsTheCopies()
+        Exec("update S00T_HeThong set GiaTri = '1' where MaTS = 'TinhTienGio'")
+        SeedBill("P8_R2", 1, "P8M1:1:0")
+        Exec("update S04T_HOADONBAN_INFO_tmp set TinhGio = TRUE where ID1 = 'P8_R2'")
+        Try
+            Ui.Run(Sub()
+                       Dim f = Screen()
+                       ChooseTable(f, 1)
+                       Fire(f, "KeyDown", New KeyEventArgs(Keys.F9))
+                       Assert.Equal("Bạn chưa tính tiền giờ cho bàn(phòng) đang chọn.", Messages.Single())
+                       f.Close()
+                   End Sub)
+        Finally
+            Exec("update S00T_HeThong set GiaTri = '0' where MaTS = 'TinhTienGio'")
+        End Try
+        Exec("update S04T_HOADONBAN_INFO_tmp set TinhGio = FALSE where ID1 = 'P8_R2'")
+        Dim so = CInt(Scalar("select SoCuoi from sys_Counter where LoaiCT = 'HDBanLe'"))
+        Ui.Run(Sub()
+                   Dim f = Screen()
+                   ChooseTable(f, 1)
+                   Fire(f, "KeyDown", New KeyEventArgs(Keys.F9))
+                   Fire(f, "KeyDown", New KeyEventArgs(Keys.F9))
+                   f.Close()
+               End Sub)
+        Assert.Equal("2", Head(1, "Field1"))
+        Assert.Equal(so + 1, CInt(Scalar("select SoCuoi from sys_Counter where LoaiCT = 'HDBanLe'")))
+    End Sub
+
+    <Fact>
+    Public Sub Refusals_NoTableNoDish_PrintedTableStays_BadNewDish()
+        SeedBill("P8_R3", 1, "P8M1:1:2")
+        Exec("update S00T_HeThong set GiaTri = '0' where MaTS = 'ChonBanMacDinh'")
+        Try
+            Ui.Run(Sub()
+                       Dim f = Screen()
+                       AddDish(f, "P8M1", 1)
+                       Assert.Equal("Bạn chưa chọn bàn, nhấp chuột vào bàn để chọn!", Messages.Single())
+                       ChooseTable(f, 1)
+                       Click(f.lnkChuyenGopBan)
+                       Assert.False(f.pnlGopBan.Visible)
+                       Click(f.lnkTaoMonNhanh)
+                       f.txtMaHang.aaText = "P8M2" : f.txtTenHang_V.aaText = "x" : f.txtDVT.aaText = "Ly"
+                       Click(f.lnkTaoMon)
+                       f.txtMaHang.aaText = "P8 M3"
+                       Pick(f.cboNhomHang, "P8N")
+                       Click(f.lnkTaoMon)
+                       Assert.Equal({"Bạn chưa chọn bàn, nhấp chuột vào bàn để chọn!", "Bàn đã in thanh toán. Bạn không được phép chuyển đổi bàn.",
+                                     "Mã món này đã tồn tại. Hãy chọn mã khác."}, Messages.Take(3).ToArray())
+                       Assert.StartsWith("Mã món chỉ được gồm", Messages(3))
+                       f.Close()
+                   End Sub)
+        Finally
+            Exec("update S00T_HeThong set GiaTri = '1' where MaTS = 'ChonBanMacDinh'")
+        End Try
+        Assert.Equal(0L, CLng(Scalar("select count(*) from S00T_HangHoa where MaHang = 'P8 M3'")))
+    End Sub
+End Class
