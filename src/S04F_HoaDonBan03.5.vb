@@ -374,7 +374,7 @@ Partial Public Class S04F_HoaDonBan03
                     End If
                 End If
                 '
-                SetColorTable(iRow, iCol, 1)
+                SetColorTable(iRow, iCol, txtTrangThai.aaText)
                 ' A second save stores the new item and bill states.
                 SaveInvoiceTemp(False)
                 AfterToSave_InvoiceTemp(0)

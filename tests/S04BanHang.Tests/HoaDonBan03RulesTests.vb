@@ -96,4 +96,21 @@ Public Class HoaDonBan03RulesTests
         End Try
         Assert.Equal(0L, CLng(Scalar("select count(*) from S00T_HangHoa where MaHang = 'P8 M3'")))
     End Sub
+
+    <Fact>
+    Public Sub KitchenTicket_OnAPrintedBill_TheTableStaysPrinted()
+        SeedBill("P8_R4", 1, "P8M1:1:2")
+        Exec("update S04T_HOADONBAN_INFO_tmp set TrangThai = 2 where ID1 = 'P8_R4'")
+        Ui.Run(Sub()
+                   Dim f = Screen()
+                   ChooseTable(f, 1)
+                   AddDish(f, "P8M2", 1)
+                   Fire(f, "KeyDown", New KeyEventArgs(Keys.F3))
+                   Dim p = Cell(f, 1)
+                   Assert.Equal(Drawing.Color.RoyalBlue, f.gTable.GetCellStyle(p.Y, p.X).BackColor)
+                   f.Close()
+               End Sub)
+        Assert.Equal("P8M1:1:2 P8M2:1:1", Lines(1))
+        Assert.Equal(2, CInt(Head(1, "TrangThai")))
+    End Sub
 End Class
