@@ -237,7 +237,7 @@ Partial Public Class S04F_HoaDonBan03
             ' Hours used so far are billed as separate TienGio2 rows on the bill that was moved.
             If isTinhTienGio = 1 AndAlso chkTinhGio.Checked Then
                 Dim dtTinhTienGio As New DataTable
-                dtTinhTienGio = TinhTienGio(txtMaKV.aaText, LayMaTinhGio, dtpNgayVao1.aaValue, CInt(txtGioVao1.aaText), CInt(txtPhutVao1.aaText), Now, Now.Hour, Now.Minute)
+                dtTinhTienGio = TinhTienGio(strMaKhuVuc_Old, LayMaTinhGio, dtpNgayVao1.aaValue, CInt(txtGioVao1.aaText), CInt(txtPhutVao1.aaText), Now, Now.Hour, Now.Minute)
                 If dtTinhTienGio.Rows.Count > 0 Then
                     Dim row As DataRow
                     For Each r As DataRow In dtTinhTienGio.Rows

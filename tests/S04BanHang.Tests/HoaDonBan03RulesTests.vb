@@ -113,4 +113,39 @@ Public Class HoaDonBan03RulesTests
         Assert.Equal("P8M1:1:2 P8M2:1:1", Lines(1))
         Assert.Equal(2, CInt(Head(1, "TrangThai")))
     End Sub
+
+    <Fact>
+    Public Sub MovingAnHourlyTable_BillsTheHoursSoFarAtTheOldAreasRate()
+        Exec("delete from S00T_Ban where MaKV = 'P8K2'")
+        Exec("delete from S00T_KhuVuc where MaKV = 'P8K2'")
+        Exec("delete from S00T_GiaGio where MaKV in (@p0, 'P8K2')", KV)
+        Exec("insert into S00T_KhuVuc (MaKV, TenKV_V, STTu) values ('P8K2', 'Khu P8 hai', -99)")
+        Exec("insert into S00T_Ban (MaKV, MaBan) values ('P8K2', 'P8C1')")
+        Exec("insert into S00T_GiaGio (MaKV, MaHang, TenGio, TuGio, DenGio, DonGia) values (@p0, 'TienGio', 'Giờ P8', 0, 24, 50000), ('P8K2', 'TienGio', 'Giờ P8 hai', 0, 24, 90000)", KV)
+        Exec("update S00T_HeThong set GiaTri = '1' where MaTS = 'TinhTienGio'")
+        SeedBill("P8_R5", 1, "P8M1:1:0")
+        Dim vao = Now.AddHours(-1)
+        Exec("update S04T_HOADONBAN_INFO_tmp set TinhGio = TRUE, NgayVao1 = @p0, GioVao1 = @p1, PhutVao1 = @p2 where ID1 = 'P8_R5'", vao.Date, vao.Hour, vao.Minute)
+        Try
+            Ui.Run(Sub()
+                       Dim f = Screen()
+                       ChooseTable(f, 1)
+                       Click(f.lnkChuyenGopBan)
+                       Pick(f.cboKhuVucChuyen, "P8K2")
+                       Pick(f.cboBanChuyen, "P8C1")
+                       Click(f.lnkThucHienChuyenBan)
+                       f.Close()
+                   End Sub)
+            Assert.Equal(50000.0, CDbl(Scalar("select GiaBan from S04T_HOADONBAN_ITEM_tmp where ID1 = 'P8_R5' and MaHang = 'TienGio2'")))
+            Assert.Equal("P8K2", Scalar("select MaKV from S04T_HOADONBAN_INFO_tmp where ID1 = 'P8_R5'"))
+        Finally
+            Exec("update S00T_HeThong set GiaTri = '0' where MaTS = 'TinhTienGio'")
+            Exec("delete from S04T_HOADONBAN_ITEM_tmp where ID1 = 'P8_R5'")
+            Exec("delete from S04T_HOADONBAN_INFO_tmp where ID1 = 'P8_R5'")
+            Exec("delete from S00T_GiaGio where MaKV in (@p0, 'P8K2')", KV)
+            Exec("delete from S00T_Ban where MaKV = 'P8K2'")
+            Exec("delete from S00T_KhuVuc where MaKV = 'P8K2'")
+        End Try
+        ' The hours are billed at zero until slip S7 (p6's part) is mended; their rate is checked here.
+    End Sub
 End Class
