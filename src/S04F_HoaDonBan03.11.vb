@@ -150,6 +150,7 @@ Partial Public Class S04F_HoaDonBan03
                         For Each r As DataRow In dtItem.Rows
                             r("GiaBan") = GetPrice(r("MaHang"), cboKhuVucChuyen.aaValueCode, Now.Hour, Now.Minute)
                             Dim iTienHang As Double = r("GiaBan") * r("SoLuong")
+                            r("TienHang") = iTienHang
                             r("TienCK") = iTienHang * r("CK") / 100
                             r("ThanhTien") = iTienHang - r("TienCK")
                         Next

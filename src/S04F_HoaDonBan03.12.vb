@@ -71,6 +71,7 @@ Partial Public Class S04F_HoaDonBan03
                         ' Example: GiaBan 50000 x SoLuong 2 = 100000; with CK 10, TienCK is 10000
                         ' and ThanhTien is 90000.
                         Dim dTTim As Double = drTemp("GiaBan") * drTemp("SoLuong")
+                        drTemp("TienHang") = dTTim
                         drTemp("TienCK") = dTTim * drTemp("CK") / 100
                         drTemp("ThanhTien") = dTTim - drTemp("TienCK")
                     Next
@@ -201,6 +202,7 @@ Partial Public Class S04F_HoaDonBan03
                         ' and ThanhTien is 190000.
                         drMerge("SoLuong") = drMerge("SoLuong") + drTemp("SoLuong")
                         Dim dTTim As Double = drMerge("GiaBan") * drMerge("SoLuong")
+                        drMerge("TienHang") = dTTim
                         drMerge("TienCK") = dTTim * drMerge("CK") / 100
                         drMerge("ThanhTien") = dTTim - drMerge("TienCK")
 

@@ -46,6 +46,7 @@ Partial Public Class S04F_HoaDonBan03
 
                         Dim TienHang_itm As Double = dtItem.Rows(i)("SoLuong") * IIf(IsDBNull(dtItem.Rows(i)("GiaBan")), 0, dtItem.Rows(i)("GiaBan"))
                         Dim TienCK_itm As Double = (TienHang_itm * dtItem.Rows(i)("CK")) / 100
+                        dtItem.Rows(i)("TienHang") = TienHang_itm
                         dtItem.Rows(i)("TienCK") = TienCK_itm
                         dtItem.Rows(i)("ThanhTien") = TienHang_itm - TienCK_itm
 
@@ -200,6 +201,7 @@ Partial Public Class S04F_HoaDonBan03
                             ' left.
                             Dim TienHang_itm As Double = dtItem.Rows(i)("SoLuong") * IIf(IsDBNull(dtItem.Rows(i)("GiaBan")), 0, dtItem.Rows(i)("GiaBan"))
                             Dim TienCK_itm As Double = (TienHang_itm * dtItem.Rows(i)("CK")) / 100
+                            dtItem.Rows(i)("TienHang") = TienHang_itm
                             dtItem.Rows(i)("TienCK") = TienCK_itm
                             dtItem.Rows(i)("ThanhTien") = TienHang_itm - TienCK_itm
                             If dr("SoLuong") <= 0 Then dr.Delete()

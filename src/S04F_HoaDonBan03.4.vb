@@ -62,6 +62,7 @@ Partial Public Class S04F_HoaDonBan03
                                 Dim aaTienHang As Double = dtItem.Rows(i).Item("SoLuong") * _
                                         IIf(IsDBNull(dtItem.Rows(i).Item("GiaBan")) = True, 0, dtItem.Rows(i).Item("GiaBan"))
                                 Dim aaTienCK As Double = (aaTienHang * dtItem.Rows(i).Item("CK")) / 100
+                                dtItem.Rows(i).Item("TienHang") = aaTienHang
 
                                 dtItem.Rows(i).Item("TienCK") = aaTienCK
                                 dtItem.Rows(i).Item("ThanhTien") = aaTienHang - aaTienCK
@@ -100,6 +101,7 @@ Partial Public Class S04F_HoaDonBan03
                                 IIf(IsDBNull(dtItem.Rows(i).Item("GiaBan")) = True, 0, dtItem.Rows(i).Item("GiaBan"))
 
                                 Dim aaTienCK As Double = (aaTienHang * dtItem.Rows(i).Item("CK")) / 100
+                                dtItem.Rows(i).Item("TienHang") = aaTienHang
 
                                 dtItem.Rows(i).Item("TienCK") = aaTienCK
                                 dtItem.Rows(i).Item("ThanhTien") = aaTienHang - aaTienCK

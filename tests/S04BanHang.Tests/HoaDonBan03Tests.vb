@@ -141,6 +141,7 @@ Public Class HoaDonBan03Tests
                    f.Close()
                End Sub)
         Assert.Equal("P8M1:1:0 P8M2:1:2 P8M2:1.5:1", Lines(1))
+        Assert.Equal(0L, Stale("P8_J8"))
         Assert.Equal("P8M2:1:2", Lines(1, "S04T_PhieuTraHangKH_ITEM_tmp"))
     End Sub
 
@@ -159,6 +160,7 @@ Public Class HoaDonBan03Tests
                    f.Close()
                End Sub)
         Assert.Equal("P8M1:1:1", Lines(1))
+        Assert.Equal(0L, Stale("P8_J9"))
         Assert.Equal("P8M1:0.5:1", Lines(1, "S04T_PhieuTraHangKH_ITEM_tmp"))
     End Sub
 
@@ -459,6 +461,7 @@ Public Class HoaDonBan03Tests
         Assert.Equal("", Lines(1))
         Assert.Equal("", Lines(3))
         Assert.Equal("P8M1:3:0 P8M2:1:0", Lines(2))
+        Assert.Equal(0L, Stale("P8_J23b"))
         Assert.Equal(2L, CLng(Scalar("select count(*) from S04T_LogChuyenGopBan where ID1 in ('P8_J23', 'P8_J23b')")))
     End Sub
 

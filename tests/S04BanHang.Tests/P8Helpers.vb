@@ -51,6 +51,11 @@ Public Module P8Helpers
         Return String.Join(" ", dt.Rows.Cast(Of DataRow).Select(Function(r) r(0) & ":" & CDbl(r(1)) & ":" & r(2)))
     End Function
 
+    ''' <summary>How many open lines of the bill have a gross (TienHang) other than SoLuong x GiaBan.</summary>
+    Public Function Stale(ByVal ID1 As String) As Long
+        Return CLng(Scalar("select count(*) from S04T_HOADONBAN_ITEM_tmp where ID1 = @p0 and abs(TienHang - SoLuong * GiaBan) > 0.001", ID1))
+    End Function
+
     ''' <summary>A column of the open-bill header of a table.</summary>
     Public Function Head(ByVal ban As Integer, ByVal col As String) As Object
         Return Scalar("select " & col & " from S04T_HOADONBAN_INFO_tmp where MaKV = @p0 and MaBan = @p1", KV, "P8B" & ban)
