@@ -148,4 +148,27 @@ Public Class HoaDonBan03RulesTests
         End Try
         ' The hours are billed at zero until slip S7 (p6's part) is mended; their rate is checked here.
     End Sub
+
+    <Fact>
+    Public Sub PrintingSettings_AskBeforePrinting_AndCloseTheBillOnPrint()
+        SeedBill("P8_R6", 1, "P8M1:1:0")
+        Exec("update S00T_HeThong set GiaTri = '1' where MaTS in ('Message_InHoaDon', 'LuuPhieuKhiInHD')")
+        Printed("P8May - rptPhieuThanhToan")
+        Try
+            Ui.Run(Sub()
+                       Dim f = Screen()
+                       ChooseTable(f, 1)
+                       Ui.Answers.Enqueue(DialogResult.No)
+                       Fire(f, "KeyDown", New KeyEventArgs(Keys.F9))
+                       Assert.StartsWith("BẠN CÓ MUỐN IN HÓA ĐƠN ?", Messages(0))
+                       Assert.Equal("Lưu thành công!", Messages.Last())
+                       f.Close()
+                   End Sub)
+        Finally
+            Exec("update S00T_HeThong set GiaTri = '0' where MaTS in ('Message_InHoaDon', 'LuuPhieuKhiInHD')")
+        End Try
+        Assert.Equal("", Printed("P8May - rptPhieuThanhToan"))
+        Assert.Equal("", Lines(1))
+        Assert.Equal("P8M1:1:2", Lines(1, "S04T_HOADONBAN_ITEM"))
+    End Sub
 End Class
