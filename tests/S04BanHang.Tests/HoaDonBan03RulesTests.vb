@@ -1,4 +1,5 @@
 Imports S04_BanHang
+Imports S04BanHang.Tests.P8
 
 ''' <summary>The rules and refusals the jobs of S04F_HoaDonBan03 rest on, related cases together.</summary>
 Public Class HoaDonBan03RulesTests

@@ -1,4 +1,5 @@
 Imports S04_BanHang
+Imports S04BanHang.Tests.P8
 
 ''' <summary>The jobs of the sister sales screen S04F_HoaDonBan03, each run through the screen's own
 ''' handlers on the P8 floor (P8Helpers).</summary>

@@ -1,6 +1,7 @@
 Imports System.Reflection
 Imports S04_BanHang
 
+Namespace P6
 ''' <summary>Part 6's helpers: floor areas of its own (P6KV with tables P6B1-P6B4 and printer
 ''' P6MayIn, P6KW with table P6C1) and the screens' private handlers, called as their controls'
 ''' events would call them.</summary>
@@ -98,3 +99,4 @@ Public Module P6Helpers
         IO.File.Delete(IO.Path.Combine(Application.StartupPath, "Printed", "P6MayIn - " & report & ".txt"))
     End Sub
 End Module
+End Namespace

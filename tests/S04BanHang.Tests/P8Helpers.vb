@@ -1,6 +1,7 @@
 Imports System.Reflection
 Imports S04_BanHang
 
+Namespace P8
 ''' <summary>Shared by the S04F_HoaDonBan03 tests: a floor of their own (area P8KV, tables P8B1..P8B4,
 ''' first on the floor; dishes P8M1/P8M2 in group P8N printed at P8Bep) and a user's clicks and keys,
 ''' raised through the controls' own events.</summary>
@@ -178,3 +179,4 @@ Public Module P8Helpers
         Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(Descendants(x)))
     End Function
 End Module
+End Namespace

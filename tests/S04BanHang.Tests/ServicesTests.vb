@@ -1,4 +1,5 @@
 Imports S04_BanHang
+Imports S04BanHang.Tests.P6
 
 ''' <summary>The rules of the replacement services the jobs rest on, each through the screen code
 ''' that calls the service.</summary>

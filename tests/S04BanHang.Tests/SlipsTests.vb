@@ -1,4 +1,5 @@
 Imports S04_BanHang
+Imports S04BanHang.Tests.P6
 
 ''' <summary>The slips mended in issue 7, each through the screen's own code.</summary>
 Public Class SlipsTests
