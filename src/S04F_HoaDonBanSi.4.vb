@@ -111,10 +111,13 @@ Partial Public Class S04F_HoaDonBanSi
             If g.Cols(g.Col).Name.ToLower = "KhuyenMai".ToLower Then
                 ' A promotional line is priced at zero; unmarking it restores GiaTruoc.
                 If g.Item(g.Row, "KhuyenMai") = True Then
+                    g.Item(g.Row, "GiaTruoc") = g.Item(g.Row, "GiaBan")
                     g.Item(g.Row, "GiaBan") = 0
                 ElseIf g.Item(g.Row, "KhuyenMai") = False Then
                     g.Item(g.Row, "GiaBan") = g.Item(g.Row, "GiaTruoc")
                 End If
+                ' The line's amounts and the totals follow the new price, as after a quantity edit.
+                g_AfterEdit(g, New C1.Win.C1FlexGrid.RowColEventArgs(g.Row, g.Cols("SoLuong").Index))
             End If
         Catch ex As Exception
             MessageBox.Show("Lỗi:" & vbNewLine & ex.Message, "Thong Bao", MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -4,7 +4,8 @@
 ' to start the search with, the columns searched ("F1|F2") and the date and number formats. The
 ' list shows the rows whose searched columns contain the typed text; Enter or a double click
 ' chooses the selected rows (aaItemSelected once per row, Multi when several), Esc closes, and
-' aaFormClose is raised whenever the dialog closes.
+' aaFormClose is raised when the dialog closes without a choice (the caller then drops the code
+' typed in its cell, S04F_HoaDonBanSi.5.vb).
 Namespace sys_Utility
 
     Public Class FormSearch
@@ -19,6 +20,7 @@ Namespace sys_Utility
         Private _fields As New List(Of String)
         Private _dateFormat As String = "dd/MM/yyyy"
         Private _numberFormat As String = "#,##0.##"
+        Private _chosen As Boolean
 
         Public Sub New()
             Me.StartPosition = FormStartPosition.CenterParent
@@ -38,6 +40,7 @@ Namespace sys_Utility
         Public Sub A_LoadInfo(ByVal dt As DataTable, ByVal captions As String, ByVal widths As String, ByVal title As String, _
                               ByVal filter As Object, ByVal fields As String, ByVal dateFormat As String, ByVal numberFormat As String)
             _table = dt
+            _chosen = False
             _dateFormat = dateFormat
             _numberFormat = numberFormat
             Me.Text = title
@@ -113,6 +116,7 @@ Namespace sys_Utility
                 rows.Add(CType(it.Tag, DataRow))
             Next
             If rows.Count = 0 Then Return
+            _chosen = True
             For Each r As DataRow In rows
                 RaiseEvent aaItemSelected(r, rows.Count > 1)
             Next
@@ -153,7 +157,7 @@ Namespace sys_Utility
 
         Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
             MyBase.OnFormClosed(e)
-            RaiseEvent aaFormClose()
+            If Not _chosen Then RaiseEvent aaFormClose()
         End Sub
 
     End Class

@@ -1,0 +1,76 @@
+Imports System.Reflection
+
+''' <summary>Drives the screens of part 9 (wholesale invoice, invoice detail, split, end of shift,
+''' filter dialogs) as a user would: private handlers, protected On... events and grid cells, plus
+''' the seed of their data (area P9KV, customer P9KH, bills P9_*).</summary>
+Public NotInheritable Class P9
+    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+
+    Public Shared Function Field(ByVal o As Object, ByVal name As String) As Object
+        Dim t = o.GetType()
+        While t.GetField(name, Flags) Is Nothing
+            t = t.BaseType
+        End While
+        Return t.GetField(name, Flags).GetValue(o)
+    End Function
+
+    Public Shared Function CallPrivate(ByVal o As Object, ByVal name As String, ParamArray args() As Object) As Object
+        Return o.GetType().GetMethod(name, Flags).Invoke(o, args)
+    End Function
+
+    ''' <summary>Raises a control's event through its protected On... method.</summary>
+    Public Shared Sub Raise(ByVal c As Object, ByVal onName As String, ByVal e As EventArgs)
+        Dim t = c.GetType()
+        While t.GetMethod(onName, Flags, Nothing, {e.GetType()}, Nothing) Is Nothing
+            t = t.BaseType
+        End While
+        t.GetMethod(onName, Flags, Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
+        Pump()
+    End Sub
+
+    ''' <summary>Answers the next modal dialogs with a (Ui.DialogHandler), also a dialog answered
+    ''' before: the screens keep their search windows and show them again.</summary>
+    Public Shared Sub OnDialog(ByVal a As Action(Of Form))
+        CType(GetType(Ui).GetField("handled", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), HashSet(Of Form)).Clear()
+        DialogHandler = a
+    End Sub
+
+    ''' <summary>Types text into a cell of the grid and presses Enter; a search window the screen
+    ''' opens on Enter takes its first row.</summary>
+    Public Shared Sub Cell(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid, ByVal col As String, ByVal text As String, Optional ByVal row As Integer = -1)
+        OnDialog(Sub(d) Raise(d, "OnKeyDown", New KeyEventArgs(Keys.Enter)))
+        g.StartEditing(If(row < 0, g.Row, row), g.Cols(col).Index)
+        g.Editor.Text = text
+        Raise(g.Editor, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+    End Sub
+
+    ''' <summary>Chooses the row with this code in the combo's list, as a user does.</summary>
+    Public Shared Sub Pick(ByVal c As sg_Controls.sg_ComboTwoCol, ByVal code As String)
+        Dim cb = c.Controls.OfType(Of ComboBox)().First()
+        cb.SelectedIndex = Enumerable.Range(0, cb.Items.Count).First(Function(i) cb.Items(i).ToString() = code)
+        Pump()
+    End Sub
+
+    ''' <summary>The open screen of type T (one a handler opened), or Nothing.</summary>
+    Public Shared Function OpenForm(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T)().LastOrDefault()
+    End Function
+
+    ''' <summary>The tables frmReport (the report viewer stand-in) was given, by name; the viewer closes.</summary>
+    Public Shared Function Report() As Dictionary(Of String, DataTable)
+        Dim f = OpenForm(Of POSReport.frmReport)()
+        Dim d = f.Controls.OfType(Of TabControl)().Single().TabPages.Cast(Of TabPage)().ToDictionary(Function(p) p.Text, Function(p) CType(p.Controls.OfType(Of DataGridView)().Single().DataSource, DataTable))
+        f.Close()
+        Return d
+    End Function
+
+    ''' <summary>SoCuoiDVCS and SoCuoi of a document counter.</summary>
+    Public Shared Function Counter(ByVal loai As String) As Integer()
+        Dim r = Db.Table("select SoCuoiDVCS, SoCuoi from sys_Counter where LoaiCT = @p0", loai).Rows(0)
+        Return {CInt(r(0)), CInt(r(1))}
+    End Function
+
+    Public Shared Sub NoMessages()
+        Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+    End Sub
+End Class
