@@ -242,7 +242,7 @@ Public Class S04F_TachBan
             End If
             ' Goods total is the sum of ThanhTien rounded to 2 decimals.
             Info.Rows(0)("TienHang") = sys_Utility.sys_Utility.LamTronSo(sys_Utility.sys_Utility.Sum_Col(Item, "ThanhTien"), 2)
-            If Info.Rows(0)("CK") = False Then
+            If Info.Rows(0)("STTien") = False Then
                 Info.Rows(0)("TienCK") = Info.Rows(0)("TienHang") * Info.Rows(0)("CK") / 100
             End If
             ' The service fee is recomputed as a percent of goods unless marked as fixed:
