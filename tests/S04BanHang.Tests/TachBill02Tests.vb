@@ -1,0 +1,92 @@
+Imports S04_BanHang
+
+''' <summary>Jobs 18-20 of the split-bill screen S04F_TachBill02 (issue 10), opened as the sales
+''' screen's "Tách Bill" opens it, on bill P9_A of table P9KV/T1.</summary>
+Public Class TachBill02Tests
+    Public Sub New()
+        P9.SeedFloor()
+        P9.Bill("P9_A", "P9KV", "T1", "CF01:3", "CF02:1", "NC01:1")
+        Exec("update S04T_HOADONBAN_ITEM_tmp set TrangThai = 2 where ID1 = 'P9_A' and MaHang = 'NC01'")
+        Exec("delete from sys_PhanQuyen where UserName = 'p9'")
+    End Sub
+
+    Private Shared Function TachBill(Optional ByVal user As String = "admin") As S04F_TachBill02
+        Return Open(New S04F_TachBill02("P9_A", "P9_A", "P9KV", "T1", MdBanHang.obj, user, "v"))
+    End Function
+
+    Private Shared Function Lines(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid) As String
+        Return String.Join(" ", Enumerable.Range(g.Rows.Fixed, g.Rows.Count - g.Rows.Fixed).Select(Function(r) g(r, "MaHang") & ":" & g(r, "SoLuong")))
+    End Function
+
+    <Fact>
+    Public Sub Job18_PicksLinesForThePartialBillAndPutsThemBack()
+        Ui.Run(Sub()
+                   Dim f = TachBill()
+                   f.btlLeft.PerformClick()
+                   f.btlLeft.PerformClick()
+                   f.gLeft.Row = 2
+                   P9.Raise(f.gLeft, "OnDoubleClick", EventArgs.Empty)
+                   Assert.Equal("CF01:1 NC01:1", Lines(f.gLeft))
+                   Assert.Equal("CF01:2 CF02:1", Lines(f.gRight))
+                   Assert.Equal("30000", f.txtTongTien.aaText)
+                   f.gRight.Row = 1
+                   f.btnRight.PerformClick()
+                   Assert.Equal("CF01:2 NC01:1", Lines(f.gLeft))
+                   Assert.Equal("20000", f.txtTongTien.aaText)
+                   P9.NoMessages()
+                   f.Close()
+                   ' A line already billed moves only with the right to print it again.
+                   Exec("insert into sys_PhanQuyen (UserName, FormName, ControlName, ChoPhep) values ('p9', 'S04F_TachBill02', 'LnkChoPhepIn', 0)")
+                   f = TachBill("p9")
+                   f.gLeft.Row = 3
+                   f.btlLeft.PerformClick()
+                   Assert.Equal("", Lines(f.gRight))
+                   f.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Job19_PrintsAndRecordsThePartialBill()
+        P9.ClearPrinted()
+        Ui.Run(Sub()
+                   Dim f = TachBill()
+                   Dim reload = ""
+                   AddHandler f.aaReloadChungTu, Sub(a, kv, ban, tach) reload = String.Join(",", {a, kv, ban, tach})
+                   Dim next2 = New sys_COUNTER.sys_cCounter(MdBanHang.obj).aaGetCounter("HDBanLe")
+                   f.btlLeft.PerformClick()
+                   f.gLeft.Row = 2
+                   f.btlLeft.PerformClick()
+                   f.btnF9.PerformClick()
+                   P9.NoMessages()
+                   Assert.Equal(next2, f.txtID2.aaText)
+                   Dim printed = P9.Printed("MacDinh - rptPhieuTachBill02")
+                   Assert.Contains("[Item]", printed)
+                   Assert.Contains("P9_A | CF02 | CF02 |", printed)
+                   Assert.DoesNotContain("| NC01 |", printed)
+                   Assert.Equal({next2, "2"}, Db.Table("select ID2, TrangThai from S04T_HOADONBAN_INFO_tmp where ID1 = 'P9_A'").Rows(0).ItemArray.Select(Function(v) CStr(v)))
+                   Assert.Equal("CF01:2:0 NC01:1:2 CF01:1:2 CF02:1:2", String.Join(" ", Db.Table("select MaHang, SoLuong, TrangThai from S04T_HOADONBAN_ITEM_tmp where ID1 = 'P9_A' order by ID").Rows.Cast(Of DataRow).Select(Function(r) String.Join(":", r.ItemArray))))
+                   Assert.NotEqual(next2, New sys_COUNTER.sys_cCounter(MdBanHang.obj).aaGetCounter("HDBanLe"))
+                   Assert.Equal("", Lines(f.gRight))
+                   f.Close()
+                   Assert.Equal("P9_A,P9KV,T1,True", reload)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Job20_TheTemplateOpensInTheDesignerWithThePartialBill()
+        Ui.Run(Sub()
+                   Dim f = TachBill()
+                   f.btlLeft.PerformClick()
+                   Dim shown As New List(Of String)
+                   P9.OnDialog(Sub(d)
+                                   shown.AddRange(d.Controls.OfType(Of ListBox)().Single().Items.Cast(Of String)())
+                                   d.Close()
+                               End Sub)
+                   f.btnF2.PerformClick()
+                   Assert.Contains(shown, Function(s) s.EndsWith("rptPhieuTachBill02.frx"))
+                   Assert.Contains(shown, Function(s) s.StartsWith("  Item: ID, ID1, MaHang"))
+                   P9.NoMessages()
+                   f.Close()
+               End Sub)
+    End Sub
+End Class
