@@ -59,6 +59,20 @@ Namespace sys_InheritsForm
             Return MyBase.ProcessDialogKey(keyData)
         End Function
 
+        ' Close on a form that a modal dialog has disabled closes it on .NET but is ignored by Mono;
+        ' the end-of-shift dialog closes the sales screen that shows it. The form is enabled for
+        ' the close, and disabled again if the close was cancelled.
+        Protected Overrides Sub WndProc(ByRef m As Message)
+            Const WM_CLOSE As Integer = &H10
+            If m.Msg = WM_CLOSE AndAlso Not Enabled Then
+                Enabled = True
+                MyBase.WndProc(m)
+                If Not IsDisposed AndAlso Visible Then Enabled = False
+                Return
+            End If
+            MyBase.WndProc(m)
+        End Sub
+
         Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
             MyBase.OnFormClosing(e)
             If Not e.Cancel Then RaiseEvent aaSaveFormatGrids(Me, EventArgs.Empty)

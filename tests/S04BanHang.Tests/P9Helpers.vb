@@ -28,11 +28,13 @@ Public NotInheritable Class P9
         Pump()
     End Sub
 
-    ''' <summary>Answers the next modal dialogs with a (Ui.DialogHandler), also a dialog answered
-    ''' before: the screens keep their search windows and show them again.</summary>
+    ''' <summary>Answers the next modal dialogs with a (through Ui.DialogHandler), also a dialog
+    ''' answered before: the screens keep their search windows and show them again.</summary>
     Public Shared Sub OnDialog(ByVal a As Action(Of Form))
         CType(GetType(Ui).GetField("handled", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), HashSet(Of Form)).Clear()
-        DialogHandler = a
+        ' Run after the Ui timer's tick has returned, so that message boxes the answer opens are
+        ' answered by the next ticks.
+        DialogHandler = Sub(d) d.BeginInvoke(a, d)
     End Sub
 
     ''' <summary>Types text into a cell of the grid and presses Enter; a search window the screen
