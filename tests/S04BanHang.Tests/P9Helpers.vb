@@ -34,7 +34,15 @@ Public NotInheritable Class P9
         CType(GetType(Ui).GetField("handled", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), HashSet(Of Form)).Clear()
         ' Run after the Ui timer's tick has returned, so that message boxes the answer opens are
         ' answered by the next ticks.
-        DialogHandler = Sub(d) d.BeginInvoke(a, d)
+        ' A failure closes the dialog and shows in Ui.Messages.
+        DialogHandler = Sub(d) d.BeginInvoke(Sub()
+                                                 Try
+                                                     a(d)
+                                                 Catch ex As Exception
+                                                     Messages.Add("dialog: " & ex.ToString())
+                                                     d.Close()
+                                                 End Try
+                                             End Sub)
     End Sub
 
     ''' <summary>Types text into a cell of the grid and presses Enter; a search window the screen
