@@ -76,6 +76,20 @@ Public Class HoaDonBanSiTests
     End Sub
 
     <Fact>
+    Public Sub Job02_ACodeLeftWithoutAChoiceInTheSearchIsDropped()
+        Ui.Run(Sub()
+                   Dim f = Open(New S04F_HoaDonBanSi())
+                   f.g.StartEditing(f.g.Rows.Count, f.g.Cols("MaHang").Index)
+                   P9.OnDialog(Sub(d) P9.Raise(d, "OnKeyDown", New KeyEventArgs(Keys.Escape)))
+                   f.g.Editor.Text = "P9ZZ"
+                   P9.Raise(f.g.Editor, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                   Assert.Equal({"", ""}, {Items(f).Rows(0)("MaHang").ToString(), Items(f).Rows(0)("TenHang").ToString()})
+                   P9.NoMessages()
+                   f.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Job03_TheCustomerFillsAddressAndPhone()
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBanSi())
