@@ -4,6 +4,7 @@ Imports S04_BanHang
 Public Class HoaDonBanSiTests
     Public Sub New()
         UseModuleConnection()
+        ' The login the parameterless screen takes over (the sales screen sets it).
         MdBanHang.strUser = "admin"
         Exec("delete b from S04T_HOADONBAN_ITEM b join S04T_HOADONBAN_INFO i on i.ID1 = b.ID1 where i.MaKH like 'P9KH%'")
         Exec("delete from S04T_HOADONBAN_INFO where MaKH like 'P9KH%'")

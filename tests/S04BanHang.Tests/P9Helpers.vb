@@ -14,10 +14,6 @@ Public NotInheritable Class P9
         Return t.GetField(name, Flags).GetValue(o)
     End Function
 
-    Public Shared Function CallPrivate(ByVal o As Object, ByVal name As String, ParamArray args() As Object) As Object
-        Return o.GetType().GetMethod(name, Flags).Invoke(o, args)
-    End Function
-
     ''' <summary>Raises a control's event through its protected On... method.</summary>
     Public Shared Sub Raise(ByVal c As Object, ByVal onName As String, ByVal e As EventArgs)
         Dim t = c.GetType()
@@ -32,9 +28,8 @@ Public NotInheritable Class P9
     ''' answered before: the screens keep their search windows and show them again.</summary>
     Public Shared Sub OnDialog(ByVal a As Action(Of Form))
         CType(GetType(Ui).GetField("handled", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), HashSet(Of Form)).Clear()
-        ' Run after the Ui timer's tick has returned, so that message boxes the answer opens are
-        ' answered by the next ticks.
-        ' A failure closes the dialog and shows in Ui.Messages.
+        ' Runs after the Ui timer's tick has returned, so that message boxes the answer opens are
+        ' answered by the next ticks. A failure closes the dialog and shows in Ui.Messages.
         DialogHandler = Sub(d) d.BeginInvoke(Sub()
                                                  Try
                                                      a(d)
