@@ -35,7 +35,11 @@ Namespace sys_Utility
                 Dim f As String = FieldName(ctrl, dr)
                 If f IsNot Nothing Then
                     If TypeOf ctrl Is sg_TextBox Then
-                        dr(f) = CType(ctrl, sg_TextBox).aaText
+                        Dim v As Object = CType(ctrl, sg_TextBox).aaText
+                        ' A blank box puts 0 in a number column (a DataRow refuses "" there).
+                        Dim tc As TypeCode = Type.GetTypeCode(dr.Table.Columns(f).DataType)
+                        If CStr(v).Trim = "" AndAlso tc >= TypeCode.SByte AndAlso tc <= TypeCode.Decimal Then v = 0
+                        dr(f) = v
                     ElseIf TypeOf ctrl Is sg_ComboTwoCol Then
                         dr(f) = CType(ctrl, sg_ComboTwoCol).aaValueCode
                     ElseIf TypeOf ctrl Is sg_CheckBox Then
@@ -83,10 +87,11 @@ Namespace sys_Utility
         End Sub
 
         ''' <summary>Clears the form's controls for a new document: "0" or "" in boxes, the first
-        ''' item in combos, unchecked, now in date boxes. As in the twin, only plain check boxes
-        ''' look at Tag "N".</summary>
+        ''' item in combos, unchecked, now in date boxes. Controls tagged "N" (the dish and
+        ''' quantity boxes, the card holder's details the form clears itself) keep their value.</summary>
         Public Shared Sub RefreshDataOnControl(ByVal ctrl As Control)
-            If TypeOf ctrl Is sg_TextBox Then
+            If IsSkipped(ctrl) Then
+            ElseIf TypeOf ctrl Is sg_TextBox Then
                 With CType(ctrl, sg_TextBox)
                     .aaText = If(.aaOnlyNumber, "0", "")
                 End With
@@ -96,7 +101,7 @@ Namespace sys_Utility
                 CType(ctrl, sg_CheckBox).aaChecked = False
             ElseIf TypeOf ctrl Is sg_DateTimePicker Then
                 CType(ctrl, sg_DateTimePicker).aaValue = Now
-            ElseIf TypeOf ctrl Is CheckBox AndAlso Not IsSkipped(ctrl) Then
+            ElseIf TypeOf ctrl Is CheckBox Then
                 CType(ctrl, CheckBox).Checked = False
             End If
             For Each c As Control In ctrl.Controls
