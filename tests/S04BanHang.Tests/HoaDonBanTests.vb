@@ -14,7 +14,7 @@ Public Class HoaDonBanTests
 
     <Fact>
     Public Sub Job01_ChoosingATableStartsOrLoadsItsBill()
-        SeedOpenBill("P7_J1", "P7KV", "P7T2", "CF01")
+        SeedBill("P7_J1", "P7T2", "CF01")
         Setting("TinhTienGio", "1") : Setting("TinhGioKhiChonBan", "1")
         Ui.Run(Sub()
                    Dim f = Hdb()
@@ -24,7 +24,9 @@ Public Class HoaDonBanTests
                    Dim h = OpenBill("P7T1")
                    Assert.True(CBool(h("TinhGio")))
                    Assert.Equal(f.txtID1.aaText, h("ID1"))
+                   Messages.Clear()
                    ClickTable(f, "P7T2")
+                   NoMessages()
                    Assert.Equal("P7_J1", f.txtID1.aaText)
                    Assert.Equal("CF01", Items(f).Rows.Cast(Of DataRow).Single()("MaHang"))
                    f.Close()
@@ -33,7 +35,7 @@ Public Class HoaDonBanTests
 
     <Fact>
     Public Sub Job02_QuickPickATableByItsCode()
-        SeedOpenBill("P7_J2", "P7KV", "P7T2", "CF01")
+        SeedBill("P7_J2", "P7T2", "CF01")
         Ui.Run(Sub()
                    Dim f = Hdb()
                    Dim pick = Sub(code As String)
@@ -135,6 +137,158 @@ Public Class HoaDonBanTests
                    f.gDish.Row = nodes(0).Index
                    Raise(f.gDish, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
                    Assert.False(nodes(0).Node.Expanded)
+                   NoMessages()
+                   f.Close()
+               End Sub)
+    End Sub
+    Private Shared Function Returns(ByVal id1 As String) As String
+        Return String.Join("|", Db.Table("select MaHang, SoLuong, TrangThai, Field1 from S04T_PhieuTraHangKH_ITEM_tmp where ID1 = @p0 order by MaHang, TrangThai", id1).Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)))
+    End Function
+
+    <Fact>
+    Public Sub Job07_ANegativeQuantityTakesDishesBack()
+        SeedBill("P7_J7", "P7T1", "CF01", "MA01")
+        Exec("update S04T_HOADONBAN_ITEM_tmp set SoLuong = 3, TienHang = 30000, ThanhTien = 30000 where ID1 = 'P7_J7' and MaHang = 'CF01'")
+        Exec("update S04T_HOADONBAN_ITEM_tmp set TrangThai = 1 where ID1 = 'P7_J7' and MaHang = 'MA01'")
+        SeedBill("P7_J7B", "P7T2", "NC01")
+        Try
+            Ui.Run(Sub()
+                       Dim f = Hdb()
+                       ClickTable(f, "P7T1")
+                       AddDish(f, "CF01", -1)
+                       AddDish(f, "CF01", -5)
+                       Assert.Equal("Số lượng nhập trả không được lớn hơn số lượng hiện có(Chưa in chế biến & hóa đơn).", String.Join(" | ", Messages))
+                       Messages.Clear()
+                       AddDish(f, "MA01", -1)
+                       NoMessages()
+                       Assert.Equal("CF01 2 10000 0 20000 0", String.Join("|", SavedItems("P7_J7").Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray))))
+                       Assert.Equal("CF01 1 0 1|MA01 1 1 1", Returns("P7_J7"))
+                       Assert.Equal(1, CInt(Scalar("select count(*) from S04T_PhieuTraHangKH_INFO_tmp where ID1 = 'P7_J7'")))
+                       f.Close()
+                   End Sub)
+            ' Without the right to return kitchen-printed dishes; a dish still at state 0 with
+            ' GhiNhanTraMon = 0 leaves no return line, and the emptied bill is deleted.
+            Exec("update S04T_HOADONBAN_ITEM_tmp set TrangThai = 1 where ID1 = 'P7_J7B'")
+            Exec("insert into sys_PhanQuyen (UserName, FormName, ControlName, ChoPhep) values ('admin', 'S04F_HoaDonBan', 'LnkTraMonInCheBien', false)")
+            Setting("GhiNhanTraMon", "0")
+            Ui.Run(Sub()
+                       Dim f = Hdb()
+                       ClickTable(f, "P7T2")
+                       AddDish(f, "NC01", -1)
+                       Assert.Equal("User đăng nhập không đủ quyền để trả hàng.", String.Join(" | ", Messages))
+                       Exec("update S04T_HOADONBAN_ITEM_tmp set TrangThai = 0 where ID1 = 'P7_J7B'")
+                       ClickTable(f, "P7T2")
+                       Messages.Clear()
+                       AddDish(f, "NC01", -1)
+                       NoMessages()
+                       Assert.Equal(0, CInt(Scalar("select count(*) from S04T_HOADONBAN_INFO_tmp where ID1 = 'P7_J7B'")))
+                       Assert.Equal("", Returns("P7_J7B"))
+                       Assert.Equal(Drawing.Color.AliceBlue, TableColor(f, "P7T2"))
+                       f.Close()
+                   End Sub)
+        Finally
+            Setting("GhiNhanTraMon", "1")
+            Exec("delete from sys_PhanQuyen where UserName = 'admin' and FormName = 'S04F_HoaDonBan'")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job08_RightDoubleClickReturnsOneUnit()
+        SeedBill("P7_J8", "P7T1", "CF02")
+        Exec("update S04T_HOADONBAN_ITEM_tmp set SoLuong = 2, TienHang = 20000, ThanhTien = 20000 where ID1 = 'P7_J8'")
+        Ui.Run(Sub()
+                   Dim f = Hdb()
+                   ClickTable(f, "P7T1")
+                   f.gItem.Row = GridRow(f.gItem, "MaHang", "CF02")
+                   Raise(f.gItem, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Right, 2, 0, 0, 0))
+                   NoMessages()
+                   Assert.Equal("CF02 1 10000 0 10000 0", String.Join(" ", SavedItems("P7_J8").Rows(0).ItemArray))
+                   Assert.Equal("CF02 1 0 1", Returns("P7_J8"))
+                   f.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Job09_EditingAnOrderLineRecomputesItAndLocksByState()
+        SeedBill("P7_J9", "P7T1", "CF01", "MA01")
+        Exec("update S04T_HOADONBAN_ITEM_tmp set TrangThai = 2 where ID1 = 'P7_J9' and MaHang = 'MA01'")
+        Ui.Run(Sub()
+                   Dim f = Hdb()
+                   ClickTable(f, "P7T1")
+                   Dim r = GridRow(f.gItem, "MaHang", "CF01")
+                   Assert.True(EditCell(f.gItem, r, "CK", "10"))
+                   Assert.True(EditCell(f.gItem, r, "SoLuong", "3"))
+                   Assert.True(EditCell(f.gItem, r, "GhiChu", "ít đá"))
+                   Assert.False(EditCell(f.gItem, r, "GiaBan", "5"))
+                   Dim r2 = GridRow(f.gItem, "MaHang", "MA01")
+                   Assert.False(EditCell(f.gItem, r2, "SoLuong", "5"))
+                   Assert.False(EditCell(f.gItem, r2, "CK", "5"))
+                   NoMessages()
+                   Assert.Equal({"3", "3000", "27000", "ít đá"}, {CStr(f.gItem(r, "SoLuong")), CStr(f.gItem(r, "TienCK")), CStr(f.gItem(r, "ThanhTien")), CStr(f.gItem(r, "GhiChu"))})
+                   Assert.Equal(37000, CDbl(f.txtTongTien.aaText))
+                   f.Close()
+               End Sub)
+    End Sub
+    ''' <summary>Table P7T1 with a bill of 10 x CF01 at 10,000, loaded on the screen.</summary>
+    Private Shared Function Bill100k() As S04F_HoaDonBan
+        SeedBill("P7_AM", "P7T1", "CF01")
+        Exec("update S04T_HOADONBAN_ITEM_tmp set SoLuong = 10, TienHang = 100000, ThanhTien = 100000 where ID1 = 'P7_AM'")
+        Exec("update S04T_HOADONBAN_INFO_tmp set TienHang = 100000, TongTien = 100000 where ID1 = 'P7_AM'")
+        Dim f = Hdb()
+        ClickTable(f, "P7T1")
+        Return f
+    End Function
+
+    Private Shared Function Header(ParamArray cols() As String) As String
+        Dim r = Db.Table("select " & String.Join(", ", cols) & " from S04T_HOADONBAN_INFO_tmp where ID1 = 'P7_AM'").Rows(0)
+        Return String.Join(" ", r.ItemArray.Select(Function(v) CStr(v)))
+    End Function
+
+    <Fact>
+    Public Sub Job10_BillDiscountAsPercentOrAmount()
+        Ui.Run(Sub()
+                   Dim f = Bill100k()
+                   Enter(f.txtCK, 10)
+                   Assert.Equal("10 10000 90000", Header("CK", "TienCK", "TongTien"))
+                   Enter(f.txtTienCK, 25000)
+                   Assert.Equal("25 25000 75000", Header("CK", "TienCK", "TongTien"))
+                   NoMessages()
+                   f.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Job11_ServiceChargeAsPercentOrAmount()
+        Ui.Run(Sub()
+                   Dim f = Bill100k()
+                   Enter(f.txtPhiPhucVu, 5)
+                   Assert.Equal("5 5000 105000", Header("PhiPhucVu", "TienPhiPhucVu", "TongTien"))
+                   Enter(f.txtTienPhiPhucVu, 20000)
+                   Assert.Equal("20 20000 120000", Header("PhiPhucVu", "TienPhiPhucVu", "TongTien"))
+                   NoMessages()
+                   f.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Job12_TaxRate()
+        Ui.Run(Sub()
+                   Dim f = Bill100k()
+                   Choose(f.cboThueSuat, "10")
+                   NoMessages()
+                   Assert.Equal("10 10000 110000", Header("ThueSuat", "TienThue", "TongTien"))
+                   f.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Job13_CashGivenAndChange()
+        Ui.Run(Sub()
+                   Dim f = Bill100k()
+                   Enter(f.txtField4, 150000)
+                   Assert.Equal({50000.0, 100000.0}, {CDbl(f.txtTienTraLai.aaText), CDbl(f.txtTamUng.aaText)})
+                   Enter(f.txtField4, 80000)
+                   Assert.Equal({0.0, 80000.0}, {CDbl(f.txtTienTraLai.aaText), CDbl(f.txtTamUng.aaText)})
                    NoMessages()
                    f.Close()
                End Sub)

@@ -41,6 +41,14 @@ Public Module P7Helpers
         Setting("LuuPhieuKhiInHD", "0") : Setting("Message_InHoaDon", "0") : Setting("GhiNhanTraMon", "1")
     End Sub
 
+    ''' <summary>An open bill on table maBan of P7KV with one line per dish (1 x 10,000), its header
+    ''' filled as the screen's first save leaves it; qty/state set per line after by SQL.</summary>
+    Public Sub SeedBill(ByVal id1 As String, ByVal maBan As String, ParamArray dishes() As String)
+        SeedOpenBill(id1, "P7KV", maBan, dishes)
+        Exec("update S04T_HOADONBAN_ITEM_tmp set MaKho = 'KBH' where ID1 = @p0", id1)
+        Exec("update S04T_HOADONBAN_INFO_tmp set Field3 = now(), Field5 = date_format(now(), '%H:%i:%s'), NgayLap = now(), NgayHT = now(), LoaiThanhToan = 'TM', MaKH = 'KhachLe', ThueSuat = '00', MaNVLap = 'NV01', TienHang = @p1, TongTien = @p1 where ID1 = @p0", id1, 10000 * dishes.Length)
+    End Sub
+
     Public Sub Setting(ByVal key As String, ByVal value As String)
         Exec("update S00T_HeThong set GiaTri = @p1 where MaTS = @p0", key, value)
     End Sub
@@ -108,6 +116,38 @@ Public Module P7Helpers
         Press(f.txtDishID, Keys.Enter)
         f.txtQty.aaText = qty
         Press(f.txtQty, Keys.Enter)
+    End Sub
+
+    ''' <summary>The grid row whose column col holds value.</summary>
+    Public Function GridRow(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid, ByVal col As String, ByVal value As String) As Integer
+        For r = g.Rows.Fixed To g.Rows.Count - 1
+            If Not g.Rows(r).IsNode AndAlso CStr(g(r, col) & "") = value Then Return r
+        Next
+        Throw New Exception("no row " & value)
+    End Function
+
+    ''' <summary>Types text into a grid cell and presses Enter; False when the cell refused to open.</summary>
+    Public Function EditCell(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid, ByVal row As Integer, ByVal col As String, ByVal text As String) As Boolean
+        g.StartEditing(row, g.Cols(col).Index)
+        If g.Editor Is Nothing Then Return False
+        g.Editor.Text = text
+        Raise(g.Editor, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Return True
+    End Function
+
+    ''' <summary>Types a value into an sg_ box and leaves it (its Validated event).</summary>
+    Public Sub Enter(ByVal box As sg_Controls.sg_TextBox, ByVal value As Object)
+        box.aaText = value
+        Raise(box, "OnValidated", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>Picks the item with this code in an sg_ combo, as a click in its list does.</summary>
+    Public Sub Choose(ByVal c As sg_Controls.sg_ComboTwoCol, ByVal code As String)
+        Dim cb = c.Controls.OfType(Of ComboBox)().First()
+        For i = 0 To c.aaDataSource.Rows.Count - 1
+            If CStr(c.aaDataSource.Rows(i)(0)) = code Then cb.SelectedIndex = i : Pump() : Exit Sub
+        Next
+        Throw New Exception("no item " & code)
     End Sub
 
     Public Function Items(ByVal f As S04F_HoaDonBan) As DataTable
