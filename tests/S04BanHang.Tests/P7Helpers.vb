@@ -29,6 +29,7 @@ Public Module P7Helpers
             Exec("delete from " & t & " where ID1 like 'P7%'")
         Next
         Exec("delete from S07T_TheVip where MaThe like 'P7%'")
+        Exec("delete from S00T_KhachHang where MaKH like 'P7%'")
         Exec("insert into S00T_HangHoa (MaHang, TenHang_V, TenHang_E, DVT, NhomHang, STTu, NgayTao) values ('P7M1', 'Món P7', 'Dish P7', 'Dĩa', 'MA', 90, now()), ('P7SET', 'Combo P7', 'Set P7', 'Phần', 'MA', 91, now())")
         Exec("update S00T_BangGia set BG01 = 10000 where MaHang = 'P7M1'")
         Exec("insert into S00T_HangHoa_GoiMonNhanh (MaHang, MaMon, SoLuong) values ('P7SET', 'P7M1', 2), ('P7SET', 'CF01', 1)")
@@ -134,6 +135,22 @@ Public Module P7Helpers
         Raise(g.Editor, "OnKeyDown", New KeyEventArgs(Keys.Enter))
         Return True
     End Function
+
+    ''' <summary>Presses a function key on the screen (its KeyDown map).</summary>
+    Public Sub Key(ByVal f As Form, ByVal k As Keys)
+        Raise(f, "OnKeyDown", New KeyEventArgs(k))
+    End Sub
+
+    ''' <summary>Clicks a link label.</summary>
+    Public Sub Click(ByVal l As LinkLabel)
+        Raise(l, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(If(l.Links.Count > 0, l.Links(0), New LinkLabel.Link())))
+    End Sub
+
+    ''' <summary>Types a code into an autocomplete box and presses Enter.</summary>
+    Public Sub Pick(ByVal box As sg_Controls.sg_AutoComplateTextBox, ByVal code As String)
+        box.Controls.OfType(Of TextBox)().First().Text = code
+        Press(box, Keys.Enter)
+    End Sub
 
     ''' <summary>Types a value into an sg_ box and leaves it (its Validated event).</summary>
     Public Sub Enter(ByVal box As sg_Controls.sg_TextBox, ByVal value As Object)
