@@ -55,15 +55,17 @@ Namespace sg_Sercurity
             End If
         End Sub
 
-        ''' <summary>Disables each control of the form that the logged-in user has no right to.
-        ''' Controls without a row are allowed and keep the state the form gave them.</summary>
+        ''' <summary>Enables each control of the form the logged-in user has a right to and
+        ''' disables each one he has none to (a right flag the designer leaves off, such as
+        ''' LnkInCheBienRoiInThanhToan, is turned on this way). Controls without a row keep the
+        ''' state the form gave them.</summary>
         Public Sub aaSetPermission(ByVal frm As Form)
-            obj.Add_NewCommand("select ControlName from sys_PhanQuyen where UserName = @UserName and FormName = @FormName and not ChoPhep")
+            obj.Add_NewCommand("select ControlName, ChoPhep from sys_PhanQuyen where UserName = @UserName and FormName = @FormName")
             obj.Add_MyParametersCommand("@UserName", SqlDbType.NVarChar, user)
             obj.Add_MyParametersCommand("@FormName", SqlDbType.NVarChar, frm.Name)
             For Each r As DataRow In obj.ExecCommand_ReturnTable(obj.Get_NewCommand()).Rows
                 For Each c As Control In frm.Controls.Find(CStr(r("ControlName")), True)
-                    c.Enabled = False
+                    c.Enabled = CBool(r("ChoPhep"))
                 Next
             Next
         End Sub

@@ -136,4 +136,103 @@ Public Class HoaDonBanTests2
                    f.Close()
                End Sub)
     End Sub
+    ''' <summary>Table P7T1 with CF01 (bar printer QuayBar) and MA01 (kitchen printer Bep), loaded.</summary>
+    Private Shared Function BillTwoPrinters() As S04F_HoaDonBan
+        SeedBill("P7_AM", "P7T1", "CF01", "MA01")
+        ClearPrinted()
+        Dim f = Hdb()
+        ClickTable(f, "P7T1")
+        Return f
+    End Function
+
+    Private Shared Function States() As String
+        Return String.Join(" ", Db.Table("select TrangThai from S04T_HOADONBAN_ITEM_tmp where ID1 = 'P7_AM' order by MaHang").Rows.Cast(Of DataRow).Select(Function(r) r(0))) & " / " & Header("TrangThai")
+    End Function
+
+    <Fact>
+    Public Sub Job19_KitchenTicketsGoToEachGroupsPrinter()
+        Ui.Run(Sub()
+                   Dim f = BillTwoPrinters()
+                   Key(f, Keys.F3)
+                   NoMessages()
+                   Dim bar = Printed("QuayBar - rptPhieuCheBien"), bep = Printed("Bep - rptPhieuCheBien")
+                   Assert.Contains("CF01", bar) : Assert.DoesNotContain("MA01", bar)
+                   Assert.Contains("MA01", bep) : Assert.DoesNotContain("CF01", bep)
+                   Assert.Equal("1 1 / 1", States())
+                   Assert.Equal(Drawing.Color.Tomato, TableColor(f, "P7T1"))
+                   f.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Job20_TheReturnedItemsListAndSlip()
+        Ui.Run(Sub()
+                   Dim f = BillTwoPrinters()
+                   Key(f, Keys.F3)
+                   AddDish(f, "MA01", -1)
+                   Click(f.lnkTraMon)
+                   Assert.True(f.pnlTraMon.Visible)
+                   Dim r = GridRow(f.gReturn, "MaHang", "MA01")
+                   Assert.True(EditCell(f.gReturn, r, "GhiChu", "nguội"))
+                   Raise(f.LinkLabel3, "OnClick", EventArgs.Empty)
+                   NoMessages()
+                   Assert.False(f.pnlTraMon.Visible)
+                   Dim slip = Printed("Bep - rptTraMon")
+                   Assert.Contains("MA01", slip)
+                   Assert.Equal("", Printed("QuayBar - rptTraMon"))
+                   Assert.Equal("MA01 1 1 3 nguội", String.Join(" ", Db.Table("select MaHang, SoLuong, TrangThai, Field1, GhiChu from S04T_PhieuTraHangKH_ITEM_tmp where ID1 = 'P7_AM'").Rows(0).ItemArray))
+                   f.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Job21_PrintingTheBillNumbersItAndPrintsThePaymentSlip()
+        Exec("insert into sys_PhanQuyen (UserName, FormName, ControlName, ChoPhep) values ('admin', 'S04F_HoaDonBan', 'LnkInCheBienRoiInThanhToan', true)")
+        Ui.Run(Sub()
+                   Dim f = BillTwoPrinters()
+                   Key(f, Keys.F9)
+                   Assert.Equal("User phải in chế biến trước khi in hóa đơn.", String.Join(" | ", Messages))
+                   Messages.Clear()
+                   Key(f, Keys.F3)
+                   Key(f, Keys.F9)
+                   NoMessages()
+                   Dim slip = Printed("P7QuayThu - rptPhieuThanhToan")
+                   Assert.Contains("CF01", slip) : Assert.Contains("MA01", slip)
+                   Assert.Contains(sys_Utility.sys_Utility.DocSoRaChu(20000), slip)
+                   Assert.Contains(Format(20000, "#,##0"), slip)
+                   Assert.Equal("2 2 / 2", States())
+                   Dim id2 = CStr(Header("ID2"))
+                   Assert.NotEqual("P7_AM", id2)
+                   Assert.Contains(id2, slip)
+                   Assert.Equal("1", Header("Field1"))
+                   Assert.False(IsDBNull(Scalar("select GioInBill from S04T_HOADONBAN_INFO_tmp where ID1 = 'P7_AM'")))
+                   Assert.Equal(Drawing.Color.RoyalBlue, TableColor(f, "P7T1"))
+                   f.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Job22_PreviewTheSlipAndOpenTheTemplates()
+        Ui.Run(Sub()
+                   Dim f = BillTwoPrinters()
+                   AddDish(f, "MA01", -1)
+                   Click(f.LnkSuaPhieuTT)
+                   Dim rep = Application.OpenForms.OfType(Of POSReport.frmReport)().Single()
+                   Dim tables = rep.Controls.OfType(Of TabControl)().Single().TabPages.Cast(Of TabPage)().Select(Function(p) CType(CType(p.Controls(0), DataGridView).DataSource, DataTable))
+                   Assert.Contains(tables, Function(t) t.Rows.Cast(Of DataRow)().Any(Function(r) r.ItemArray.Contains("CF01")))
+                   rep.Close()
+                   Dim shown As New List(Of String)
+                   DialogHandler = Sub(d)
+                                       shown.Add(d.Text & ": " & String.Join(" ", d.Controls.OfType(Of ListBox)().SelectMany(Function(l) l.Items.Cast(Of Object)())))
+                                       d.Close()
+                                   End Sub
+                   Click(f.LnkSuaPhieuCheBien)
+                   Click(f.LnkSuaPhieuTraMon)
+                   NoMessages()
+                   Assert.Equal(2, shown.Count)
+                   Assert.StartsWith("rptPhieuCheBien.frx", shown(0))
+                   Assert.StartsWith("rptTraMon.frx", shown(1))
+                   f.Close()
+               End Sub)
+    End Sub
 End Class

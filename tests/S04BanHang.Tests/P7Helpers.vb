@@ -18,6 +18,7 @@ Public Module P7Helpers
         Exec("delete from S00T_Ban where MaKV = 'P7KV'")
         Exec("delete from S00T_KhuVuc where MaKV = 'P7KV'")
         Exec("insert into S00T_KhuVuc (MaKV, TenKV_V, TenKV_E, STTu) values ('P7KV', 'Khu P7', 'Area P7', 99)")
+        Exec("update S00T_KhuVuc set MayIn = 'P7QuayThu' where MaKV = 'P7KV'")
         Exec("insert into S00T_Ban (MaKV, MaBan, STTu) values ('P7KV', 'P7T1', 1), ('P7KV', 'P7T2', 2), ('P7KV', 'P7T3', 3)")
         ' Dish P7M1 (10,000, 10% off through program P7KM1), set menu P7SET = 2 P7M1 + 1 CF01,
         ' a bill-discount program P7KM2 (5% from 0), a free-item program P7KM3 (buy MA01, get NC01)
@@ -30,6 +31,7 @@ Public Module P7Helpers
         Next
         Exec("delete from S07T_TheVip where MaThe like 'P7%'")
         Exec("delete from S00T_KhachHang where MaKH like 'P7%'")
+        Exec("delete from sys_PhanQuyen where UserName = 'admin' and FormName = 'S04F_HoaDonBan'")
         Exec("insert into S00T_HangHoa (MaHang, TenHang_V, TenHang_E, DVT, NhomHang, STTu, NgayTao) values ('P7M1', 'Món P7', 'Dish P7', 'Dĩa', 'MA', 90, now()), ('P7SET', 'Combo P7', 'Set P7', 'Phần', 'MA', 91, now())")
         Exec("update S00T_BangGia set BG01 = 10000 where MaHang = 'P7M1'")
         Exec("insert into S00T_HangHoa_GoiMonNhanh (MaHang, MaMon, SoLuong) values ('P7SET', 'P7M1', 2), ('P7SET', 'CF01', 1)")
