@@ -13,6 +13,7 @@ Public Module P7Helpers
         For Each t In {"S04T_HOADONBAN_ITEM_tmp", "S04T_PhieuTraHangKH_ITEM_tmp", "S04T_PhieuTraHangKH_INFO_tmp", "S04T_HOADONBAN_ITEM", "S04T_PhieuTraHangKH_ITEM", "S04T_PhieuTraHangKH_INFO"}
             Exec("delete from " & t & " where ID1 in (select ID1 from S04T_HOADONBAN_INFO_tmp where MaKV = 'P7KV' union select ID1 from S04T_HOADONBAN_INFO where MaKV = 'P7KV')")
         Next
+        Exec("delete from S04T_LogChuyenGopBan where KhuVucCu = 'P7KV'")
         Exec("delete from S04T_HOADONBAN_INFO_tmp where MaKV = 'P7KV'")
         Exec("delete from S04T_HOADONBAN_INFO where MaKV = 'P7KV'")
         Exec("delete from S00T_Ban where MaKV = 'P7KV'")
