@@ -59,9 +59,17 @@ Namespace sys_InheritsForm
             Return MyBase.ProcessDialogKey(keyData)
         End Function
 
+        ' Mono validates every control of a closing form (every Validated handler runs, and the
+        ' screens save the bill in theirs); .NET validates only the focused one, as here.
+        Public Overrides Function ValidateChildren() As Boolean
+            Return Validate()
+        End Function
+
+        ' The layouts are saved before the screen's own FormClosing handlers run: those may save
+        ' the open bill and rebind its grid, which reapplies the stored layout over the user's.
         Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
+            RaiseEvent aaSaveFormatGrids(Me, EventArgs.Empty)
             MyBase.OnFormClosing(e)
-            If Not e.Cancel Then RaiseEvent aaSaveFormatGrids(Me, EventArgs.Empty)
         End Sub
 
     End Class

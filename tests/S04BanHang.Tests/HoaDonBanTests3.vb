@@ -68,4 +68,150 @@ Public Class HoaDonBanTests3
                    f.Close()
                End Sub)
     End Sub
+    ''' <summary>Answers the next modal screen of type T: a dish is added to bill id1 behind the
+    ''' screen's back (as that screen would), the screen raises its reload event with args and closes.</summary>
+    Private Shared Sub OtherScreen(Of T As Form)(ByVal id1 As String, ByVal eventName As String, ParamArray args() As Object)
+        DialogHandler = Sub(d)
+                            Assert.IsType(Of T)(d)
+                            Exec("insert into S04T_HOADONBAN_ITEM_tmp (ID1, MaHang, TenHang, SoLuong, GiaBan, TienHang, ThanhTien, MaKho) values (@p0, 'NC01', 'NC01', 1, 10000, 10000, 10000, 'KBH')", id1)
+                            RaiseOf(d, eventName, args)
+                            d.Close()
+                        End Sub
+    End Sub
+
+    Private Shared Function Codes(ByVal f As S04F_HoaDonBan) As String
+        Return String.Join(" ", Items(f).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("MaHang"))).OrderBy(Function(x) x))
+    End Function
+
+    <Fact>
+    Public Sub Job25_TheSplitTableScreenOpensAndTheBillReloadsAfter()
+        Ui.Run(Sub()
+                   Dim f = BillOn("P7_J25", "P7T1", "CF01")
+                   OtherScreen(Of S04F_TachBan)("P7_J25", "aaReloadChungTu", "P7_J25", "", "P7KV", "Khu P7", "P7T1")
+                   Click(f.lnkTachGopBan)
+                   NoMessages()
+                   Assert.Equal("CF01 NC01", Codes(f))
+                   f.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Job26_TheSplitBillScreenOpensAndTheBillReloadsAfter()
+        Ui.Run(Sub()
+                   Dim f = BillOn("P7_J26", "P7T1", "CF01")
+                   OtherScreen(Of S04F_TachBill02)("P7_J26", "aaReloadChungTu", "P7_J26", "P7KV", "P7T1", True)
+                   Click(f.LnkTachBill)
+                   NoMessages()
+                   Assert.Equal("CF01 NC01", Codes(f))
+                   f.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Job27_ANewDishIsCreatedWithItsPricesAndSold()
+        Ui.Run(Sub()
+                   Dim f = Hdb()
+                   Click(f.lnkTaoMonNhanh)
+                   Assert.True(f.pnlTaoMon.Visible)
+                   If f.txtMaHang.aaText = "" Then f.txtMaHang.aaText = "P7NEW"
+                   Dim code = CStr(f.txtMaHang.aaText)
+                   f.txtTenHang_V.aaText = "Món nhanh P7"
+                   f.txtDVT.aaText = "Dĩa"
+                   Choose(f.cboNhomHang, "MA")
+                   Assert.True(EditCell(f.gPrice, f.gPrice.Rows.Fixed, "BG01", "35000"))
+                   Click(f.lnkTaoMon)
+                   Assert.Equal("Đã thêm hàng hóa thành công.", String.Join(" | ", Messages))
+                   Assert.False(f.pnlTaoMon.Visible)
+                   Assert.Equal(35000.0, CDbl(Scalar("select BG01 from S00T_BangGia where MaHang = @p0", code)))
+                   Messages.Clear()
+                   ClickTable(f, "P7T1")
+                   AddDish(f, code, 2)
+                   NoMessages()
+                   Assert.Equal(code & " 2 35000 0 70000 0", String.Join(" ", SavedItems(f.txtID1.aaText).Rows(0).ItemArray))
+                   f.Close()
+               End Sub)
+    End Sub
+
+    ''' <summary>The value of column col in the first row of table tbl in the last job of a printed text.</summary>
+    Private Shared Function PrintedValue(ByVal text As String, ByVal tbl As String, ByVal col As String) As String
+        Dim lines = text.Substring(text.LastIndexOf("=== ")).Split(CChar(vbLf)).Select(Function(l) l.TrimEnd(CChar(vbCr))).ToList()
+        Dim i = lines.IndexOf("[" & tbl & "]")
+        Dim cols = lines(i + 1).Split({" | "}, StringSplitOptions.None).ToList()
+        Return lines(i + 2).Split({" | "}, StringSplitOptions.None)(cols.IndexOf(col))
+    End Function
+
+    <Fact>
+    Public Sub Job28_TheQuickSalesReportAddsUpTheDaysBills()
+        ClearPrinted()
+        Ui.Run(Sub()
+                   Dim f = BillOn("P7_J28", "P7T1", "CF01", "MA01")
+                   Assert.True(f.btnF8.Visible)
+                   Answers.Enqueue(DialogResult.Yes)
+                   Key(f, Keys.F8)
+                   ' With no bill saved today yet, there is nothing to report.
+                   Dim first = Printed("MacDinh - rptGetReport_Fast")
+                   Dim before = If(first = "", 0, CDbl(PrintedValue(first, "Info", "TongTien")))
+                   If first = "" Then Assert.Equal("Không có dữ liệu xuất báo cáo.", Messages.Last())
+                   Key(f, Keys.F9)
+                   Key(f, Keys.F4)
+                   Messages.Clear()
+                   Answers.Enqueue(DialogResult.Yes)
+                   Key(f, Keys.F8)
+                   Assert.Equal("Bạn có muốn xuất báo cáo nhanh không?", String.Join(" | ", Messages))
+                   Dim rep = Printed("MacDinh - rptGetReport_Fast")
+                   Assert.Equal(before + 20000, CDbl(PrintedValue(rep, "Info", "TongTien")))
+                   Assert.Contains("Quán S04", rep)
+                   f.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Job29_EndOfShiftOpensItsScreen()
+        Ui.Run(Sub()
+                   Dim f = Hdb()
+                   Dim shown As Form = Nothing
+                   DialogHandler = Sub(d)
+                                       shown = d
+                                       d.Close()
+                                   End Sub
+                   f.btnKetCa.PerformClick()
+                   NoMessages()
+                   Assert.IsType(Of S04F_KetChuyenCaLamViec)(shown)
+                   f.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Job30_RefreshReloadsTheBillAndTheFloor()
+        Ui.Run(Sub()
+                   Dim f = BillOn("P7_J30", "P7T1", "CF01")
+                   Exec("insert into S04T_HOADONBAN_ITEM_tmp (ID1, MaHang, TenHang, SoLuong, GiaBan, TienHang, ThanhTien, MaKho) values ('P7_J30', 'NC01', 'NC01', 1, 10000, 10000, 10000, 'KBH')")
+                   SeedBill("P7_J30B", "P7T2", "CF02")
+                   Assert.NotEqual(Drawing.Color.Goldenrod, TableColor(f, "P7T2"))
+                   Key(f, Keys.F5)
+                   NoMessages()
+                   Assert.Equal("CF01 NC01", Codes(f))
+                   Assert.Equal(Drawing.Color.Goldenrod, TableColor(f, "P7T2"))
+                   f.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Job31_ClosingSavesTheBillAndTheGridLayouts()
+        Dim width = Scalar("select DoRong from sys_DinhDangLuoi where MaLuoi = 'S04F_HoaDonBan.gItem' and TenCot = 'GhiChu'")
+        Try
+            Ui.Run(Sub()
+                       Dim f = BillOn("P7_J31", "P7T1", "CF01")
+                       Assert.True(EditCell(f.gItem, GridRow(f.gItem, "MaHang", "CF01"), "SoLuong", "4"))
+                       f.gItem.Cols("GhiChu").Width = 123
+                       f.Close()
+                       NoMessages()
+                   End Sub)
+            Assert.Equal("CF01 4 10000 0 40000 0", String.Join(" ", SavedItems("P7_J31").Rows(0).ItemArray))
+            Assert.Equal(40000.0, CDbl(Scalar("select TongTien from S04T_HOADONBAN_INFO_tmp where ID1 = 'P7_J31'")))
+            Assert.Equal(123, CInt(Scalar("select DoRong from sys_DinhDangLuoi where MaLuoi = 'S04F_HoaDonBan.gItem' and TenCot = 'GhiChu'")))
+        Finally
+            If width IsNot Nothing Then Exec("update sys_DinhDangLuoi set DoRong = @p0 where MaLuoi = 'S04F_HoaDonBan.gItem' and TenCot = 'GhiChu'", width)
+        End Try
+    End Sub
 End Class

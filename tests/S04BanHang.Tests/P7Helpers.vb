@@ -32,6 +32,8 @@ Public Module P7Helpers
         Next
         Exec("delete from S07T_TheVip where MaThe like 'P7%'")
         Exec("delete from S00T_KhachHang where MaKH like 'P7%'")
+        Exec("delete g from S00T_BangGia g join S00T_HangHoa h on h.MaHang = g.MaHang where h.TenHang_V = 'Món nhanh P7'")
+        Exec("delete from S00T_HangHoa where TenHang_V = 'Món nhanh P7'")
         Exec("delete from sys_PhanQuyen where UserName = 'admin' and FormName = 'S04F_HoaDonBan'")
         Exec("insert into S00T_HangHoa (MaHang, TenHang_V, TenHang_E, DVT, NhomHang, STTu, NgayTao) values ('P7M1', 'Món P7', 'Dish P7', 'Dĩa', 'MA', 90, now()), ('P7SET', 'Combo P7', 'Set P7', 'Phần', 'MA', 91, now())")
         Exec("update S00T_BangGia set BG01 = 10000 where MaHang = 'P7M1'")
@@ -168,6 +170,12 @@ Public Module P7Helpers
             If CStr(c.aaDataSource.Rows(i)(0)) = code Then cb.SelectedIndex = i : Pump() : Exit Sub
         Next
         Throw New Exception("no item " & code)
+    End Sub
+
+    ''' <summary>Raises an event of another screen (its VB backing field), as that screen does.</summary>
+    Public Sub RaiseOf(ByVal o As Object, ByVal eventName As String, ParamArray args() As Object)
+        Dim d = CType(o.GetType().GetField(eventName & "Event", Flags).GetValue(o), [Delegate])
+        d.DynamicInvoke(args)
     End Sub
 
     Public Function Items(ByVal f As S04F_HoaDonBan) As DataTable
