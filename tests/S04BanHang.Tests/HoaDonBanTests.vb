@@ -3,8 +3,14 @@ Imports S04_BanHang
 ''' <summary>Jobs 1-13 of the sales screen S04F_HoaDonBan: choosing tables, ordering and the
 ''' amounts of the bill (issue 8).</summary>
 Public Class HoaDonBanTests
+    Implements IDisposable
+
     Public Sub New()
         SeedFloor()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ClearFloor()
     End Sub
 
     Private Shared Function OpenBill(ByVal maBan As String) As DataRow
@@ -52,23 +58,30 @@ Public Class HoaDonBanTests
                    AddDish(f, "NC01", 1)
                    NoMessages()
                    Assert.Equal("NC01", SavedItems(OpenBill("P7T3")("ID1")).Rows(0)("MaHang"))
+                   Key(f, Keys.F12)
+                   Assert.Equal("", f.txtChonBan.aaText)
                    f.Close()
                End Sub)
     End Sub
 
     <Fact>
     Public Sub Job03_ADishWithNoTableGoesToAFreeTableOrAsksForOne()
-        Ui.Run(Sub()
-                   Dim f = Hdb()
-                   AddDish(f, "CF02", 1)
-                   NoMessages()
-                   Dim bills = Db.Table("select ID1 from S04T_HOADONBAN_INFO_tmp where MaKV = @p0 and MaBan = @p1", f.txtMaKV.aaText, f.txtMaBan.aaText)
-                   Assert.Equal(f.txtID1.aaText, bills.Rows.Cast(Of DataRow).Single()("ID1"))
-                   Assert.Equal("CF02", SavedItems(f.txtID1.aaText).Rows(0)("MaHang"))
-                   Exec("delete from S04T_HOADONBAN_ITEM_tmp where ID1 = @p0", f.txtID1.aaText)
-                   Exec("delete from S04T_HOADONBAN_INFO_tmp where ID1 = @p0", f.txtID1.aaText)
-                   f.Close()
-               End Sub)
+        Dim id1 = ""
+        Try
+            Ui.Run(Sub()
+                       Dim f = Hdb()
+                       AddDish(f, "CF02", 1)
+                       NoMessages()
+                       id1 = f.txtID1.aaText
+                       Dim bills = Db.Table("select ID1 from S04T_HOADONBAN_INFO_tmp where MaKV = @p0 and MaBan = @p1", f.txtMaKV.aaText, f.txtMaBan.aaText)
+                       Assert.Equal(id1, bills.Rows.Cast(Of DataRow).Single()("ID1"))
+                       Assert.Equal("CF02", SavedItems(id1).Rows(0)("MaHang"))
+                       f.Close()
+                   End Sub)
+        Finally
+            Exec("delete from S04T_HOADONBAN_ITEM_tmp where ID1 = @p0", id1)
+            Exec("delete from S04T_HOADONBAN_INFO_tmp where ID1 = @p0", id1)
+        End Try
         Setting("ChonBanMacDinh", "0")
         Ui.Run(Sub()
                    Dim f = Hdb()
@@ -151,45 +164,40 @@ Public Class HoaDonBanTests
         Exec("update S04T_HOADONBAN_ITEM_tmp set SoLuong = 3, TienHang = 30000, ThanhTien = 30000 where ID1 = 'P7_J7' and MaHang = 'CF01'")
         Exec("update S04T_HOADONBAN_ITEM_tmp set TrangThai = 1 where ID1 = 'P7_J7' and MaHang = 'MA01'")
         SeedBill("P7_J7B", "P7T2", "NC01")
-        Try
-            Ui.Run(Sub()
-                       Dim f = Hdb()
-                       ClickTable(f, "P7T1")
-                       AddDish(f, "CF01", -1)
-                       AddDish(f, "CF01", -5)
-                       Assert.Equal("Số lượng nhập trả không được lớn hơn số lượng hiện có(Chưa in chế biến & hóa đơn).", String.Join(" | ", Messages))
-                       Messages.Clear()
-                       AddDish(f, "MA01", -1)
-                       NoMessages()
-                       Assert.Equal("CF01 2 10000 0 20000 0", String.Join("|", SavedItems("P7_J7").Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray))))
-                       Assert.Equal("CF01 1 0 1|MA01 1 1 1", Returns("P7_J7"))
-                       Assert.Equal(1, CInt(Scalar("select count(*) from S04T_PhieuTraHangKH_INFO_tmp where ID1 = 'P7_J7'")))
-                       f.Close()
-                   End Sub)
-            ' Without the right to return kitchen-printed dishes; a dish still at state 0 with
-            ' GhiNhanTraMon = 0 leaves no return line, and the emptied bill is deleted.
-            Exec("update S04T_HOADONBAN_ITEM_tmp set TrangThai = 1 where ID1 = 'P7_J7B'")
-            Exec("insert into sys_PhanQuyen (UserName, FormName, ControlName, ChoPhep) values ('admin', 'S04F_HoaDonBan', 'LnkTraMonInCheBien', false)")
-            Setting("GhiNhanTraMon", "0")
-            Ui.Run(Sub()
-                       Dim f = Hdb()
-                       ClickTable(f, "P7T2")
-                       AddDish(f, "NC01", -1)
-                       Assert.Equal("User đăng nhập không đủ quyền để trả hàng.", String.Join(" | ", Messages))
-                       Exec("update S04T_HOADONBAN_ITEM_tmp set TrangThai = 0 where ID1 = 'P7_J7B'")
-                       ClickTable(f, "P7T2")
-                       Messages.Clear()
-                       AddDish(f, "NC01", -1)
-                       NoMessages()
-                       Assert.Equal(0, CInt(Scalar("select count(*) from S04T_HOADONBAN_INFO_tmp where ID1 = 'P7_J7B'")))
-                       Assert.Equal("", Returns("P7_J7B"))
-                       Assert.Equal(Drawing.Color.AliceBlue, TableColor(f, "P7T2"))
-                       f.Close()
-                   End Sub)
-        Finally
-            Setting("GhiNhanTraMon", "1")
-            Exec("delete from sys_PhanQuyen where UserName = 'admin' and FormName = 'S04F_HoaDonBan'")
-        End Try
+        Ui.Run(Sub()
+                   Dim f = Hdb()
+                   ClickTable(f, "P7T1")
+                   AddDish(f, "CF01", -1)
+                   AddDish(f, "CF01", -5)
+                   Assert.Equal("Số lượng nhập trả không được lớn hơn số lượng hiện có(Chưa in chế biến & hóa đơn).", String.Join(" | ", Messages))
+                   Messages.Clear()
+                   AddDish(f, "MA01", -1)
+                   NoMessages()
+                   Assert.Equal("CF01 2 10000 0 20000 0", String.Join("|", SavedItems("P7_J7").Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray))))
+                   Assert.Equal("CF01 1 0 1|MA01 1 1 1", Returns("P7_J7"))
+                   Assert.Equal(1, CInt(Scalar("select count(*) from S04T_PhieuTraHangKH_INFO_tmp where ID1 = 'P7_J7'")))
+                   f.Close()
+               End Sub)
+        ' Without the right to return kitchen-printed dishes; a dish still at state 0 with
+        ' GhiNhanTraMon = 0 leaves no return line, and the emptied bill is deleted.
+        Exec("update S04T_HOADONBAN_ITEM_tmp set TrangThai = 1 where ID1 = 'P7_J7B'")
+        Exec("insert into sys_PhanQuyen (UserName, FormName, ControlName, ChoPhep) values ('admin', 'S04F_HoaDonBan', 'LnkTraMonInCheBien', false)")
+        Setting("GhiNhanTraMon", "0")
+        Ui.Run(Sub()
+                   Dim f = Hdb()
+                   ClickTable(f, "P7T2")
+                   AddDish(f, "NC01", -1)
+                   Assert.Equal("User đăng nhập không đủ quyền để trả hàng.", String.Join(" | ", Messages))
+                   Exec("update S04T_HOADONBAN_ITEM_tmp set TrangThai = 0 where ID1 = 'P7_J7B'")
+                   ClickTable(f, "P7T2")
+                   Messages.Clear()
+                   AddDish(f, "NC01", -1)
+                   NoMessages()
+                   Assert.Equal(0, CInt(Scalar("select count(*) from S04T_HOADONBAN_INFO_tmp where ID1 = 'P7_J7B'")))
+                   Assert.Equal("", Returns("P7_J7B"))
+                   Assert.Equal(Drawing.Color.AliceBlue, TableColor(f, "P7T2"))
+                   f.Close()
+               End Sub)
     End Sub
 
     <Fact>

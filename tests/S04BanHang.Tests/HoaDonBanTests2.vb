@@ -3,8 +3,14 @@ Imports S04_BanHang
 ''' <summary>Jobs 14-22 of the sales screen S04F_HoaDonBan: promotions, VIP card, customer,
 ''' extended information, hourly billing and the prints (issue 8).</summary>
 Public Class HoaDonBanTests2
+    Implements IDisposable
+
     Public Sub New()
         SeedFloor()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ClearFloor()
     End Sub
 
     ''' <summary>Table P7T1 with a bill of 10 x CF01 at 10,000, loaded on the screen.</summary>

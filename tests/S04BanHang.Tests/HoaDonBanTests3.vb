@@ -3,8 +3,14 @@ Imports S04_BanHang
 ''' <summary>Jobs 23-31 of the sales screen S04F_HoaDonBan: paying, moving tables, the screens it
 ''' opens, new dishes, the quick report, refresh and closing (issue 8).</summary>
 Public Class HoaDonBanTests3
+    Implements IDisposable
+
     Public Sub New()
         SeedFloor()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ClearFloor()
     End Sub
 
     Private Shared Function BillOn(ByVal id1 As String, ByVal maBan As String, ParamArray dishes() As String) As S04F_HoaDonBan

@@ -6,10 +6,9 @@ Imports S04_BanHang
 Public Module P7Helpers
     Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
 
-    ''' <summary>A fresh floor: area P7KV with tables P7T1..P7T3, no open or saved bill on it, and the
-    ''' settings of the seed data.</summary>
-    Public Sub SeedFloor()
-        UseModuleConnection()
+    ''' <summary>Removes every row the P7 tests wrote (area P7KV and its bills, P7 dishes, programs,
+    ''' card, customer, rights) and puts back the settings of the seed data.</summary>
+    Public Sub ClearFloor()
         For Each t In {"S04T_HOADONBAN_ITEM_tmp", "S04T_PhieuTraHangKH_ITEM_tmp", "S04T_PhieuTraHangKH_INFO_tmp", "S04T_HOADONBAN_ITEM", "S04T_PhieuTraHangKH_ITEM", "S04T_PhieuTraHangKH_INFO"}
             Exec("delete from " & t & " where ID1 in (select ID1 from S04T_HOADONBAN_INFO_tmp where MaKV = 'P7KV' union select ID1 from S04T_HOADONBAN_INFO where MaKV = 'P7KV')")
         Next
@@ -18,12 +17,6 @@ Public Module P7Helpers
         Exec("delete from S04T_HOADONBAN_INFO where MaKV = 'P7KV'")
         Exec("delete from S00T_Ban where MaKV = 'P7KV'")
         Exec("delete from S00T_KhuVuc where MaKV = 'P7KV'")
-        Exec("insert into S00T_KhuVuc (MaKV, TenKV_V, TenKV_E, STTu) values ('P7KV', 'Khu P7', 'Area P7', 99)")
-        Exec("update S00T_KhuVuc set MayIn = 'P7QuayThu' where MaKV = 'P7KV'")
-        Exec("insert into S00T_Ban (MaKV, MaBan, STTu) values ('P7KV', 'P7T1', 1), ('P7KV', 'P7T2', 2), ('P7KV', 'P7T3', 3)")
-        ' Dish P7M1 (10,000, 10% off through program P7KM1), set menu P7SET = 2 P7M1 + 1 CF01,
-        ' a bill-discount program P7KM2 (5% from 0), a free-item program P7KM3 (buy MA01, get NC01)
-        ' and VIP card P7VIP (8%).
         For Each t In {"S00T_HangHoa_GoiMonNhanh", "S00T_BangGia", "S00T_HangHoa"}
             Exec("delete from " & t & " where MaHang like 'P7%'")
         Next
@@ -35,6 +28,21 @@ Public Module P7Helpers
         Exec("delete g from S00T_BangGia g join S00T_HangHoa h on h.MaHang = g.MaHang where h.TenHang_V = 'Món nhanh P7'")
         Exec("delete from S00T_HangHoa where TenHang_V = 'Món nhanh P7'")
         Exec("delete from sys_PhanQuyen where UserName = 'admin' and FormName = 'S04F_HoaDonBan'")
+        Setting("ChonBanMacDinh", "1") : Setting("TinhTienGio", "0") : Setting("TinhGioKhiChonBan", "0")
+        Setting("LuuPhieuKhiInHD", "0") : Setting("Message_InHoaDon", "0") : Setting("GhiNhanTraMon", "1")
+    End Sub
+
+    ''' <summary>A fresh floor: area P7KV with tables P7T1..P7T3 and no bill on it, the settings of
+    ''' the seed data, and:</summary>
+    Public Sub SeedFloor()
+        UseModuleConnection()
+        ClearFloor()
+        Exec("insert into S00T_KhuVuc (MaKV, TenKV_V, TenKV_E, STTu) values ('P7KV', 'Khu P7', 'Area P7', 99)")
+        Exec("update S00T_KhuVuc set MayIn = 'P7QuayThu' where MaKV = 'P7KV'")
+        Exec("insert into S00T_Ban (MaKV, MaBan, STTu) values ('P7KV', 'P7T1', 1), ('P7KV', 'P7T2', 2), ('P7KV', 'P7T3', 3)")
+        ' Dish P7M1 (10,000, 10% off through program P7KM1), set menu P7SET = 2 P7M1 + 1 CF01,
+        ' a bill-discount program P7KM2 (5% from 0), a free-item program P7KM3 (buy MA01, get NC01)
+        ' and VIP card P7VIP (8%).
         Exec("insert into S00T_HangHoa (MaHang, TenHang_V, TenHang_E, DVT, NhomHang, STTu, NgayTao) values ('P7M1', 'Món P7', 'Dish P7', 'Dĩa', 'MA', 90, now()), ('P7SET', 'Combo P7', 'Set P7', 'Phần', 'MA', 91, now())")
         Exec("update S00T_BangGia set BG01 = 10000 where MaHang = 'P7M1'")
         Exec("insert into S00T_HangHoa_GoiMonNhanh (MaHang, MaMon, SoLuong) values ('P7SET', 'P7M1', 2), ('P7SET', 'CF01', 1)")
@@ -43,8 +51,6 @@ Public Module P7Helpers
         Exec("insert into S07T_KM_HoaDon (ID1, TuTien, STCK, CK) values ('P7KM2', 0, false, 5)")
         Exec("insert into S07T_KM_TangHang (ID1, NhomKM, KMai, MaHang, SoLuong) values ('P7KM3', 1, false, 'MA01', 1), ('P7KM3', 1, true, 'NC01', 1)")
         Exec("insert into S07T_TheVip (MaThe, MaKH, TenKH, DiaChi, DienThoai, NgayPhatHanh, NgayHetHan, SuDung, MucChietKhau) values ('P7VIP', 'KhachLe', 'Chủ thẻ P7', '7 Đường P7', '0907', now() - interval 1 day, now() + interval 1 year, true, 8)")
-        Setting("ChonBanMacDinh", "1") : Setting("TinhTienGio", "0") : Setting("TinhGioKhiChonBan", "0")
-        Setting("LuuPhieuKhiInHD", "0") : Setting("Message_InHoaDon", "0") : Setting("GhiNhanTraMon", "1")
     End Sub
 
     ''' <summary>An open bill on table maBan of P7KV with one line per dish (1 x 10,000), its header
