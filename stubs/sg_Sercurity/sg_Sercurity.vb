@@ -2,7 +2,7 @@
 ' project from its callers (the original library can't be had). Captions for another language come
 ' from the table sys_TieuDe and the user's rights from sys_PhanQuyen (src/db/05_services.sql). The
 ' hidden links and buttons the screens read as rights (LnkKhoaSo, btnChoTraMon, ...) are controls
-' like any other: a right withheld disables them.
+' like any other: a right withheld disables them, one granted enables them.
 Imports sg_Controls
 
 Namespace sg_Sercurity

@@ -217,6 +217,36 @@ Public Class HoaDonBanTests
     End Sub
 
     <Fact>
+    Public Sub Job08_ReturnRulesForBilledAndPartLines()
+        SeedBill("P7_R8", "P7T1", "CF01", "MA01")
+        Exec("update S04T_HOADONBAN_ITEM_tmp set SoLuong = 0.5, TienHang = 5000, ThanhTien = 5000 where ID1 = 'P7_R8' and MaHang = 'CF01'")
+        Exec("update S04T_HOADONBAN_ITEM_tmp set TrangThai = 2 where ID1 = 'P7_R8' and MaHang = 'MA01'")
+        Exec("insert into sys_PhanQuyen (UserName, FormName, ControlName, ChoPhep) values ('admin', 'S04F_HoaDonBan', 'btnChoTraMon', false)")
+        Dim returnOne = Sub(f As S04F_HoaDonBan, code As String)
+                            f.gItem.Row = GridRow(f.gItem, "MaHang", code)
+                            Raise(f.gItem, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Right, 2, 0, 0, 0))
+                        End Sub
+        Ui.Run(Sub()
+                   Dim f = Hdb()
+                   ClickTable(f, "P7T1")
+                   returnOne(f, "MA01")
+                   returnOne(f, "CF01")
+                   Assert.Equal("User đăng nhập không đủ quyền để trả hàng. | Số lượng nhỏ hơn 1, bạn hãy trả hàng bằng công cụ trả hàng nhanh.", String.Join(" | ", Messages))
+                   f.Close()
+               End Sub)
+        Exec("delete from sys_PhanQuyen where UserName = 'admin' and FormName = 'S04F_HoaDonBan'")
+        Ui.Run(Sub()
+                   Dim f = Hdb()
+                   ClickTable(f, "P7T1")
+                   returnOne(f, "MA01")
+                   NoMessages()
+                   Assert.Equal("MA01 1 2 1", Returns("P7_R8"))
+                   Assert.Equal("CF01", String.Join(" ", SavedItems("P7_R8").Rows.Cast(Of DataRow).Select(Function(r) r("MaHang"))))
+                   f.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Job09_EditingAnOrderLineRecomputesItAndLocksByState()
         SeedBill("P7_J9", "P7T1", "CF01", "MA01")
         Exec("update S04T_HOADONBAN_ITEM_tmp set TrangThai = 2 where ID1 = 'P7_J9' and MaHang = 'MA01'")

@@ -218,6 +218,27 @@ Public Class HoaDonBanTests2
     End Sub
 
     <Fact>
+    Public Sub Job21_TheAskBeforePrintingAndCloseOnPrintSettings()
+        Setting("Message_InHoaDon", "1") : Setting("LuuPhieuKhiInHD", "1")
+        Ui.Run(Sub()
+                   Dim f = BillTwoPrinters()
+                   Answers.Enqueue(DialogResult.Cancel)
+                   Key(f, Keys.F9)
+                   Assert.StartsWith("BẠN CÓ MUỐN IN HÓA ĐƠN ?", Messages.Single())
+                   Assert.Equal("", Printed("rptPhieuThanhToan"))
+                   Assert.Equal("0 0 / 0", States())
+                   Messages.Clear()
+                   Answers.Enqueue(DialogResult.Yes)
+                   Key(f, Keys.F9)
+                   Assert.Equal("Lưu thành công!", Messages.Last())
+                   Assert.Contains("CF01", Printed("P7QuayThu - rptPhieuThanhToan"))
+                   Assert.Equal(0, CInt(Scalar("select count(*) from S04T_HOADONBAN_INFO_tmp where ID1 = 'P7_AM'")))
+                   Assert.Equal(2, CInt(Scalar("select TrangThai from S04T_HOADONBAN_INFO where ID1 = 'P7_AM'")))
+                   f.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Job22_PreviewTheSlipAndOpenTheTemplates()
         Ui.Run(Sub()
                    Dim f = BillTwoPrinters()
