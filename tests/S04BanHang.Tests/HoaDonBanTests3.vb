@@ -49,6 +49,29 @@ Public Class HoaDonBanTests3
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub APrintedBillLocksDiscountsMovesAndSplits()
+        SeedBill("P7_LK", "P7T1", "CF01")
+        Exec("update S04T_HOADONBAN_ITEM_tmp set TrangThai = 2 where ID1 = 'P7_LK'")
+        Exec("update S04T_HOADONBAN_INFO_tmp set TrangThai = 2 where ID1 = 'P7_LK'")
+        Exec("insert into sys_PhanQuyen (UserName, FormName, ControlName, ChoPhep) values ('admin', 'S04F_HoaDonBan', 'LnkSuaCKSauKhiInHD', false)")
+        Ui.Run(Sub()
+                   Dim f = Hdb()
+                   ClickTable(f, "P7T1")
+                   Assert.Equal({False, False, False, False}, {f.txtCK.Enabled, f.txtTienCK.Enabled, f.txtPhiPhucVu.Enabled, f.txtTienPhiPhucVu.Enabled})
+                   Assert.Equal(Drawing.Color.RoyalBlue, TableColor(f, "P7T1"))
+                   Key(f, Keys.F7)
+                   Pick(f.txtMaTheVip1, "P7VIP")
+                   Raise(f.txtMaTheVip1, "OnValidated", EventArgs.Empty)
+                   Raise(f.lnkChuyenGopBan, "OnClick", EventArgs.Empty)
+                   Click(f.lnkTachGopBan)
+                   Dim denied = "User đăng nhập không đủ quyền " & vbNewLine & "  để chiết khấu sau khi bàn đã in hóa đơn."
+                   Assert.Equal({denied, denied, "Bàn đã in thanh toán, không được phép chuyển gộp bàn.", "Bàn đã in thanh toán, không được phép tách món/tách bàn."}, Messages.ToArray())
+                   Assert.Equal("0 0", String.Join(" ", Db.Table("select CK, TienCK from S04T_HOADONBAN_INFO_tmp where ID1 = 'P7_LK'").Rows(0).ItemArray))
+                   f.Close()
+               End Sub)
+    End Sub
+
     Private Shared Sub MoveTo(ByVal f As S04F_HoaDonBan, ByVal merge As Boolean, ByVal maBan As String)
         Raise(f.lnkChuyenGopBan, "OnClick", EventArgs.Empty)
         If merge Then f.rabGopBan.Checked = True : Raise(f.rabGopBan, "OnClick", EventArgs.Empty)
