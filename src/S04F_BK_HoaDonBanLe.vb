@@ -1,6 +1,7 @@
 ''' <summary>
 ''' List of the saved retail invoices (SiLe = 1) that match the criteria of the filter dialog
 ''' S04F_DKL_HoaDonBanLe; the chosen one opens in S04F_ChiTietHoaDonBan (view, void, reprint).
+''' S04F_BK_HoaDonBanSi is the same list for wholesale invoices.
 ''' </summary>
 Public Class S04F_BK_HoaDonBanLe
     Dim WithEvents frmDKL As S04F_DKL_HoaDonBanLe
@@ -23,7 +24,7 @@ Public Class S04F_BK_HoaDonBanLe
     End Sub
 
     ' Opens the filter dialog; the list is filled by its aaEventFinding when it closes.
-    Private Sub TimKiem()
+    Protected Overridable Sub TimKiem()
         frmDKL = New S04F_DKL_HoaDonBanLe(obj, sec, lg)
         frmDKL.ShowDialog()
         frmDKL = Nothing
@@ -83,7 +84,7 @@ Public Class S04F_BK_HoaDonBanLe
         grd.Cols("TongTien").Format = FormatNumExcel
     End Sub
 
-    Private Sub Xem()
+    Protected Overridable Sub Xem()
         If g.Row < g.Rows.Fixed Then Exit Sub
         Dim frm As New S04F_ChiTietHoaDonBan(CStr(g(g.Row, "ID1")), obj, sec, lg, strUser)
         frm.Show()

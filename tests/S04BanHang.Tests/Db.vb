@@ -47,7 +47,7 @@ Public Module Db
 
     ''' <summary>An open bill header with the given lines, as the sales screen saves it.</summary>
     Public Sub SeedOpenBill(ByVal ID1 As String, ByVal MaKV As String, ByVal MaBan As String, ParamArray items() As String)
-        Exec("insert into S04T_HOADONBAN_INFO_tmp (ID1, ID2, MaKV, MaBan, TrangThai, NgayVao, GioVao, PhutVao) values (@p0, @p0, @p1, @p2, 0, now(), 10, 0)", ID1, MaKV, MaBan)
+        Exec("insert into S04T_HOADONBAN_INFO_tmp (ID1, ID2, MaKV, MaBan, TrangThai, NgayVao, GioVao, PhutVao, Field3) values (@p0, @p0, @p1, @p2, 0, now(), 10, 0, now())", ID1, MaKV, MaBan)
         For Each it In items
             Exec("insert into S04T_HOADONBAN_ITEM_tmp (ID1, MaHang, TenHang, SoLuong, GiaBan, TienHang, ThanhTien) values (@p0, @p1, @p1, 1, 10000, 10000, 10000)", ID1, it)
         Next

@@ -24,10 +24,8 @@ Public NotInheritable Class P9
         Pump()
     End Sub
 
-    ''' <summary>Answers the next modal dialogs with a (through Ui.DialogHandler), also a dialog
-    ''' answered before: the screens keep their search windows and show them again.</summary>
+    ''' <summary>Answers the next modal dialogs with a (through Ui.DialogHandler).</summary>
     Public Shared Sub OnDialog(ByVal a As Action(Of Form))
-        CType(GetType(Ui).GetField("handled", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), HashSet(Of Form)).Clear()
         ' Runs after the Ui timer's tick has returned, so that message boxes the answer opens are
         ' answered by the next ticks. A failure closes the dialog and shows in Ui.Messages.
         DialogHandler = Sub(d) d.BeginInvoke(Sub()

@@ -8,7 +8,8 @@ Public Module Ui
     Public ReadOnly Messages As New List(Of String)
     ''' <summary>Answers for the next message boxes; with none queued a box is answered Cancel.</summary>
     Public ReadOnly Answers As New Queue(Of DialogResult)
-    ''' <summary>Called with each other modal dialog the program opens (search and filter windows).</summary>
+    ''' <summary>Called with each other modal dialog the program opens (search and filter windows),
+    ''' once each time it is shown.</summary>
     Public DialogHandler As Action(Of Form)
 
     Private host As Form
@@ -54,9 +55,16 @@ Public Module Ui
                 f.DialogResult = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.Cancel)
             ElseIf f.Modal AndAlso Not handled.Contains(f) AndAlso DialogHandler IsNot Nothing Then
                 handled.Add(f)
+                ' A dialog the screen keeps and shows again is answered again.
+                RemoveHandler f.VisibleChanged, AddressOf Hidden
+                AddHandler f.VisibleChanged, AddressOf Hidden
                 DialogHandler(f)
             End If
         Next
+    End Sub
+
+    Private Sub Hidden(sender As Object, e As EventArgs)
+        If Not CType(sender, Form).Visible Then handled.Remove(CType(sender, Form))
     End Sub
 
     ''' <summary>Runs a on the UI thread and waits; an exception it throws is thrown here.</summary>
