@@ -126,18 +126,6 @@ Namespace sg_Controls
             End Set
         End Property
 
-        Private Shared Function Cell(ByVal r As DataRow, ByVal name As String, ByVal index As Integer) As String
-            Dim t As DataTable = r.Table
-            Dim v As Object = Nothing
-            If t.Columns.Contains(name) Then
-                v = r(name)
-            ElseIf index < t.Columns.Count Then
-                v = r(index)
-            End If
-            If v Is Nothing OrElse IsDBNull(v) Then Return ""
-            Return v.ToString
-        End Function
-
         Private Function FindCode(ByVal code As String) As DataRow
             If _data Is Nothing OrElse code = "" Then Return Nothing
             For Each r As DataRow In _data.Rows

@@ -52,19 +52,6 @@ Namespace sg_Controls
             txtName.BringToFront()
         End Sub
 
-        ' Column value by name, or by position when the table names it otherwise.
-        Private Shared Function Cell(ByVal r As DataRow, ByVal name As String, ByVal index As Integer) As String
-            Dim t As DataTable = r.Table
-            Dim v As Object = Nothing
-            If t.Columns.Contains(name) Then
-                v = r(name)
-            ElseIf index < t.Columns.Count Then
-                v = r(index)
-            End If
-            If v Is Nothing OrElse IsDBNull(v) Then Return ""
-            Return v.ToString
-        End Function
-
         Private ReadOnly Property Current() As DataRow
             Get
                 If cbo.SelectedIndex < 0 Then Return Nothing

@@ -117,6 +117,19 @@ Namespace sg_Controls
             If top IsNot Nothing Then top.SelectNextControl(_editor, True, True, True, True)
         End Sub
 
+        ' Column value by name, or by position when the table names it otherwise.
+        Protected Shared Function Cell(ByVal r As DataRow, ByVal name As String, ByVal index As Integer) As String
+            Dim t As DataTable = r.Table
+            Dim v As Object = Nothing
+            If t.Columns.Contains(name) Then
+                v = r(name)
+            ElseIf index < t.Columns.Count Then
+                v = r(index)
+            End If
+            If v Is Nothing OrElse IsDBNull(v) Then Return ""
+            Return v.ToString
+        End Function
+
     End Class
 
 End Namespace
