@@ -24,7 +24,7 @@ Public Class ChiTietHoaDonBanTests
     Public Sub Job11_ASavedBillShowsReadOnlyWithItsTimes()
         Ui.Run(Sub()
                    Dim f = Detail()
-                   P9.NoMessages()
+                   NoMessages()
                    Assert.Equal({"P9HD", "KhachLe", "60000"}, {f.txtID2.aaText, f.cboMaKH.aaValueCode, f.txtTongTien.aaText})
                    Assert.Equal("Giờ vào: 01/12/2026  18:30:00", f.lblGioVao.Text)
                    Assert.Equal("Giờ in hóa đơn: 01/12/2026  19:40:00", f.lblGioInBill.Text)
@@ -42,7 +42,7 @@ Public Class ChiTietHoaDonBanTests
         Ui.Run(Sub()
                    Dim f = Detail()
                    Answers.Enqueue(DialogResult.Yes)
-                   P9.Raise(f, "OnKeyDown", New KeyEventArgs(Keys.F5))
+                   Raise(f, "OnKeyDown", New KeyEventArgs(Keys.F5))
                    Assert.Equal({"Bạn có chắc muốn xoá: P9HD ?", "Xoá thành công!"}, Messages)
                    Assert.False(f.Visible)
                    For Each t In {"S04T_HOADONBAN_INFO", "S04T_HOADONBAN_ITEM", "S04T_PhieuTraHangKH_INFO", "S04T_PhieuTraHangKH_ITEM"}

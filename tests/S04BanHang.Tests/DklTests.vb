@@ -33,14 +33,14 @@ Public Class DklTests
                                                     P9.Pick(c("cboMaNVLap"), "NV01") : P9.Pick(c("cboMaNVKD"), "NV02") : P9.Pick(c("cboKhoHang"), "KBH")
                                                     c("txtMaHang").aaText = "CF01" : c("txtDienThoai").aaText = "09" : c("txtTenKH").aaText = "Khách"
                                                     P9.Pick(c("cboMaKH"), "KhachLe")
-                                                    P9.Raise(d, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.N))
+                                                    Raise(d, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.N))
                                                 End Sub)
-                       P9.NoMessages()
+                       NoMessages()
                        Assert.Equal(month & "|" & today & "|AA|12|HS9|NV01|NV02|CF01|KBH|0|09|Khách|KhachLe", got)
-                       got = Filter(make(), Sub(d) P9.Raise(d, "OnKeyDown", New KeyEventArgs(Keys.Escape)))
+                       got = Filter(make(), Sub(d) Raise(d, "OnKeyDown", New KeyEventArgs(Keys.Escape)))
                        Assert.Equal(month & "|" & today & "||||||||1|||", got)
                    Next
-                   P9.NoMessages()
+                   NoMessages()
                End Sub)
     End Sub
 End Class

@@ -154,7 +154,7 @@ Public Class HoaDonBan03RulesTests
     Public Sub PrintingSettings_AskBeforePrinting_AndCloseTheBillOnPrint()
         SeedBill("P8_R6", 1, "P8M1:1:0")
         Exec("update S00T_HeThong set GiaTri = '1' where MaTS in ('Message_InHoaDon', 'LuuPhieuKhiInHD')")
-        Printed("P8May - rptPhieuThanhToan")
+        PrintedSince("P8May - rptPhieuThanhToan")
         Try
             Ui.Run(Sub()
                        Dim f = Screen()
@@ -168,7 +168,7 @@ Public Class HoaDonBan03RulesTests
         Finally
             Exec("update S00T_HeThong set GiaTri = '0' where MaTS in ('Message_InHoaDon', 'LuuPhieuKhiInHD')")
         End Try
-        Assert.Equal("", Printed("P8May - rptPhieuThanhToan"))
+        Assert.Equal("", PrintedSince("P8May - rptPhieuThanhToan"))
         Assert.Equal("", Lines(1))
         Assert.Equal("P8M1:1:2", Lines(1, "S04T_HOADONBAN_ITEM"))
     End Sub

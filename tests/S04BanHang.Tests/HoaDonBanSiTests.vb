@@ -23,7 +23,7 @@ Public Class HoaDonBanSiTests
     End Function
 
     Private Shared Function Items(ByVal f As S04F_HoaDonBanSi) As DataTable
-        Return CType(P9.Field(f, "dtItem"), DataTable)
+        Return CType(Field(f, "dtItem"), DataTable)
     End Function
 
     ''' <summary>A new line: the item search on Enter in MaHang, then the quantity.</summary>
@@ -39,13 +39,13 @@ Public Class HoaDonBanSiTests
                    Dim f = Open(New S04F_HoaDonBanSi())
                    AddLine(f, "CF01", "1")
                    Dim n = P9.Counter("HDBanSi")
-                   P9.Raise(f, "OnKeyDown", New KeyEventArgs(Keys.F3))
+                   Raise(f, "OnKeyDown", New KeyEventArgs(Keys.F3))
                    Assert.Equal(0, Items(f).Rows.Count)
                    Assert.Equal("BS" & (n(0) + 1).ToString("000000"), f.txtID1.aaText)
                    Assert.Equal("HS" & (n(1) + 1).ToString("000000"), f.txtID2.aaText)
                    Assert.False(f.txtID2.Enabled)
                    Assert.Equal("NV01", f.cboMaNVLap.aaValueCode)
-                   P9.NoMessages()
+                   NoMessages()
                    f.Close()
                End Sub)
     End Sub
@@ -65,13 +65,13 @@ Public Class HoaDonBanSiTests
                    Assert.Equal({"P9K2", "Kho P9", "80000"}, {r("MaKho"), r("TenKho"), CStr(r("ThanhTien"))})
                    Assert.Equal("289000", f.txtTienHang.aaText)
                    f.g.StartEditing(f.g.Row, f.g.Cols("KhuyenMai").Index)
-                   P9.Raise(f.g, "OnClick", EventArgs.Empty)
+                   Raise(f.g, "OnClick", EventArgs.Empty)
                    Assert.Equal({0.0, 0.0}, {CDbl(r("GiaBan")), CDbl(r("ThanhTien"))})
                    Assert.Equal("209000", f.txtTienHang.aaText)
                    f.g.StartEditing(f.g.Row, f.g.Cols("KhuyenMai").Index)
-                   P9.Raise(f.g, "OnClick", EventArgs.Empty)
+                   Raise(f.g, "OnClick", EventArgs.Empty)
                    Assert.Equal({40000.0, 80000.0}, {CDbl(r("GiaBan")), CDbl(r("ThanhTien"))})
-                   P9.NoMessages()
+                   NoMessages()
                    f.Close()
                End Sub)
     End Sub
@@ -81,11 +81,11 @@ Public Class HoaDonBanSiTests
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBanSi())
                    f.g.StartEditing(f.g.Rows.Count, f.g.Cols("MaHang").Index)
-                   P9.OnDialog(Sub(d) P9.Raise(d, "OnKeyDown", New KeyEventArgs(Keys.Escape)))
+                   P9.OnDialog(Sub(d) Raise(d, "OnKeyDown", New KeyEventArgs(Keys.Escape)))
                    f.g.Editor.Text = "P9ZZ"
-                   P9.Raise(f.g.Editor, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                   Raise(f.g.Editor, "OnKeyDown", New KeyEventArgs(Keys.Enter))
                    Assert.Equal({"", ""}, {Items(f).Rows(0)("MaHang").ToString(), Items(f).Rows(0)("TenHang").ToString()})
-                   P9.NoMessages()
+                   NoMessages()
                    f.Close()
                End Sub)
     End Sub
@@ -108,11 +108,11 @@ Public Class HoaDonBanSiTests
                    Dim f = Open(New S04F_HoaDonBanSi())
                    AddLine(f, "MA01", "5")
                    P9.Pick(f.cboThueSuat, "10")
-                   f.txtChiPhi.aaText = "5000" : P9.Raise(f.txtChiPhi, "OnValidated", EventArgs.Empty)
-                   f.txtCK.aaText = "10" : P9.Raise(f.txtCK, "OnValidated", EventArgs.Empty)
+                   f.txtChiPhi.aaText = "5000" : Raise(f.txtChiPhi, "OnValidated", EventArgs.Empty)
+                   f.txtCK.aaText = "10" : Raise(f.txtCK, "OnValidated", EventArgs.Empty)
                    Assert.Equal({"20000", "20000", "205000"}, {f.txtTienThue.aaText, f.txtTienCK.aaText, f.txtTongTien.aaText})
                    f.txtTienCK.aaText = "50000"
-                   P9.Raise(f.txtTienCK, "OnLeave", EventArgs.Empty) : P9.Raise(f.txtTienCK, "OnValidated", EventArgs.Empty)
+                   Raise(f.txtTienCK, "OnLeave", EventArgs.Empty) : Raise(f.txtTienCK, "OnValidated", EventArgs.Empty)
                    Assert.Equal({"25", "175000"}, {f.txtCK.aaText, f.txtTongTien.aaText})
                    f.Close()
                End Sub)
@@ -186,7 +186,7 @@ Public Class HoaDonBanSiTests
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBanSi())
                    Exec("insert into S00T_KhachHang (MaKH, TenKH) values ('P9KH2', 'Khách mới')")
-                   P9.Raise(f.lnkRefesh, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(f.lnkRefesh.Links(0)))
+                   Raise(f.lnkRefesh, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(f.lnkRefesh.Links(0)))
                    P9.Pick(f.cboMaKH, "P9KH2")
                    Assert.Equal("Khách mới", f.cboMaKH.aaValueName)
                    f.Close()

@@ -30,16 +30,6 @@ Public Module P6Helpers
         If sets <> "" Then Exec("update S04T_HOADONBAN_INFO_tmp set " & sets & " where ID1 = '" & ID1 & "'", values)
     End Sub
 
-    Public Function CallPrivate(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
-        Dim m = target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
-        Try
-            Return m.Invoke(target, args)
-        Catch ex As TargetInvocationException
-            Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex.InnerException).Throw()
-            Return Nothing
-        End Try
-    End Function
-
     ''' <summary>Picks a table by its code in the quick-pick box and Enter.</summary>
     Public Sub PickTable(ByVal f As Form, ByVal MaBan As String)
         Dim box As sg_Controls.sg_AutoComplateTextBox = f.Controls.Find("txtChonBan", True)(0)
@@ -89,14 +79,5 @@ Public Module P6Helpers
         Pump()
     End Sub
 
-    ''' <summary>What the report stand-in printed for the P6 printer and the template.</summary>
-    Public Function PrintedText(ByVal report As String) As String
-        Dim p = IO.Path.Combine(Application.StartupPath, "Printed", "P6MayIn - " & report & ".txt")
-        Return If(IO.File.Exists(p), IO.File.ReadAllText(p), "")
-    End Function
-
-    Public Sub ClearPrinted(ByVal report As String)
-        IO.File.Delete(IO.Path.Combine(Application.StartupPath, "Printed", "P6MayIn - " & report & ".txt"))
-    End Sub
 End Module
 End Namespace

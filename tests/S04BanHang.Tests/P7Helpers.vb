@@ -71,24 +71,6 @@ Public Module P7Helpers
         Return Open(New S04F_HoaDonBan())
     End Function
 
-    Public Function Field(ByVal o As Object, ByVal name As String) As Object
-        Return o.GetType().GetField(name, Flags).GetValue(o)
-    End Function
-
-    Public Function CallPrivate(ByVal o As Object, ByVal name As String, ParamArray args() As Object) As Object
-        Return o.GetType().GetMethod(name, Flags).Invoke(o, args)
-    End Function
-
-    ''' <summary>Raises a control's event through its protected On... method.</summary>
-    Public Sub Raise(ByVal c As Object, ByVal onName As String, ByVal e As EventArgs)
-        Dim t = c.GetType()
-        While t.GetMethod(onName, Flags, Nothing, {e.GetType()}, Nothing) Is Nothing
-            t = t.BaseType
-        End While
-        t.GetMethod(onName, Flags, Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
-        Pump()
-    End Sub
-
     ''' <summary>Presses a key in an sg_ box (in its inner text box).</summary>
     Public Sub Press(ByVal c As Control, ByVal k As Keys)
         Dim tb = If(TypeOf c Is TextBox, c, c.Controls.OfType(Of TextBox)().First())
@@ -194,22 +176,5 @@ Public Module P7Helpers
         Return Db.Table("select MaHang, SoLuong, GiaBan, TrangThai, ThanhTien, CK from " & table & " where ID1 = @p0 order by MaHang, TrangThai", id1)
     End Function
 
-    ''' <summary>The newest file the FastReport stand-in printed whose name has part in it.</summary>
-    Public Function Printed(ByVal part As String) As String
-        Dim d = IO.Path.Combine(Application.StartupPath, "Printed")
-        If Not IO.Directory.Exists(d) Then Return ""
-        Dim f = IO.Directory.GetFiles(d).Where(Function(x) IO.Path.GetFileName(x).Contains(part)).OrderBy(Function(x) IO.File.GetLastWriteTimeUtc(x)).LastOrDefault()
-        Return If(f Is Nothing, "", IO.File.ReadAllText(f))
-    End Function
-
-    ''' <summary>Fails with the text of the message boxes shown so far, if any.</summary>
-    Public Sub NoMessages()
-        Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
-    End Sub
-
-    Public Sub ClearPrinted()
-        Dim d = IO.Path.Combine(Application.StartupPath, "Printed")
-        If IO.Directory.Exists(d) Then IO.Directory.Delete(d, True)
-    End Sub
 End Module
 End Namespace

@@ -153,7 +153,7 @@ Public Module P8Helpers
     End Function
 
     ''' <summary>The text printed to Printed/&lt;name&gt;.txt since the last call for that name.</summary>
-    Public Function Printed(ByVal name As String) As String
+    Public Function PrintedSince(ByVal name As String) As String
         Dim p = IO.Path.Combine(Application.StartupPath, "Printed", name & ".txt")
         If Not IO.File.Exists(p) Then Return ""
         Dim s = IO.File.ReadAllText(p)

@@ -6,24 +6,6 @@ Imports System.Reflection
 Public NotInheritable Class P9
     Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
 
-    Public Shared Function Field(ByVal o As Object, ByVal name As String) As Object
-        Dim t = o.GetType()
-        While t.GetField(name, Flags) Is Nothing
-            t = t.BaseType
-        End While
-        Return t.GetField(name, Flags).GetValue(o)
-    End Function
-
-    ''' <summary>Raises a control's event through its protected On... method.</summary>
-    Public Shared Sub Raise(ByVal c As Object, ByVal onName As String, ByVal e As EventArgs)
-        Dim t = c.GetType()
-        While t.GetMethod(onName, Flags, Nothing, {e.GetType()}, Nothing) Is Nothing
-            t = t.BaseType
-        End While
-        t.GetMethod(onName, Flags, Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
-        Pump()
-    End Sub
-
     ''' <summary>Answers the next modal dialogs with a (through Ui.DialogHandler).</summary>
     Public Shared Sub OnDialog(ByVal a As Action(Of Form))
         ' Runs after the Ui timer's tick has returned, so that message boxes the answer opens are
@@ -104,19 +86,4 @@ Public NotInheritable Class P9
         Return String.Join(vbLf, Db.Table("select i.ID1, group_concat(concat(b.MaHang, ':', b.SoLuong, '@', b.GiaBan) order by b.ID separator ' ') from S04T_HOADONBAN_INFO_tmp i left join S04T_HOADONBAN_ITEM_tmp b on b.ID1 = i.ID1 where i.MaKV = @p0 and i.MaBan = @p1 group by i.ID1 order by i.IDTuTang", kv, ban).Rows.Cast(Of DataRow)().Select(Function(r) r(0) & " " & r(1)))
     End Function
 
-    ''' <summary>The newest file the FastReport stand-in printed whose name has part in it.</summary>
-    Public Shared Function Printed(ByVal part As String) As String
-        Dim d = IO.Path.Combine(Application.StartupPath, "Printed")
-        Dim f = If(IO.Directory.Exists(d), IO.Directory.GetFiles(d).Where(Function(x) IO.Path.GetFileName(x).Contains(part)).OrderBy(Function(x) IO.File.GetLastWriteTimeUtc(x)).LastOrDefault(), Nothing)
-        Return If(f Is Nothing, "", IO.File.ReadAllText(f))
-    End Function
-
-    Public Shared Sub ClearPrinted()
-        Dim d = IO.Path.Combine(Application.StartupPath, "Printed")
-        If IO.Directory.Exists(d) Then IO.Directory.Delete(d, True)
-    End Sub
-
-    Public Shared Sub NoMessages()
-        Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
-    End Sub
 End Class

@@ -100,7 +100,7 @@ Public Class ServicesTests
     Public Sub PaymentSlip_PrintsTheTotalInWords()
         SeedP6Bill("P6_CH", "P6B1", "")
         Exec("update S04T_HOADONBAN_ITEM_tmp set SoLuong = 3, GiaBan = 415000, TienHang = 1245000, ThanhTien = 1245000 where ID1 = 'P6_CH'")
-        ClearPrinted("rptPhieuThanhToan")
+        ClearPrinted()
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan())
                    PickTable(f, "P6B1")
@@ -108,6 +108,6 @@ Public Class ServicesTests
                    Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
                    f.Close()
                End Sub)
-        Assert.Contains("Một triệu hai trăm bốn mươi lăm nghìn đồng", PrintedText("rptPhieuThanhToan"))
+        Assert.Contains("Một triệu hai trăm bốn mươi lăm nghìn đồng", Printed("P6MayIn - " & "rptPhieuThanhToan"))
     End Sub
 End Class

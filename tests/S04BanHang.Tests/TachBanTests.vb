@@ -38,7 +38,7 @@ Public Class TachBanTests
                    Assert.Equal({"T3"}, f.cboMaBan02.aaDataSource.Rows.Cast(Of DataRow).Select(Function(r) r("Code")))
                    P9.Pick(f.cboMaBan02, "T3")
                    Assert.Equal("MA01:1@10000", Lines(f.gRight))
-                   P9.NoMessages()
+                   NoMessages()
                    f.Close()
                End Sub)
     End Sub

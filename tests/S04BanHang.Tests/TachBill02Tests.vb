@@ -25,7 +25,7 @@ Public Class TachBill02Tests
                    f.btlLeft.PerformClick()
                    f.btlLeft.PerformClick()
                    f.gLeft.Row = 2
-                   P9.Raise(f.gLeft, "OnDoubleClick", EventArgs.Empty)
+                   Raise(f.gLeft, "OnDoubleClick", EventArgs.Empty)
                    Assert.Equal("CF01:1 NC01:1", Lines(f.gLeft))
                    Assert.Equal("CF01:2 CF02:1", Lines(f.gRight))
                    Assert.Equal("30000", f.txtTongTien.aaText)
@@ -33,7 +33,7 @@ Public Class TachBill02Tests
                    f.btnRight.PerformClick()
                    Assert.Equal("CF01:2 NC01:1", Lines(f.gLeft))
                    Assert.Equal("20000", f.txtTongTien.aaText)
-                   P9.NoMessages()
+                   NoMessages()
                    f.Close()
                    ' A line already billed moves only with the right to print it again.
                    Exec("insert into sys_PhanQuyen (UserName, FormName, ControlName, ChoPhep) values ('p9', 'S04F_TachBill02', 'LnkChoPhepIn', 0)")
@@ -47,7 +47,7 @@ Public Class TachBill02Tests
 
     <Fact>
     Public Sub Job19_PrintsAndRecordsThePartialBill()
-        P9.ClearPrinted()
+        ClearPrinted()
         Ui.Run(Sub()
                    Dim f = TachBill()
                    Dim reload = ""
@@ -57,12 +57,12 @@ Public Class TachBill02Tests
                    f.gLeft.Row = 2
                    f.btlLeft.PerformClick()
                    f.btnF9.PerformClick()
-                   P9.NoMessages()
+                   NoMessages()
                    Assert.Equal(next2, f.txtID2.aaText)
-                   Dim printed = P9.Printed("MacDinh - rptPhieuTachBill02")
-                   Assert.Contains("[Item]", printed)
-                   Assert.Contains("P9_A | CF02 | CF02 |", printed)
-                   Assert.DoesNotContain("| NC01 |", printed)
+                   Dim slip = Printed("MacDinh - rptPhieuTachBill02")
+                   Assert.Contains("[Item]", slip)
+                   Assert.Contains("P9_A | CF02 | CF02 |", slip)
+                   Assert.DoesNotContain("| NC01 |", slip)
                    Assert.Equal({next2, "2"}, Db.Table("select ID2, TrangThai from S04T_HOADONBAN_INFO_tmp where ID1 = 'P9_A'").Rows(0).ItemArray.Select(Function(v) CStr(v)))
                    Assert.Equal("CF01:2:0 NC01:1:2 CF01:1:2 CF02:1:2", String.Join(" ", Db.Table("select MaHang, SoLuong, TrangThai from S04T_HOADONBAN_ITEM_tmp where ID1 = 'P9_A' order by ID").Rows.Cast(Of DataRow).Select(Function(r) String.Join(":", r.ItemArray))))
                    Assert.NotEqual(next2, New sys_COUNTER.sys_cCounter(MdBanHang.obj).aaGetCounter("HDBanLe"))
@@ -85,7 +85,7 @@ Public Class TachBill02Tests
                    f.btnF2.PerformClick()
                    Assert.Contains(shown, Function(s) s.EndsWith("rptPhieuTachBill02.frx"))
                    Assert.Contains(shown, Function(s) s.StartsWith("  Item: ID, ID1, MaHang"))
-                   P9.NoMessages()
+                   NoMessages()
                    f.Close()
                End Sub)
     End Sub

@@ -97,4 +97,52 @@ Public Module Ui
         Pump()
         Return f
     End Function
+    Private Const Members As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+
+    ''' <summary>A private field of a screen (or of a base class of it).</summary>
+    Public Function Field(ByVal o As Object, ByVal name As String) As Object
+        Dim t = o.GetType()
+        While t.GetField(name, Members) Is Nothing
+            t = t.BaseType
+        End While
+        Return t.GetField(name, Members).GetValue(o)
+    End Function
+
+    ''' <summary>Calls a private method of a screen as its control's event would; what it throws is
+    ''' thrown here.</summary>
+    Public Function CallPrivate(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
+        Try
+            Return target.GetType().GetMethod(name, Members).Invoke(target, args)
+        Catch ex As TargetInvocationException
+            Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex.InnerException).Throw()
+            Return Nothing
+        End Try
+    End Function
+
+    ''' <summary>Raises a control's event through its protected On... method.</summary>
+    Public Sub Raise(ByVal c As Object, ByVal onName As String, ByVal e As EventArgs)
+        Dim t = c.GetType()
+        While t.GetMethod(onName, Members, Nothing, {e.GetType()}, Nothing) Is Nothing
+            t = t.BaseType
+        End While
+        t.GetMethod(onName, Members, Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
+        Pump()
+    End Sub
+
+    ''' <summary>The newest file the FastReport stand-in printed whose name has part in it.</summary>
+    Public Function Printed(ByVal part As String) As String
+        Dim d = IO.Path.Combine(Application.StartupPath, "Printed")
+        Dim f = If(IO.Directory.Exists(d), IO.Directory.GetFiles(d).Where(Function(x) IO.Path.GetFileName(x).Contains(part)).OrderBy(Function(x) IO.File.GetLastWriteTimeUtc(x)).LastOrDefault(), Nothing)
+        Return If(f Is Nothing, "", IO.File.ReadAllText(f))
+    End Function
+
+    Public Sub ClearPrinted()
+        Dim d = IO.Path.Combine(Application.StartupPath, "Printed")
+        If IO.Directory.Exists(d) Then IO.Directory.Delete(d, True)
+    End Sub
+
+    ''' <summary>Fails with the text of the message boxes shown so far, if any.</summary>
+    Public Sub NoMessages()
+        Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
+    End Sub
 End Module
