@@ -1,10 +1,8 @@
-Imports System.Reflection
 
 ''' <summary>Drives the screens of part 9 (wholesale invoice, invoice detail, split, end of shift,
 ''' filter dialogs) as a user would: private handlers, protected On... events and grid cells, plus
 ''' the seed of their data (area P9KV, customer P9KH, bills P9_*).</summary>
 Public NotInheritable Class P9
-    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
 
     ''' <summary>Answers the next modal dialogs with a (through Ui.DialogHandler).</summary>
     Public Shared Sub OnDialog(ByVal a As Action(Of Form))
