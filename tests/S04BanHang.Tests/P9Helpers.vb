@@ -1,4 +1,3 @@
-
 ''' <summary>Drives the screens of part 9 (wholesale invoice, invoice detail, split, end of shift,
 ''' filter dialogs) as a user would: private handlers, protected On... events and grid cells, plus
 ''' the seed of their data (area P9KV, customer P9KH, bills P9_*).</summary>
