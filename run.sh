@@ -5,14 +5,7 @@
 # there is no display.
 set -euo pipefail
 cd "$(dirname "$0")"
-need=""
-for p in mono-complete xvfb xauth mariadb-server fonts-liberation2; do
-  dpkg -s "$p" >/dev/null 2>&1 || need="$need $p"
-done
-if [ -n "$need" ]; then
-  apt-get update -qq
-  DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $need >/dev/null
-fi
+bash ./install.sh
 out=src/bin/Release/net48
 if [ ! -f "$out/S04BanHang.exe" ] || [ -n "$(find src stubs -path '*/bin' -prune -o -path '*/obj' -prune -o -type f -newer "$out/S04BanHang.exe" -print -quit)" ]; then
   dotnet build src/S04BanHang.vbproj -c Release -nologo -v q

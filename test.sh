@@ -3,14 +3,7 @@
 # builds everything and runs the tests under Xvfb.
 set -euo pipefail
 cd "$(dirname "$0")"
-need=""
-for p in mono-complete xvfb xauth mariadb-server fonts-liberation2; do
-  dpkg -s "$p" >/dev/null 2>&1 || need="$need $p"
-done
-if [ -n "$need" ]; then
-  apt-get update -qq
-  DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $need >/dev/null
-fi
+bash ./install.sh
 bash ./start-db.sh
 bash src/db/load.sh
 dotnet build tests/S04BanHang.Tests -c Release -nologo -v q
