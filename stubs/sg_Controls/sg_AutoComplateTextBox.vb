@@ -20,6 +20,7 @@ Namespace sg_Controls
         Private _field3 As String = ""
         Private _showing As Boolean
         Private _colWidths() As Integer = {}
+        Private _keyDown As Keys
 
         ' The drop-down list: never takes the focus from the text box.
         Private Class DropList
@@ -216,6 +217,7 @@ Namespace sg_Controls
         End Sub
 
         Private Sub tb_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles tb.KeyDown
+            _keyDown = e.KeyCode
             Select Case e.KeyCode
                 Case Keys.Down, Keys.Up
                     If Not lst.Visible Then
@@ -244,7 +246,10 @@ Namespace sg_Controls
             End Select
         End Sub
 
+        ' Only the key-up of a key pressed in this box (see sg_TextBox).
         Private Sub tb_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs) Handles tb.KeyUp
+            If e.KeyCode <> _keyDown Then Return
+            _keyDown = Keys.None
             RaiseEvent aaKeyUp(Me, e)
         End Sub
 

@@ -19,6 +19,7 @@ Namespace sg_Controls
         Private _editing As Boolean
         Private _formatThousands As Boolean
         Private _customFormat As String = ""
+        Private _keyDown As Keys
 
         Public Sub New()
             SetEditor(tb)
@@ -86,6 +87,7 @@ Namespace sg_Controls
         End Sub
 
         Private Sub tb_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles tb.KeyDown
+            _keyDown = e.KeyCode
             RaiseEvent aaKeyDown(Me, e)
             If e.KeyCode = Keys.Enter AndAlso Not e.Handled AndAlso aaAcceptNextControl AndAlso Not tb.Multiline Then
                 e.SuppressKeyPress = True
@@ -93,7 +95,11 @@ Namespace sg_Controls
             End If
         End Sub
 
+        ' Only the key-up of a key pressed in this box: the Enter that chose a dish in the box before
+        ' moves the focus here on its key-down, and its key-up is not this box's Enter.
         Private Sub tb_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs) Handles tb.KeyUp
+            If e.KeyCode <> _keyDown Then Return
+            _keyDown = Keys.None
             RaiseEvent aaKeyUp(Me, e)
         End Sub
 
@@ -101,8 +107,10 @@ Namespace sg_Controls
         Private Sub tb_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles tb.KeyPress
             If Not aaOnlyNumber OrElse Char.IsControl(e.KeyChar) OrElse Char.IsDigit(e.KeyChar) Then Return
             Dim sep As String = CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
-            If e.KeyChar = "-"c AndAlso tb.SelectionStart = 0 AndAlso Not tb.Text.Contains("-") Then Return
-            If aaDecimalPoint AndAlso e.KeyChar.ToString = sep AndAlso Not tb.Text.Contains(sep) Then Return
+            ' The text as it will be once the key replaces the selection.
+            Dim rest As String = tb.Text.Remove(tb.SelectionStart, tb.SelectionLength)
+            If e.KeyChar = "-"c AndAlso tb.SelectionStart = 0 AndAlso Not rest.Contains("-") Then Return
+            If aaDecimalPoint AndAlso e.KeyChar.ToString = sep AndAlso Not rest.Contains(sep) Then Return
             e.Handled = True
         End Sub
 
