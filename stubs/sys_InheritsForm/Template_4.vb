@@ -51,6 +51,15 @@ Namespace sys_InheritsForm
                 Case Keys.F1 : btn = btnF1
                 Case Keys.F11 : btn = btnF11
                 Case Keys.Escape : btn = btnESC
+                    ' Esc with a drop-down list open only closes the list.
+                    Dim c As Control = Me.ActiveControl
+                    While TypeOf c Is ContainerControl AndAlso CType(c, ContainerControl).ActiveControl IsNot Nothing
+                        c = CType(c, ContainerControl).ActiveControl
+                    End While
+                    If TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DroppedDown Then
+                        CType(c, ComboBox).DroppedDown = False
+                        Return True
+                    End If
             End Select
             If btn IsNot Nothing AndAlso btn.Visible AndAlso btn.Enabled Then
                 btn.PerformClick()
