@@ -64,6 +64,14 @@ Namespace S00_DanhMuc
             Next
         End Sub
 
+        ''' <summary>A drop-down cell keeps the code of the name chosen (Mono's grid would keep the name).</summary>
+        Private Sub dt_ColumnChanging(ByVal sender As Object, ByVal e As DataColumnChangeEventArgs)
+            If Not dsChon.ContainsKey(e.Column.ColumnName) Then Exit Sub
+            For Each r As DataRow In dsChon(e.Column.ColumnName).Rows
+                If Equals(r("Ten"), e.ProposedValue) Then e.ProposedValue = r("Ma")
+            Next
+        End Sub
+
         ''' <summary>Reads the rows again: those whose column locCot equals locGiaTri once a filter was
         ''' given (new rows then get that value), else all.</summary>
         Public Sub Nap(Optional ByVal locCot As String = Nothing, Optional ByVal locGiaTri As Object = Nothing)
@@ -76,7 +84,12 @@ Namespace S00_DanhMuc
             obj.Add_NewCommand(sql, sys_ConData.sys_ConData.cmdType.text)
             If Me.locCot IsNot Nothing Then obj.Add_MyParametersCommand("@loc", SqlDbType.NVarChar, Me.locGiaTri)
             dt = obj.ExecCommand_ReturnTable(obj.Get_NewCommand())
-            If g.Columns.Count = 0 Then TaoCot()
+            AddHandler dt.ColumnChanging, AddressOf dt_ColumnChanging
+            ' The columns are built again when the table's changed (a price list added or dropped).
+            If g.Columns.Count <> dt.Columns.Count Then
+                g.Columns.Clear()
+                TaoCot()
+            End If
             For Each kv In macDinh
                 dt.Columns(kv.Key).DefaultValue = kv.Value
             Next

@@ -1,7 +1,8 @@
 ' Replacement for S00_DanhMuc.S00F_BangGia, the maker's price-lists screen, written for this project
 ' from its caller (Form1, Button14; the original library can't be had): keeps the price lists
 ' S00T_DMBangGia. Each list owns the price column of S00T_BangGia named by its MaBG: a new list adds
-' it (after the others, as its STTu is the highest), a deleted list drops it.
+' it (after the others, as its STTu is the highest), a deleted list drops it. Below the lists, the
+' prices of S00T_BangGia (a row per dish, a column per list) are edited and saved.
 Imports System.Text.RegularExpressions
 
 Namespace S00_DanhMuc
@@ -11,16 +12,22 @@ Namespace S00_DanhMuc
 
         Private ReadOnly obj As New sys_ConData.sys_ConData()
         Private WithEvents luoi As New LuoiDanhMuc(obj, "S00T_DMBangGia")
+        Private ReadOnly gia As New LuoiDanhMuc(obj, "S00T_BangGia")
 
         Public Sub New()
             Text = "Bảng giá"
-            Size = New Size(620, 420)
+            Size = New Size(620, 620)
             luoi.TieuDe("STTu") = "Thứ tự"
             luoi.TieuDe("MaBG") = "Mã bảng giá"
             luoi.TieuDe("TenBG_V") = "Tên bảng giá"
             luoi.TieuDe("TenBG_E") = "Tên tiếng Anh"
+            luoi.Dock = DockStyle.Top
+            luoi.Height = 250
+            gia.TieuDe("MaHang") = "Mã hàng"
+            Controls.Add(gia)
             Controls.Add(luoi)
             luoi.Nap()
+            gia.Nap()
         End Sub
 
         ''' <summary>A code names a column, so it must be a plain identifier (a column name can't be a
@@ -51,6 +58,7 @@ Namespace S00_DanhMuc
                 End If
                 obj.ExecCommand_NoReturn(obj.Get_NewCommand())
             Next
+            gia.Nap()
         End Sub
 
     End Class
