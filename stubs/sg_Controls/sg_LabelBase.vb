@@ -31,12 +31,6 @@ Namespace sg_Controls
             AddHandler editor.GotFocus, AddressOf Editor_GotFocus
         End Sub
 
-        Protected ReadOnly Property EditorControl() As Control
-            Get
-                Return _editor
-            End Get
-        End Property
-
         ' The frame has no focus of its own, so its GotFocus follows the editor's.
         Private Sub Editor_GotFocus(ByVal sender As Object, ByVal e As EventArgs)
             Me.OnGotFocus(e)
