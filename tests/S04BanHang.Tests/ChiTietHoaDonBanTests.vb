@@ -56,7 +56,7 @@ Public Class ChiTietHoaDonBanTests
         Ui.Run(Sub()
                    Dim f = Detail()
                    f.btnF9.PerformClick()
-                   Dim rep = P9.Report().Values.ToList()
+                   Dim rep = Report().Values.ToList()
                    Assert.Equal("Thành tiền: 65,000 " & vbCrLf & "Giảm giá: 5,000 " & vbCrLf & "Tổng cộng: 60,000 " & vbCrLf, rep(0).Rows(0)("TongCong"))
                    Assert.Equal({"CF01", "CF02"}, rep(1).Rows.Cast(Of DataRow).Select(Function(r) r("DishID")))
                    Assert.Equal("Quán S04", rep(2).Rows(0)("TenQuan"))

@@ -3,14 +3,9 @@ Imports S04_BanHang
 ''' <summary>The procedures and functions of src/db, each family through MdBanHang's wrapper.</summary>
 Public Class DbLogicTests
     Public Sub New()
-        UseModuleConnection()
-        ClearBills("TKV2")
+        SeedArea("TKV2", 50, "", "V1", "V2")
         Exec("delete from S00T_LienKetBangGia where MaKV = 'TKV2'")
         Exec("delete from S00T_GiaGio where MaKV = 'TKV2'")
-        Exec("delete from S00T_Ban where MaKV = 'TKV2'")
-        Exec("delete from S00T_KhuVuc where MaKV = 'TKV2'")
-        Exec("insert into S00T_KhuVuc (MaKV, TenKV_V, STTu) values ('TKV2', 'Sân vườn', 50)")
-        Exec("insert into S00T_Ban (MaKV, MaBan) values ('TKV2', 'V1'), ('TKV2', 'V2')")
     End Sub
 
     <Fact>
@@ -40,9 +35,9 @@ Public Class DbLogicTests
 
     <Fact>
     Public Sub GetData_SaleInvoice_Temp_ReturnsTheTablesBill_AndDeletesAnEmptyDuplicateHeader()
-        SeedOpenBill("T_DUP_1", "TKV2", "V1", "CF01", "CF02")
-        SeedOpenBill("T_DUP_2", "TKV2", "V1")
-        SeedOpenBill("T_OTHER", "TKV2", "V2", "CF01")
+        SeedBill("T_DUP_1", "TKV2", "V1", "CF01", "CF02")
+        SeedBill("T_DUP_2", "TKV2", "V1")
+        SeedBill("T_OTHER", "TKV2", "V2", "CF01")
         Dim info As New DataTable, item As New DataTable, rInfo As New DataTable, rItem As New DataTable
         MdBanHang.GetData_SaleInvoice_Temp("V1", "TKV2", "v", info, item, rInfo, rItem)
         Assert.Single(info.Rows)
@@ -53,7 +48,7 @@ Public Class DbLogicTests
 
     <Fact>
     Public Sub CheckTableIsOrder_AndGetList_BanDaDat_SeeOnlyTablesWithAnOpenBill()
-        SeedOpenBill("T_ORD", "TKV2", "V1", "CF01")
+        SeedBill("T_ORD", "TKV2", "V1", "CF01")
         Assert.True(MdBanHang.CheckTableIsOrder("TKV2", "V1"))
         Assert.False(MdBanHang.CheckTableIsOrder("TKV2", "V2"))
         Dim ds = MdBanHang.GetList_BanDaDat().Select("MaKV = 'TKV2'")
@@ -63,7 +58,7 @@ Public Class DbLogicTests
 
     <Fact>
     Public Sub Getdata_Report_Type0_TotalsAreTheBills()
-        SeedOpenBill("T_REP", "TKV2", "V1", "CF01", "CF02")
+        SeedBill("T_REP", "TKV2", "V1", "CF01", "CF02")
         Exec("update S04T_HOADONBAN_INFO_tmp set TienHang = 20000, TienCK = 2000, TienThue = 1800, TongTien = 19800 where ID1 = 'T_REP'")
         Dim dt As New DataTable
         MdBanHang.Getdata_Report(dt, "T_REP", "v", 0)

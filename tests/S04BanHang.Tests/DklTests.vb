@@ -15,7 +15,7 @@ Public Class DklTests
                     got = String.Join("|", {tu.ToString("yyyy-MM-dd"), den.ToString("yyyy-MM-dd"), seri, hd, phieu, nvLap, nvKD, hang, kho, bFind, tel, tenKH, maKH})
                 End Sub
         If TypeOf f Is S04F_DKL_HoaDonBanLe Then AddHandler CType(f, S04F_DKL_HoaDonBanLe).aaEventFinding, h Else AddHandler CType(f, S04F_DKL_HoaDonBanSi).aaEventFinding, h
-        P9.OnDialog(Sub(d) answer(d))
+        OnDialog(Sub(d) answer(d))
         f.ShowDialog()
         Return got
     End Function
@@ -30,9 +30,9 @@ Public Class DklTests
                                                     Dim c = Function(n As String) d.Controls.Find(n, True)(0)
                                                     Assert.Equal({"", ""}, {c("cboKhoHang").aaValueCode, c("cboMaNVLap").aaValueCode})
                                                     c("txtSoSerial").aaText = "AA" : c("txtSoHoaDon").aaText = "12" : c("txtSoPhieu").aaText = "HS9"
-                                                    P9.Pick(c("cboMaNVLap"), "NV01") : P9.Pick(c("cboMaNVKD"), "NV02") : P9.Pick(c("cboKhoHang"), "KBH")
+                                                    Pick(c("cboMaNVLap"), "NV01") : Pick(c("cboMaNVKD"), "NV02") : Pick(c("cboKhoHang"), "KBH")
                                                     c("txtMaHang").aaText = "CF01" : c("txtDienThoai").aaText = "09" : c("txtTenKH").aaText = "Khách"
-                                                    P9.Pick(c("cboMaKH"), "KhachLe")
+                                                    Pick(c("cboMaKH"), "KhachLe")
                                                     Raise(d, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.N))
                                                 End Sub)
                        NoMessages()

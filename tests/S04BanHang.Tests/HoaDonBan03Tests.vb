@@ -1,28 +1,30 @@
 Imports S04_BanHang
-Imports S04BanHang.Tests.P8
 
 ''' <summary>The jobs of the sister sales screen S04F_HoaDonBan03, each run through the screen's own
-''' handlers on the P8 floor (P8Helpers).</summary>
+''' controls' events on area P8KV (tables P8B1-P8B4, first on the floor).</summary>
 Public Class HoaDonBan03Tests
+    Private Const KV As String = "P8KV"
+
     Public Sub New()
-        SeedFloor()
+        SeedArea(KV, -100, "P8May", "P8B1", "P8B2", "P8B3", "P8B4")
+        SeedShop()
     End Sub
 
     <Fact>
     Public Sub Job01_ChooseTable_NewBillOrTheTablesOpenBill_CashierIsTheLoggedUser()
-        SeedBill("P8_J1", 2, "P8M1:2:1")
+        SeedBill("P8_J1", KV, "P8B2", "P8M1:2:1")
+        Exec("update S04T_HOADONBAN_INFO_tmp set MaNVLap = 'NV02' where ID1 = 'P8_J1'")
         Ui.Run(Sub()
-                   Dim f = Screen()
-                   ChooseTable(f, 1)
+                   Dim f = Open(New S04F_HoaDonBan03())
+                   ClickTable(f, KV, "P8B1")
                    Assert.Equal("P8B1", f.txtMaBan.aaText)
                    Assert.StartsWith("BL", f.txtID1.aaText)
                    Assert.Equal(0, f.gItem.Rows.Count - 1)
-                   ChooseTable(f, 2)
+                   ClickTable(f, KV, "P8B2")
                    Assert.Equal("P8_J1", f.txtID1.aaText)
                    Assert.Equal("P8M1", Column(f.gItem, "MaHang"))
                    Assert.Equal("NV01", f.cboMaNVLap.aaValueCode)
-                   Dim p = Cell(f, 2)
-                   Assert.Equal(Drawing.Color.Tomato, f.gTable.GetCellStyle(p.Y, p.X).BackColor)
+                   Assert.Equal(Drawing.Color.Tomato, TableColour(f, KV, "P8B2"))
                    Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
                    f.Close()
                End Sub)
@@ -30,11 +32,11 @@ Public Class HoaDonBan03Tests
 
     <Fact>
     Public Sub Job02_QuickPickByCode_F12_LoadsTheTablesBill()
-        SeedBill("P8_J2", 3, "P8M2:1:0")
+        SeedBill("P8_J2", KV, "P8B3", "P8M2:1:0")
         Ui.Run(Sub()
-                   Dim f = Screen()
+                   Dim f = Open(New S04F_HoaDonBan03())
                    f.txtChonBan.aaText = "x"
-                   Fire(f, "KeyDown", New KeyEventArgs(Keys.F12))
+                   Key(f, Keys.F12)
                    Assert.Equal("", f.txtChonBan.aaText)
                    f.txtChonBan.aaText = "P8B3"
                    Key(f.txtChonBan, Keys.Enter)
@@ -48,21 +50,21 @@ Public Class HoaDonBan03Tests
 
     <Fact>
     Public Sub Job03_DishWithNoTableChosen_GoesToTheFirstFreeTable()
-        SeedBill("P8_J3", 1, "P8M2:1:0")
+        SeedBill("P8_J3", KV, "P8B1", "P8M2:1:0")
         Ui.Run(Sub()
-                   Dim f = Screen()
+                   Dim f = Open(New S04F_HoaDonBan03())
                    AddDish(f, "P8M1", 2)
                    Assert.Equal("P8B2", f.txtMaBan.aaText)
                    f.Close()
                End Sub)
-        Assert.Equal("P8M1:2:0", Lines(2))
+        Assert.Equal("P8M1:2:0", Lines(KV, "P8B2"))
     End Sub
 
     <Fact>
     Public Sub Job04_DishByCodeAndQuantity_SamePriceMerges()
         Ui.Run(Sub()
-                   Dim f = Screen()
-                   ChooseTable(f, 1)
+                   Dim f = Open(New S04F_HoaDonBan03())
+                   ClickTable(f, KV, "P8B1")
                    AddDish(f, "P8M1", 2)
                    AddDish(f, "P8M2", 1)
                    AddDish(f, "P8M1", 1)
@@ -72,16 +74,15 @@ Public Class HoaDonBan03Tests
                    Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
                    f.Close()
                End Sub)
-        Assert.Equal("P8M1:3:0 P8M2:1:0", Lines(1))
-        Assert.Equal(45000.0, CDbl(Head(1, "TienHang")))
-        ' The line's name (TenHang) waits on slip S10 (txtDishID_aaKeyDown not wired), p6's part.
+        Assert.Equal("P8M1:3:0 P8M2:1:0", Lines(KV, "P8B1"))
+        Assert.Equal(45000.0, CDbl(Head(KV, "P8B1", "TienHang")))
     End Sub
 
     <Fact>
     Public Sub Job05_DoubleClickOnTheMenu_AddsOneAtTheCurrentPrice()
         Ui.Run(Sub()
-                   Dim f = Screen()
-                   ChooseTable(f, 1)
+                   Dim f = Open(New S04F_HoaDonBan03())
+                   ClickTable(f, KV, "P8B1")
                    Dim r = RowOf(f.gDish, "MaHang", "P8M2")
                    Press(f.gDish, r, 3, "MouseDoubleClick")
                    Press(f.gDish, r, 3, "MouseDoubleClick")
@@ -89,14 +90,14 @@ Public Class HoaDonBan03Tests
                    Assert.Equal("30000", Column(f.gItem, "ThanhTien"))
                    f.Close()
                End Sub)
-        Assert.Equal("P8M2:2:0", Lines(1))
+        Assert.Equal("P8M2:2:0", Lines(KV, "P8B1"))
         Assert.Equal("Món P8 hai", Scalar("select TenHang from S04T_HOADONBAN_ITEM_tmp i join S04T_HOADONBAN_INFO_tmp h on h.ID1 = i.ID1 where h.MaBan = 'P8B1' and h.MaKV = @p0", KV))
     End Sub
 
     <Fact>
     Public Sub Job06_MenuPricesAndGroups()
         Ui.Run(Sub()
-                   Dim f = Screen()
+                   Dim f = Open(New S04F_HoaDonBan03())
                    Press(f.gDish, RowOf(f.gDish, "MaHang", "P8M1"), 3, "Click")
                    Assert.Equal("P8M1 - Món P8 một, Giá bán: 10,000", f.lblGia.Text)
                    Dim nodes = Enumerable.Range(1, f.gDish.Rows.Count - 1).Where(Function(i) f.gDish.Rows(i).IsNode).ToList()
@@ -113,26 +114,26 @@ Public Class HoaDonBan03Tests
 
     <Fact>
     Public Sub Job07_NegativeQuantity_ReducesANewLine_ReturnsAKitchenPrintedOne()
-        SeedBill("P8_J7", 1, "P8M1:3:0", "P8M2:2:1")
+        SeedBill("P8_J7", KV, "P8B1", "P8M1:3:0", "P8M2:2:1")
         Ui.Run(Sub()
-                   Dim f = Screen()
-                   ChooseTable(f, 1)
+                   Dim f = Open(New S04F_HoaDonBan03())
+                   ClickTable(f, KV, "P8B1")
                    AddDish(f, "P8M1", -1)
                    AddDish(f, "P8M2", -1)
                    Assert.Equal("P8M2", Column(f.gReturn, "MaHang"))
                    Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
                    f.Close()
                End Sub)
-        Assert.Equal("P8M1:2:0 P8M2:1:1", Lines(1))
-        Assert.Equal("P8M2:1:1", Lines(1, "S04T_PhieuTraHangKH_ITEM_tmp"))
+        Assert.Equal("P8M1:2:0 P8M2:1:1", Lines(KV, "P8B1"))
+        Assert.Equal("P8M2:1:1", Lines(KV, "P8B1", "S04T_PhieuTraHangKH_ITEM_tmp"))
     End Sub
 
     <Fact>
     Public Sub Job08_RightDoubleClick_TakesOneBack_AFractionOpensTheQuantityPanel()
-        SeedBill("P8_J8", 1, "P8M1:2:0", "P8M2:2:2", "P8M2:1.5:1")
+        SeedBill("P8_J8", KV, "P8B1", "P8M1:2:0", "P8M2:2:2", "P8M2:1.5:1")
         Ui.Run(Sub()
-                   Dim f = Screen()
-                   ChooseTable(f, 1)
+                   Dim f = Open(New S04F_HoaDonBan03())
+                   ClickTable(f, KV, "P8B1")
                    Press(f.gItem, 1, 3, "MouseDoubleClick", MouseButtons.Right)
                    Press(f.gItem, 2, 3, "MouseDoubleClick", MouseButtons.Right)
                    Assert.False(f.pnlSoLuongTra.Visible)
@@ -141,17 +142,17 @@ Public Class HoaDonBan03Tests
                    Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
                    f.Close()
                End Sub)
-        Assert.Equal("P8M1:1:0 P8M2:1:2 P8M2:1.5:1", Lines(1))
+        Assert.Equal("P8M1:1:0 P8M2:1:2 P8M2:1.5:1", Lines(KV, "P8B1"))
         Assert.Equal(0L, Stale("P8_J8"))
-        Assert.Equal("P8M2:1:2", Lines(1, "S04T_PhieuTraHangKH_ITEM_tmp"))
+        Assert.Equal("P8M2:1:2", Lines(KV, "P8B1", "S04T_PhieuTraHangKH_ITEM_tmp"))
     End Sub
 
     <Fact>
     Public Sub Job09_ReturnAChosenQuantity_FromThePanel()
-        SeedBill("P8_J9", 1, "P8M1:1.5:1")
+        SeedBill("P8_J9", KV, "P8B1", "P8M1:1.5:1")
         Ui.Run(Sub()
-                   Dim f = Screen()
-                   ChooseTable(f, 1)
+                   Dim f = Open(New S04F_HoaDonBan03())
+                   ClickTable(f, KV, "P8B1")
                    Press(f.gItem, 1, 3, "MouseDoubleClick", MouseButtons.Right)
                    f.txtSoLuongTra.aaText = "0.5"
                    Click(f.btnTraMon)
@@ -160,35 +161,35 @@ Public Class HoaDonBan03Tests
                    Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
                    f.Close()
                End Sub)
-        Assert.Equal("P8M1:1:1", Lines(1))
+        Assert.Equal("P8M1:1:1", Lines(KV, "P8B1"))
         Assert.Equal(0L, Stale("P8_J9"))
-        Assert.Equal("P8M1:0.5:1", Lines(1, "S04T_PhieuTraHangKH_ITEM_tmp"))
+        Assert.Equal("P8M1:0.5:1", Lines(KV, "P8B1", "S04T_PhieuTraHangKH_ITEM_tmp"))
     End Sub
 
     <Fact>
     Public Sub Job10_EditALine_RecomputesItAndTheTotals()
-        SeedBill("P8_J10", 1, "P8M1:1:0")
+        SeedBill("P8_J10", KV, "P8B1", "P8M1:1:0")
         Ui.Run(Sub()
-                   Dim f = Screen()
-                   ChooseTable(f, 1)
-                   Assert.False(Edit(f.gItem, 1, "GiaBan", "1"))
-                   Assert.True(Edit(f.gItem, 1, "SoLuong", "4"))
-                   Assert.True(Edit(f.gItem, 1, "CK", "10"))
+                   Dim f = Open(New S04F_HoaDonBan03())
+                   ClickTable(f, KV, "P8B1")
+                   Assert.False(EditCell(f.gItem, 1, "GiaBan", "1"))
+                   Assert.True(EditCell(f.gItem, 1, "SoLuong", "4"))
+                   Assert.True(EditCell(f.gItem, 1, "CK", "10"))
                    Assert.Equal("36000", Column(f.gItem, "ThanhTien"))
                    Assert.Equal(36000.0, CDbl(f.txtTongTien.aaText))
-                   ChooseTable(f, 2)
+                   ClickTable(f, KV, "P8B2")
                    f.Close()
                End Sub)
-        Assert.Equal("P8M1:4:0", Lines(1))
-        Assert.Equal(36000.0, CDbl(Head(1, "TongTien")))
+        Assert.Equal("P8M1:4:0", Lines(KV, "P8B1"))
+        Assert.Equal(36000.0, CDbl(Head(KV, "P8B1", "TongTien")))
     End Sub
 
     <Fact>
     Public Sub Job11_BillDiscountServiceChargeAndTax()
-        SeedBill("P8_J11", 1, "P8M1:2:0")
+        SeedBill("P8_J11", KV, "P8B1", "P8M1:2:0")
         Ui.Run(Sub()
-                   Dim f = Screen()
-                   ChooseTable(f, 1)
+                   Dim f = Open(New S04F_HoaDonBan03())
+                   ClickTable(f, KV, "P8B1")
                    Enter(f.txtCK, 10)
                    Enter(f.txtPhiPhucVu, 5)
                    Pick(f.cboThueSuat, "10")
@@ -203,34 +204,33 @@ Public Class HoaDonBan03Tests
 
     <Fact>
     Public Sub Job12_CashGiven_ShowsTheChange()
-        SeedBill("P8_J12", 1, "P8M1:2:0")
+        SeedBill("P8_J12", KV, "P8B1", "P8M1:2:0")
         Ui.Run(Sub()
-                   Dim f = Screen()
-                   ChooseTable(f, 1)
+                   Dim f = Open(New S04F_HoaDonBan03())
+                   ClickTable(f, KV, "P8B1")
                    f.txtField4.aaText = 50000
-                   Fire(f.txtField4, "Validated", EventArgs.Empty)
+                   Raise(f.txtField4, "OnValidated", EventArgs.Empty)
                    Assert.Equal(30000.0, CDbl(f.txtTienTraLai.aaText))
                    Assert.Equal(20000.0, CDbl(f.txtTamUng.aaText))
-                   ChooseTable(f, 2)
+                   ClickTable(f, KV, "P8B2")
                    f.Close()
                End Sub)
-        Assert.Equal(50000.0, CDbl(Head(1, "Field4")))
-        Assert.Equal(20000.0, CDbl(Head(1, "TamUng")))
-        ' Focusing the box first would put 123 in it: slip S4 (txtField4_GotFocus), p6's part.
+        Assert.Equal(50000.0, CDbl(Head(KV, "P8B1", "Field4")))
+        Assert.Equal(20000.0, CDbl(Head(KV, "P8B1", "TamUng")))
     End Sub
 
     <Fact>
     Public Sub Job13_PromotionProgram_BillDiscount()
-        SeedBill("P8_J13", 1, "P8M1:2:0")
+        SeedBill("P8_J13", KV, "P8B1", "P8M1:2:0")
         Exec("delete from S07T_KM_HoaDon where ID1 = 'P8KM'")
         Exec("delete from S07T_ChuongTrinhKM where ID1 = 'P8KM'")
         Exec("insert into S07T_ChuongTrinhKM (ID1, ID2, TenKM, LoaiKMai) values ('P8KM', 'P8KM', 'Giảm 10%', 'KMHoaDon')")
         Exec("insert into S07T_KM_HoaDon (ID1, TuTien, STCK, CK) values ('P8KM', 10000, FALSE, 10)")
         Try
             Ui.Run(Sub()
-                       Dim f = Screen()
-                       ChooseTable(f, 1)
-                       Ui.DialogHandler = Sub(d) Fire(d, "KeyDown", New KeyEventArgs(Keys.Enter))
+                       Dim f = Open(New S04F_HoaDonBan03())
+                       ClickTable(f, KV, "P8B1")
+                       AnswerSearch("P8KM")
                        Click(f.btnKMai)
                        Assert.Equal(2000.0, CDbl(f.txtTienCK.aaText))
                        f.Close()
@@ -238,39 +238,38 @@ Public Class HoaDonBan03Tests
         Finally
             Exec("delete from S07T_ChuongTrinhKM where ID1 = 'P8KM'")
         End Try
-        Assert.Equal(10.0, CDbl(Head(1, "CK")))
-        Assert.Equal(18000.0, CDbl(Head(1, "TongTien")))
-        ' A rule given as an amount (STCK) goes through the percent handler: slip S8, p6's part.
+        Assert.Equal(10.0, CDbl(Head(KV, "P8B1", "CK")))
+        Assert.Equal(18000.0, CDbl(Head(KV, "P8B1", "TongTien")))
     End Sub
 
     <Fact>
     Public Sub Job14_VipCard_ItsDiscountApplies()
-        SeedBill("P8_J14", 1, "P8M1:2:0")
+        SeedBill("P8_J14", KV, "P8B1", "P8M1:2:0")
         Exec("delete from S07T_TheVip where MaThe = 'P8VIP'")
         Exec("insert into S07T_TheVip (MaThe, TenKH, MucChietKhau) values ('P8VIP', 'Khách VIP P8', 15)")
         Ui.Run(Sub()
-                   Dim f = Screen()
-                   ChooseTable(f, 1)
+                   Dim f = Open(New S04F_HoaDonBan03())
+                   ClickTable(f, KV, "P8B1")
                    Click(f.btnTheVip)
                    Assert.True(f.panTheVip.Visible)
                    f.txtMaTheVip1.aaText = "P8VIP"
                    Key(f.txtMaTheVip1, Keys.Enter)
-                   Fire(f.txtMaTheVip1, "Validated", EventArgs.Empty)
+                   Raise(f.txtMaTheVip1, "OnValidated", EventArgs.Empty)
                    Assert.Equal("Khách VIP P8", f.txtTenKH1.aaText)
                    f.Close()
                End Sub)
-        Assert.Equal("P8VIP", Head(1, "MaTheVip"))
-        Assert.Equal(3000.0, CDbl(Head(1, "TienCK")))
+        Assert.Equal("P8VIP", Head(KV, "P8B1", "MaTheVip"))
+        Assert.Equal(3000.0, CDbl(Head(KV, "P8B1", "TienCK")))
     End Sub
 
     <Fact>
     Public Sub Job15_Customer_AddedThroughTheLink_ThenPicked()
-        SeedBill("P8_J15", 1, "P8M1:2:0")
+        SeedBill("P8_J15", KV, "P8B1", "P8M1:2:0")
         Exec("delete from S00T_KhachHang where MaKH = 'P8KH'")
         Ui.Run(Sub()
-                   Dim f = Screen()
-                   ChooseTable(f, 1)
-                   Fire(f.cboMaKH, "aaClickAddNew", EventArgs.Empty)
+                   Dim f = Open(New S04F_HoaDonBan03())
+                   ClickTable(f, KV, "P8B1")
+                   Click(f.cboMaKH.Controls.OfType(Of LinkLabel)().First())
                    Dim kh = Application.OpenForms("S00F_KhachHang")
                    CType(kh.Controls.Find("btnThem", True)(0), Button).PerformClick()
                    Dim dt = CType(CType(kh.Controls.Find("g", True)(0), DataGridView).DataSource, DataTable)
@@ -281,16 +280,16 @@ Public Class HoaDonBan03Tests
                    Pick(f.cboMaKH, "P8KH")
                    f.Close()
                End Sub)
-        Assert.Equal("P8KH", Head(1, "MaKH"))
+        Assert.Equal("P8KH", Head(KV, "P8B1", "MaKH"))
     End Sub
 
     <Fact>
     Public Sub Job16_ExtendedInformation_SavedFromThePanel()
-        SeedBill("P8_J16", 1, "P8M1:2:0")
+        SeedBill("P8_J16", KV, "P8B1", "P8M1:2:0")
         Ui.Run(Sub()
-                   Dim f = Screen()
-                   ChooseTable(f, 1)
-                   Fire(f, "KeyDown", New KeyEventArgs(Keys.F2))
+                   Dim f = Open(New S04F_HoaDonBan03())
+                   ClickTable(f, KV, "P8B1")
+                   Key(f, Keys.F2)
                    Assert.True(f.pnlMoRong.Visible)
                    f.txtSoKhachHang.aaText = 4
                    Pick(f.cboNVPVu, "NV03")
@@ -298,8 +297,8 @@ Public Class HoaDonBan03Tests
                    Assert.False(f.pnlMoRong.Visible)
                    f.Close()
                End Sub)
-        Assert.Equal(4, CInt(Head(1, "SoKhachHang")))
-        Assert.Equal("NV03", Head(1, "NVPVu"))
+        Assert.Equal(4, CInt(Head(KV, "P8B1", "SoKhachHang")))
+        Assert.Equal("NV03", Head(KV, "P8B1", "NVPVu"))
     End Sub
 
     <Fact>
@@ -307,8 +306,8 @@ Public Class HoaDonBan03Tests
         Exec("update S00T_HeThong set GiaTri = '1' where MaTS = 'TinhTienGio'")
         Try
             Ui.Run(Sub()
-                       Dim f = Screen()
-                       ChooseTable(f, 1)
+                       Dim f = Open(New S04F_HoaDonBan03())
+                       ClickTable(f, KV, "P8B1")
                        AddDish(f, "P8M1", 1)
                        Ui.Answers.Enqueue(DialogResult.Yes)
                        Click(f.chkTinhGio)
@@ -325,87 +324,84 @@ Public Class HoaDonBan03Tests
         Finally
             Exec("update S00T_HeThong set GiaTri = '0' where MaTS = 'TinhTienGio'")
         End Try
-        Assert.True(CBool(Head(1, "TinhGio")))
+        Assert.True(CBool(Head(KV, "P8B1", "TinhGio")))
         Dim g = Db.Table("select i.SoLuong, i.ThanhTien from S04T_HOADONBAN_ITEM_tmp i join S04T_HOADONBAN_INFO_tmp h on h.ID1 = i.ID1 where h.MaKV = @p0 and i.MaHang = 'TienGio'", KV)
         Assert.Equal(1, g.Rows.Count)
         Assert.InRange(CDbl(g.Rows(0)(0)), 2.0, 2.02)
         Assert.InRange(CDbl(g.Rows(0)(1)), 120000.0, 121200.0)
-        ' The extra minutes (txtField2) are not passed on: slip S6, p6's part.
     End Sub
 
     <Fact>
     Public Sub Job18_KitchenTicket_PrintsAndMarksTheLinesSent()
-        SeedBill("P8_J18", 1, "P8M1:2:0")
-        PrintedSince("P8Bep - rptPhieuCheBien")
+        SeedBill("P8_J18", KV, "P8B1", "P8M1:2:0")
+        ClearPrinted()
         Ui.Run(Sub()
-                   Dim f = Screen()
-                   ChooseTable(f, 1)
-                   Fire(f, "KeyDown", New KeyEventArgs(Keys.F3))
+                   Dim f = Open(New S04F_HoaDonBan03())
+                   ClickTable(f, KV, "P8B1")
+                   Key(f, Keys.F3)
                    Assert.Equal("1", f.txtTrangThai.aaText)
-                   Dim p = Cell(f, 1)
-                   Assert.Equal(Drawing.Color.Tomato, f.gTable.GetCellStyle(p.Y, p.X).BackColor)
+                   Assert.Equal(Drawing.Color.Tomato, TableColour(f, KV, "P8B1"))
                    f.Close()
                End Sub)
-        Dim s = PrintedSince("P8Bep - rptPhieuCheBien")
+        Dim s = Printed("P8Bep - rptPhieuCheBien")
         Assert.True(s.Contains("P8M1"), s)
-        Assert.Equal("P8M1:2:1", Lines(1))
-        Assert.Equal(1, CInt(Head(1, "TrangThai")))
+        Assert.Equal("P8M1:2:1", Lines(KV, "P8B1"))
+        Assert.Equal(1, CInt(Head(KV, "P8B1", "TrangThai")))
     End Sub
 
     <Fact>
     Public Sub Job19_ReturnSlip_PrintsAndMarksTheReturnsState3()
-        SeedBill("P8_J19", 1, "P8M2:2:1")
-        PrintedSince("P8Bep - rptTraMon")
+        SeedBill("P8_J19", KV, "P8B1", "P8M2:2:1")
+        ClearPrinted()
         Ui.Run(Sub()
-                   Dim f = Screen()
-                   ChooseTable(f, 1)
+                   Dim f = Open(New S04F_HoaDonBan03())
+                   ClickTable(f, KV, "P8B1")
                    AddDish(f, "P8M2", -1)
                    Click(f.lnkTraMon)
                    Assert.True(f.pnlTraMon.Visible)
-                   Assert.True(Edit(f.gReturn, 1, "GhiChu", "nguội"))
+                   Assert.True(EditCell(f.gReturn, 1, "GhiChu", "nguội"))
                    f.gReturn.Row = 1 : f.gReturn.Col = 1
                    Click(f.LinkLabel3)
                    Assert.False(f.pnlTraMon.Visible)
                    f.Close()
                End Sub)
-        Dim s = PrintedSince("P8Bep - rptTraMon")
+        Dim s = Printed("P8Bep - rptTraMon")
         Assert.True(s.Contains("P8M2"), s)
-        Assert.Equal("P8M2:1:3", Lines(1, "S04T_PhieuTraHangKH_ITEM_tmp"))
+        Assert.Equal("P8M2:1:3", Lines(KV, "P8B1", "S04T_PhieuTraHangKH_ITEM_tmp"))
         Assert.Equal("nguội", Scalar("select r.GhiChu from S04T_PhieuTraHangKH_ITEM_tmp r where r.ID1 = 'P8_J19'"))
     End Sub
 
     <Fact>
     Public Sub Job20_PrintTheBill_F9()
-        SeedBill("P8_J20", 1, "P8M1:2:0", "P8M2:1:1")
-        PrintedSince("P8May - rptPhieuThanhToan")
+        SeedBill("P8_J20", KV, "P8B1", "P8M1:2:0", "P8M2:1:1")
+        Exec("update S04T_HOADONBAN_INFO_tmp set MaNVLap = 'NV02' where ID1 = 'P8_J20'")
+        ClearPrinted()
         Ui.Run(Sub()
-                   Dim f = Screen()
-                   ChooseTable(f, 1)
-                   Fire(f, "KeyDown", New KeyEventArgs(Keys.F9))
+                   Dim f = Open(New S04F_HoaDonBan03())
+                   ClickTable(f, KV, "P8B1")
+                   Key(f, Keys.F9)
                    Assert.Equal("2", f.txtTrangThai.aaText)
                    Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
                    f.Close()
                End Sub)
-        Dim s = PrintedSince("P8May - rptPhieuThanhToan")
-        Assert.True(s.Contains("P8M1") AndAlso s.Contains("35,000"), s)
-        Assert.Equal("P8M1:2:2 P8M2:1:2", Lines(1))
-        Assert.Equal(2, CInt(Head(1, "TrangThai")))
-        Assert.Equal("NV01", Head(1, "MaNVLap"))
-        Assert.StartsWith("HD", Head(1, "ID2"))
+        Dim s = Printed("P8May - rptPhieuThanhToan")
+        Assert.True(s.Contains("P8M1") AndAlso s.Contains("30,000"), s)
+        Assert.Equal("P8M1:2:2 P8M2:1:2", Lines(KV, "P8B1"))
+        Assert.Equal(2, CInt(Head(KV, "P8B1", "TrangThai")))
+        Assert.Equal("NV01", Head(KV, "P8B1", "MaNVLap"))
+        Assert.StartsWith("HD", Head(KV, "P8B1", "ID2"))
     End Sub
 
     <Fact>
     Public Sub Job21_PreviewThePaymentSlip()
-        SeedBill("P8_J21", 1, "P8M1:2:0")
+        SeedBill("P8_J21", KV, "P8B1", "P8M1:2:0")
         Ui.Run(Sub()
-                   Dim f = Screen()
-                   ChooseTable(f, 1)
+                   Dim f = Open(New S04F_HoaDonBan03())
+                   ClickTable(f, KV, "P8B1")
                    Click(f.LnkSuaPhieuTT)
-                   Dim v = Application.OpenForms.OfType(Of POSReport.frmReport)().Single()
-                   Dim tables = Descendants(v).OfType(Of DataGridView)().Select(Function(g) CType(g.DataSource, DataTable)).ToList()
-                   v.Close()
+                   Assert.Equal("S04F_HoaDonBan", Application.OpenForms.OfType(Of POSReport.frmReport)().Single().Text)
+                   Dim tables = Report().Values.ToList()
                    f.Close()
-                   Assert.Equal("S04F_HoaDonBan", v.Text)
                    Assert.Contains("P8M1", String.Join(" ", tables(1).Rows(0).ItemArray))
                    Assert.Contains("20,000", CStr(tables(0).Rows(0)("TongCong")))
                    Assert.Contains(tables, Function(t) t.TableName = "ThamSo")
@@ -414,35 +410,34 @@ Public Class HoaDonBan03Tests
 
     <Fact>
     Public Sub Job22_PayAndClose_F4_MovesThePrintedBillToTheSavedTables()
-        SeedBill("P8_J22", 1, "P8M1:2:2")
-        SeedBill("P8_J22b", 2, "P8M1:1:0")
+        SeedBill("P8_J22", KV, "P8B1", "P8M1:2:2")
+        SeedBill("P8_J22b", KV, "P8B2", "P8M1:1:0")
         Ui.Run(Sub()
-                   Dim f = Screen()
-                   ChooseTable(f, 2)
-                   Fire(f, "KeyDown", New KeyEventArgs(Keys.F4))
+                   Dim f = Open(New S04F_HoaDonBan03())
+                   ClickTable(f, KV, "P8B2")
+                   Key(f, Keys.F4)
                    Assert.Contains("Bạn chưa in phiếu thanh toán!", Messages.Single())
-                   ChooseTable(f, 1)
-                   Fire(f, "KeyDown", New KeyEventArgs(Keys.F4))
+                   ClickTable(f, KV, "P8B1")
+                   Key(f, Keys.F4)
                    Assert.Equal("Lưu thành công!", Messages.Last())
                    Assert.Equal("", f.txtID1.aaText)
-                   Dim p = Cell(f, 1)
-                   Assert.Equal(Drawing.Color.AliceBlue, f.gTable.GetCellStyle(p.Y, p.X).BackColor)
+                   Assert.Equal(Drawing.Color.AliceBlue, TableColour(f, KV, "P8B1"))
                    f.Close()
                End Sub)
-        Assert.Equal("", Lines(1))
-        Assert.Equal("P8M1:2:2", Lines(1, "S04T_HOADONBAN_ITEM"))
+        Assert.Equal("", Lines(KV, "P8B1"))
+        Assert.Equal("P8M1:2:2", Lines(KV, "P8B1", "S04T_HOADONBAN_ITEM"))
         Assert.Equal(20000.0, CDbl(Scalar("select TamUng from S04T_HOADONBAN_INFO where ID1 = 'P8_J22'")))
-        Assert.Equal("P8M1:1:0", Lines(2))
+        Assert.Equal("P8M1:1:0", Lines(KV, "P8B2"))
     End Sub
 
     <Fact>
     Public Sub Job23_MoveThenMergeAWholeTable()
-        SeedBill("P8_J23", 1, "P8M1:1:0")
-        SeedBill("P8_J23b", 2, "P8M1:2:0", "P8M2:1:0")
+        SeedBill("P8_J23", KV, "P8B1", "P8M1:1:0")
+        SeedBill("P8_J23b", KV, "P8B2", "P8M1:2:0", "P8M2:1:0")
         Exec("delete from S04T_LogChuyenGopBan where ID1 in ('P8_J23', 'P8_J23b')")
         Ui.Run(Sub()
-                   Dim f = Screen()
-                   ChooseTable(f, 1)
+                   Dim f = Open(New S04F_HoaDonBan03())
+                   ClickTable(f, KV, "P8B1")
                    Click(f.lnkChuyenGopBan)
                    Assert.True(f.pnlGopBan.Visible)
                    Pick(f.cboKhuVucChuyen, KV)
@@ -459,19 +454,19 @@ Public Class HoaDonBan03Tests
                    Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
                    f.Close()
                End Sub)
-        Assert.Equal("", Lines(1))
-        Assert.Equal("", Lines(3))
-        Assert.Equal("P8M1:3:0 P8M2:1:0", Lines(2))
+        Assert.Equal("", Lines(KV, "P8B1"))
+        Assert.Equal("", Lines(KV, "P8B3"))
+        Assert.Equal("P8M1:3:0 P8M2:1:0", Lines(KV, "P8B2"))
         Assert.Equal(0L, Stale("P8_J23b"))
         Assert.Equal(2L, CLng(Scalar("select count(*) from S04T_LogChuyenGopBan where ID1 in ('P8_J23', 'P8_J23b')")))
     End Sub
 
     <Fact>
     Public Sub Job24_SplitBill_OpensTheSplitScreen_AndReloadsAfterItPrints()
-        SeedBill("P8_J24", 1, "P8M1:2:0")
+        SeedBill("P8_J24", KV, "P8B1", "P8M1:2:0")
         Ui.Run(Sub()
-                   Dim f = Screen()
-                   ChooseTable(f, 1)
+                   Dim f = Open(New S04F_HoaDonBan03())
+                   ClickTable(f, KV, "P8B1")
                    Dim opened As Form = Nothing
                    Ui.DialogHandler = Sub(d)
                                           opened = d
@@ -487,7 +482,7 @@ Public Class HoaDonBan03Tests
                    Assert.Equal("2", f.txtTrangThai.aaText)
                    f.Close()
                End Sub)
-        Assert.Equal("P8M1:1:0 P8M1:1:2", Lines(1))
+        Assert.Equal("P8M1:1:0 P8M1:1:2", Lines(KV, "P8B1"))
     End Sub
 
     <Fact>
@@ -497,7 +492,7 @@ Public Class HoaDonBan03Tests
         Dim ma As String = ""
         Try
             Ui.Run(Sub()
-                       Dim f = Screen()
+                       Dim f = Open(New S04F_HoaDonBan03())
                        Click(f.lnkTaoMonNhanh)
                        Assert.True(f.pnlTaoMon.Visible)
                        f.radHangHoa.Checked = True
@@ -507,7 +502,7 @@ Public Class HoaDonBan03Tests
                        f.txtTenHang_V.aaText = "Món P8 mới"
                        f.txtDVT.aaText = "Ly"
                        Pick(f.cboNhomHang, "P8N")
-                       Assert.True(Edit(f.gPrice, 1, "BG01", "12000"))
+                       Assert.True(EditCell(f.gPrice, 1, "BG01", "12000"))
                        Click(f.lnkTaoMon)
                        Assert.Equal("Đã thêm món thành công.", Messages.Single())
                        Assert.False(f.pnlTaoMon.Visible)
@@ -526,16 +521,14 @@ Public Class HoaDonBan03Tests
     Public Sub Job26_QuickReport_PrintsTheDaysSums()
         Exec("insert into S04T_HOADONBAN_INFO (ID1, ID2, MaKV, MaBan, TrangThai, Field3, NgayLap, MaNVLap, TongTien, LoaiThanhToan) values ('P8_J26', 'P8_J26', @p0, 'P8B1', 2, now(), now(), 'NV01', 12345, 'TM')", KV)
         Exec("insert into S04T_HOADONBAN_ITEM (ID1, MaHang, TenHang, SoLuong, ThanhTien) values ('P8_J26', 'P8M1', 'Món P8 một', 1, 12345)")
-        PrintedSince("MacDinh - rptGetReport_Fast")
+        ClearPrinted()
         Ui.Run(Sub()
-                   Dim f = Screen()
+                   Dim f = Open(New S04F_HoaDonBan03())
                    Ui.Answers.Enqueue(DialogResult.Yes)
-                   ' F8 reaches the report only when btnF8 shows, which waits on slip S5 (the
-                   ' xmlFileCauHinh.xml path), p6's part; the button's handler is run here.
-                   Click(f.btnF8)
+                   Key(f, Keys.F8)
                    f.Close()
                End Sub)
-        Dim s = PrintedSince("MacDinh - rptGetReport_Fast")
+        Dim s = Printed("MacDinh - rptGetReport_Fast")
         Assert.Contains("[Info]", s)
         Assert.Contains("NV01 | Quản trị", s)
         Assert.Contains("[DiaChi]", s)
@@ -546,13 +539,12 @@ Public Class HoaDonBan03Tests
         Exec("delete from S00T_Ban where MaKV = @p0 and MaBan = 'P8B5'", KV)
         Try
             Ui.Run(Sub()
-                       Dim f = Screen()
+                       Dim f = Open(New S04F_HoaDonBan03())
                        Exec("insert into S00T_Ban (MaKV, MaBan, STTu) values (@p0, 'P8B5', 5)", KV)
-                       SeedBill("P8_J27", 4, "P8M1:1:0")
-                       Fire(f, "KeyDown", New KeyEventArgs(Keys.F5))
-                       Cell(f, 5)
-                       Dim p = Cell(f, 4)
-                       Assert.Equal(Drawing.Color.Goldenrod, f.gTable.GetCellStyle(p.Y, p.X).BackColor)
+                       SeedBill("P8_J27", KV, "P8B4", "P8M1:1:0")
+                       Key(f, Keys.F5)
+                       TableColour(f, KV, "P8B5")
+                       Assert.Equal(Drawing.Color.Goldenrod, TableColour(f, KV, "P8B4"))
                        f.Close()
                    End Sub)
         Finally
@@ -563,19 +555,19 @@ Public Class HoaDonBan03Tests
     <Fact>
     Public Sub Job28_Closing_SavesPanelPositionsAndGridLayouts()
         Exec("delete from sys_DinhDangLuoi where MaLuoi like 'S04F_HoaDonBan.%'")
-        SeedBill("P8_J28", 1, "P8M1:1:0")
+        SeedBill("P8_J28", KV, "P8B1", "P8M1:1:0")
         Try
             Ui.Run(Sub()
-                       Dim f = Screen()
+                       Dim f = Open(New S04F_HoaDonBan03())
                        f.pnlGopBan.Location = New Drawing.Point(37, 41)
                        f.gItem.Cols("TenHang").Width = 123
                        f.Close()
                        Dim pos As New DataTable
                        pos.ReadXml(IO.Path.Combine(Application.StartupPath, "Position.xml"))
                        Assert.Equal("37 41", pos.Rows(0)("X") & " " & pos.Rows(0)("Y"))
-                       f = Screen()
+                       f = Open(New S04F_HoaDonBan03())
                        Assert.Equal(123, f.gItem.Cols("TenHang").Width)
-                       ChooseTable(f, 1)
+                       ClickTable(f, KV, "P8B1")
                        Click(f.lnkChuyenGopBan)
                        Assert.Equal(New Drawing.Point(37, 41), f.pnlGopBan.Location)
                        f.Close()

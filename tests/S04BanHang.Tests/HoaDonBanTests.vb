@@ -1,5 +1,4 @@
 Imports S04_BanHang
-Imports S04BanHang.Tests.P7
 
 ''' <summary>Jobs 1-13 of the sales screen S04F_HoaDonBan: choosing tables, ordering and the
 ''' amounts of the bill (issue 8).</summary>
@@ -7,11 +6,12 @@ Public Class HoaDonBanTests
     Implements IDisposable
 
     Public Sub New()
-        SeedFloor()
+        SeedArea("P7KV", 99, "P7QuayThu", "P7T1", "P7T2", "P7T3")
+        SeedShop()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        ClearFloor()
+        Defaults()
     End Sub
 
     Private Shared Function OpenBill(ByVal maBan As String) As DataRow
@@ -21,18 +21,18 @@ Public Class HoaDonBanTests
 
     <Fact>
     Public Sub Job01_ChoosingATableStartsOrLoadsItsBill()
-        SeedBill("P7_J1", "P7T2", "CF01")
+        SeedBill("P7_J1", "P7KV", "P7T2", "CF01")
         Setting("TinhTienGio", "1") : Setting("TinhGioKhiChonBan", "1")
         Ui.Run(Sub()
-                   Dim f = Hdb()
+                   Dim f = Open(New S04F_HoaDonBan())
                    Answers.Enqueue(DialogResult.Yes)
-                   ClickTable(f, "P7T1")
+                   ClickTable(f, "P7KV", "P7T1")
                    Assert.Equal("Bạn có muốn tính giờ cho bàn vừa chọn?", String.Join(" | ", Messages))
                    Dim h = OpenBill("P7T1")
                    Assert.True(CBool(h("TinhGio")))
                    Assert.Equal(f.txtID1.aaText, h("ID1"))
                    Messages.Clear()
-                   ClickTable(f, "P7T2")
+                   ClickTable(f, "P7KV", "P7T2")
                    NoMessages()
                    Assert.Equal("P7_J1", f.txtID1.aaText)
                    Assert.Equal("CF01", Items(f).Rows.Cast(Of DataRow).Single()("MaHang"))
@@ -42,19 +42,13 @@ Public Class HoaDonBanTests
 
     <Fact>
     Public Sub Job02_QuickPickATableByItsCode()
-        SeedBill("P7_J2", "P7T2", "CF01")
+        SeedBill("P7_J2", "P7KV", "P7T2", "CF01")
         Ui.Run(Sub()
-                   Dim f = Hdb()
-                   Dim pick = Sub(code As String)
-                                  Dim tb = f.txtChonBan.Controls.OfType(Of TextBox)().First()
-                                  tb.Focus()
-                                  tb.Text = code
-                                  Press(f.txtChonBan, Keys.Enter)
-                              End Sub
-                   pick("P7T2")
+                   Dim f = Open(New S04F_HoaDonBan())
+                   TypeIn(f.txtChonBan, "P7T2")
                    Assert.Equal("P7_J2", f.txtID1.aaText)
                    Assert.Equal(1, Items(f).Rows.Count)
-                   pick("P7T3")
+                   TypeIn(f.txtChonBan, "P7T3")
                    Assert.Equal({"P7KV", "P7T3", 0}, {f.txtMaKV.aaText, f.txtMaBan.aaText, Items(f).Rows.Count})
                    AddDish(f, "NC01", 1)
                    NoMessages()
@@ -70,7 +64,7 @@ Public Class HoaDonBanTests
         Dim id1 = ""
         Try
             Ui.Run(Sub()
-                       Dim f = Hdb()
+                       Dim f = Open(New S04F_HoaDonBan())
                        AddDish(f, "CF02", 1)
                        NoMessages()
                        id1 = f.txtID1.aaText
@@ -85,7 +79,7 @@ Public Class HoaDonBanTests
         End Try
         Setting("ChonBanMacDinh", "0")
         Ui.Run(Sub()
-                   Dim f = Hdb()
+                   Dim f = Open(New S04F_HoaDonBan())
                    AddDish(f, "CF02", 1)
                    Assert.Equal("Bạn chưa chọn bàn, nhấp chuột vào bàn để chọn!", String.Join(" | ", Messages))
                    Assert.Equal({"", "", 0}, {f.txtMaKV.aaText, f.txtMaBan.aaText, Items(f).Rows.Count})
@@ -96,8 +90,8 @@ Public Class HoaDonBanTests
     <Fact>
     Public Sub Job04_AddingADishByCodeSavesTheDraft()
         Ui.Run(Sub()
-                   Dim f = Hdb()
-                   ClickTable(f, "P7T1")
+                   Dim f = Open(New S04F_HoaDonBan())
+                   ClickTable(f, "P7KV", "P7T1")
                    AddDish(f, "CF01", 2)
                    AddDish(f, "CF01", 1)
                    AddDish(f, "P7SET", 1)
@@ -108,24 +102,17 @@ Public Class HoaDonBanTests
                    Assert.Equal("CF01 4 20000 80000 0|P7M1 2 10000 18000 10", String.Join("|", it.Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r("MaHang"), r("SoLuong"), r("GiaBan"), r("ThanhTien"), r("CK")))))
                    Assert.Equal(98000, CDbl(h("TongTien")))
                    Assert.Equal(0, CInt(h("TrangThai")))
-                   Assert.Equal(Drawing.Color.Goldenrod, TableColor(f, "P7T1"))
+                   Assert.Equal(Drawing.Color.Goldenrod, TableColour(f, "P7KV", "P7T1"))
                    f.Close()
                End Sub)
-    End Sub
-
-   Private Shared Sub PickDish(ByVal f As S04F_HoaDonBan, ByVal code As String)
-        For r = f.gDish.Rows.Fixed To f.gDish.Rows.Count - 1
-            If Not f.gDish.Rows(r).IsNode AndAlso CStr(f.gDish(r, "MaHang") & "") = code Then f.gDish.Row = r : Exit Sub
-        Next
-        Throw New Exception("no dish " & code)
     End Sub
 
     <Fact>
     Public Sub Job05_DoubleClickingADishInTheMenuAddsOne()
         Ui.Run(Sub()
-                   Dim f = Hdb()
-                   ClickTable(f, "P7T1")
-                   PickDish(f, "CF02")
+                   Dim f = Open(New S04F_HoaDonBan())
+                   ClickTable(f, "P7KV", "P7T1")
+                   f.gDish.Row = RowOf(f.gDish, "MaHang", "CF02")
                    Raise(f.gDish, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))
                    Raise(f.gDish, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))
                    NoMessages()
@@ -138,8 +125,8 @@ Public Class HoaDonBanTests
     <Fact>
     Public Sub Job06_BrowsingTheMenuShowsPricesAndFoldsGroups()
         Ui.Run(Sub()
-                   Dim f = Hdb()
-                   PickDish(f, "CF02")
+                   Dim f = Open(New S04F_HoaDonBan())
+                   f.gDish.Row = RowOf(f.gDish, "MaHang", "CF02")
                    Raise(f.gDish, "OnClick", EventArgs.Empty)
                    Assert.Equal("CF02 - Cà phê sữa, Giá bán: " & Format(25000, "#,##0"), f.lblGia.Text)
                    Dim nodes = Enumerable.Range(f.gDish.Rows.Fixed, f.gDish.Rows.Count - f.gDish.Rows.Fixed).Select(Function(r) f.gDish.Rows(r)).Where(Function(r) r.IsNode).ToList()
@@ -161,13 +148,13 @@ Public Class HoaDonBanTests
 
     <Fact>
     Public Sub Job07_ANegativeQuantityTakesDishesBack()
-        SeedBill("P7_J7", "P7T1", "CF01", "MA01")
+        SeedBill("P7_J7", "P7KV", "P7T1", "CF01", "MA01")
         Exec("update S04T_HOADONBAN_ITEM_tmp set SoLuong = 3, TienHang = 30000, ThanhTien = 30000 where ID1 = 'P7_J7' and MaHang = 'CF01'")
         Exec("update S04T_HOADONBAN_ITEM_tmp set TrangThai = 1 where ID1 = 'P7_J7' and MaHang = 'MA01'")
-        SeedBill("P7_J7B", "P7T2", "NC01")
+        SeedBill("P7_J7B", "P7KV", "P7T2", "NC01")
         Ui.Run(Sub()
-                   Dim f = Hdb()
-                   ClickTable(f, "P7T1")
+                   Dim f = Open(New S04F_HoaDonBan())
+                   ClickTable(f, "P7KV", "P7T1")
                    AddDish(f, "CF01", -1)
                    AddDish(f, "CF01", -5)
                    Assert.Equal("Số lượng nhập trả không được lớn hơn số lượng hiện có(Chưa in chế biến & hóa đơn).", String.Join(" | ", Messages))
@@ -185,30 +172,30 @@ Public Class HoaDonBanTests
         Exec("insert into sys_PhanQuyen (UserName, FormName, ControlName, ChoPhep) values ('admin', 'S04F_HoaDonBan', 'LnkTraMonInCheBien', false)")
         Setting("GhiNhanTraMon", "0")
         Ui.Run(Sub()
-                   Dim f = Hdb()
-                   ClickTable(f, "P7T2")
+                   Dim f = Open(New S04F_HoaDonBan())
+                   ClickTable(f, "P7KV", "P7T2")
                    AddDish(f, "NC01", -1)
                    Assert.Equal("User đăng nhập không đủ quyền để trả hàng.", String.Join(" | ", Messages))
                    Exec("update S04T_HOADONBAN_ITEM_tmp set TrangThai = 0 where ID1 = 'P7_J7B'")
-                   ClickTable(f, "P7T2")
+                   ClickTable(f, "P7KV", "P7T2")
                    Messages.Clear()
                    AddDish(f, "NC01", -1)
                    NoMessages()
                    Assert.Equal(0, CInt(Scalar("select count(*) from S04T_HOADONBAN_INFO_tmp where ID1 = 'P7_J7B'")))
                    Assert.Equal("", Returns("P7_J7B"))
-                   Assert.Equal(Drawing.Color.AliceBlue, TableColor(f, "P7T2"))
+                   Assert.Equal(Drawing.Color.AliceBlue, TableColour(f, "P7KV", "P7T2"))
                    f.Close()
                End Sub)
     End Sub
 
     <Fact>
     Public Sub Job08_RightDoubleClickReturnsOneUnit()
-        SeedBill("P7_J8", "P7T1", "CF02")
+        SeedBill("P7_J8", "P7KV", "P7T1", "CF02")
         Exec("update S04T_HOADONBAN_ITEM_tmp set SoLuong = 2, TienHang = 20000, ThanhTien = 20000 where ID1 = 'P7_J8'")
         Ui.Run(Sub()
-                   Dim f = Hdb()
-                   ClickTable(f, "P7T1")
-                   f.gItem.Row = GridRow(f.gItem, "MaHang", "CF02")
+                   Dim f = Open(New S04F_HoaDonBan())
+                   ClickTable(f, "P7KV", "P7T1")
+                   f.gItem.Row = RowOf(f.gItem, "MaHang", "CF02")
                    Raise(f.gItem, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Right, 2, 0, 0, 0))
                    NoMessages()
                    Assert.Equal("CF02 1 10000 0 10000 0", String.Join(" ", SavedItems("P7_J8").Rows(0).ItemArray))
@@ -219,17 +206,17 @@ Public Class HoaDonBanTests
 
     <Fact>
     Public Sub Job08_ReturnRulesForBilledAndPartLines()
-        SeedBill("P7_R8", "P7T1", "CF01", "MA01")
+        SeedBill("P7_R8", "P7KV", "P7T1", "CF01", "MA01")
         Exec("update S04T_HOADONBAN_ITEM_tmp set SoLuong = 0.5, TienHang = 5000, ThanhTien = 5000 where ID1 = 'P7_R8' and MaHang = 'CF01'")
         Exec("update S04T_HOADONBAN_ITEM_tmp set TrangThai = 2 where ID1 = 'P7_R8' and MaHang = 'MA01'")
         Exec("insert into sys_PhanQuyen (UserName, FormName, ControlName, ChoPhep) values ('admin', 'S04F_HoaDonBan', 'btnChoTraMon', false)")
         Dim returnOne = Sub(f As S04F_HoaDonBan, code As String)
-                            f.gItem.Row = GridRow(f.gItem, "MaHang", code)
+                            f.gItem.Row = RowOf(f.gItem, "MaHang", code)
                             Raise(f.gItem, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Right, 2, 0, 0, 0))
                         End Sub
         Ui.Run(Sub()
-                   Dim f = Hdb()
-                   ClickTable(f, "P7T1")
+                   Dim f = Open(New S04F_HoaDonBan())
+                   ClickTable(f, "P7KV", "P7T1")
                    returnOne(f, "MA01")
                    returnOne(f, "CF01")
                    Assert.Equal("User đăng nhập không đủ quyền để trả hàng. | Số lượng nhỏ hơn 1, bạn hãy trả hàng bằng công cụ trả hàng nhanh.", String.Join(" | ", Messages))
@@ -237,8 +224,8 @@ Public Class HoaDonBanTests
                End Sub)
         Exec("delete from sys_PhanQuyen where UserName = 'admin' and FormName = 'S04F_HoaDonBan'")
         Ui.Run(Sub()
-                   Dim f = Hdb()
-                   ClickTable(f, "P7T1")
+                   Dim f = Open(New S04F_HoaDonBan())
+                   ClickTable(f, "P7KV", "P7T1")
                    returnOne(f, "MA01")
                    NoMessages()
                    Assert.Equal("MA01 1 2 1", Returns("P7_R8"))
@@ -249,17 +236,17 @@ Public Class HoaDonBanTests
 
     <Fact>
     Public Sub Job09_EditingAnOrderLineRecomputesItAndLocksByState()
-        SeedBill("P7_J9", "P7T1", "CF01", "MA01")
+        SeedBill("P7_J9", "P7KV", "P7T1", "CF01", "MA01")
         Exec("update S04T_HOADONBAN_ITEM_tmp set TrangThai = 2 where ID1 = 'P7_J9' and MaHang = 'MA01'")
         Ui.Run(Sub()
-                   Dim f = Hdb()
-                   ClickTable(f, "P7T1")
-                   Dim r = GridRow(f.gItem, "MaHang", "CF01")
+                   Dim f = Open(New S04F_HoaDonBan())
+                   ClickTable(f, "P7KV", "P7T1")
+                   Dim r = RowOf(f.gItem, "MaHang", "CF01")
                    Assert.True(EditCell(f.gItem, r, "CK", "10"))
                    Assert.True(EditCell(f.gItem, r, "SoLuong", "3"))
                    Assert.True(EditCell(f.gItem, r, "GhiChu", "ít đá"))
                    Assert.False(EditCell(f.gItem, r, "GiaBan", "5"))
-                   Dim r2 = GridRow(f.gItem, "MaHang", "MA01")
+                   Dim r2 = RowOf(f.gItem, "MaHang", "MA01")
                    Assert.False(EditCell(f.gItem, r2, "SoLuong", "5"))
                    Assert.False(EditCell(f.gItem, r2, "CK", "5"))
                    NoMessages()
@@ -269,16 +256,16 @@ Public Class HoaDonBanTests
                End Sub)
     End Sub
     ''' <summary>Table P7T1 with a bill of 10 x CF01 at 10,000, loaded on the screen.</summary>
-    Private Shared Function Bill100k() As S04F_HoaDonBan
-        SeedBill("P7_AM", "P7T1", "CF01")
+    Friend Shared Function Bill100k() As S04F_HoaDonBan
+        SeedBill("P7_AM", "P7KV", "P7T1", "CF01")
         Exec("update S04T_HOADONBAN_ITEM_tmp set SoLuong = 10, TienHang = 100000, ThanhTien = 100000 where ID1 = 'P7_AM'")
         Exec("update S04T_HOADONBAN_INFO_tmp set TienHang = 100000, TongTien = 100000 where ID1 = 'P7_AM'")
-        Dim f = Hdb()
-        ClickTable(f, "P7T1")
+        Dim f = Open(New S04F_HoaDonBan())
+        ClickTable(f, "P7KV", "P7T1")
         Return f
     End Function
 
-    Private Shared Function Header(ParamArray cols() As String) As String
+    Friend Shared Function Header(ParamArray cols() As String) As String
         Dim r = Db.Table("select " & String.Join(", ", cols) & " from S04T_HOADONBAN_INFO_tmp where ID1 = 'P7_AM'").Rows(0)
         Return String.Join(" ", r.ItemArray.Select(Function(v) CStr(v)))
     End Function
@@ -313,7 +300,7 @@ Public Class HoaDonBanTests
     Public Sub Job12_TaxRate()
         Ui.Run(Sub()
                    Dim f = Bill100k()
-                   Choose(f.cboThueSuat, "10")
+                   Pick(f.cboThueSuat, "10")
                    NoMessages()
                    Assert.Equal("10 10000 110000", Header("ThueSuat", "TienThue", "TongTien"))
                    f.Close()

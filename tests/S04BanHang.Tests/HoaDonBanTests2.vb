@@ -1,5 +1,4 @@
 Imports S04_BanHang
-Imports S04BanHang.Tests.P7
 
 ''' <summary>Jobs 14-22 of the sales screen S04F_HoaDonBan: promotions, VIP card, customer,
 ''' extended information, hourly billing and the prints (issue 8).</summary>
@@ -7,49 +6,27 @@ Public Class HoaDonBanTests2
     Implements IDisposable
 
     Public Sub New()
-        SeedFloor()
+        SeedArea("P7KV", 99, "P7QuayThu", "P7T1", "P7T2", "P7T3")
+        SeedShop()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        ClearFloor()
-    End Sub
-
-    ''' <summary>Table P7T1 with a bill of 10 x CF01 at 10,000, loaded on the screen.</summary>
-    Private Shared Function Bill100k() As S04F_HoaDonBan
-        SeedBill("P7_AM", "P7T1", "CF01")
-        Exec("update S04T_HOADONBAN_ITEM_tmp set SoLuong = 10, TienHang = 100000, ThanhTien = 100000 where ID1 = 'P7_AM'")
-        Exec("update S04T_HOADONBAN_INFO_tmp set TienHang = 100000, TongTien = 100000 where ID1 = 'P7_AM'")
-        Dim f = Hdb()
-        ClickTable(f, "P7T1")
-        Return f
-    End Function
-
-    Private Shared Function Header(ParamArray cols() As String) As String
-        Dim r = Db.Table("select " & String.Join(", ", cols) & " from S04T_HOADONBAN_INFO_tmp where ID1 = 'P7_AM'").Rows(0)
-        Return String.Join(" ", r.ItemArray.Select(Function(v) CStr(v)))
-    End Function
-
-    ''' <summary>Answers the promotion search dialog with the program of this code.</summary>
-    Private Shared Sub ChooseProgram(ByVal code As String)
-        DialogHandler = Sub(d)
-                            d.Controls.OfType(Of TextBox)().First().Text = code
-                            Raise(d, "OnKeyDown", New KeyEventArgs(Keys.Enter))
-                        End Sub
+        Defaults()
     End Sub
 
     <Fact>
     Public Sub Job14_APromotionGivesABillDiscountOrGifts()
         Ui.Run(Sub()
-                   Dim f = Bill100k()
-                   ChooseProgram("P7KM2")
+                   Dim f = HoaDonBanTests.Bill100k()
+                   AnswerSearch("P7KM2")
                    Key(f, Keys.F7)
-                   Assert.Equal("5 5000 95000", Header("CK", "TienCK", "TongTien"))
+                   Assert.Equal("5 5000 95000", HoaDonBanTests.Header("CK", "TienCK", "TongTien"))
                    AddDish(f, "MA01", 2)
                    f.Close()
                    ' The search dialog is answered once per screen, so the next pick is made on a new one.
-                   f = Hdb()
-                   ClickTable(f, "P7T1")
-                   ChooseProgram("P7KM3")
+                   f = Open(New S04F_HoaDonBan())
+                   ClickTable(f, "P7KV", "P7T1")
+                   AnswerSearch("P7KM3")
                    Key(f, Keys.F7)
                    NoMessages()
                    Dim gift = Db.Table("select SoLuong, CK, ThanhTien, KhuyenMai from S04T_HOADONBAN_ITEM_tmp where ID1 = 'P7_AM' and MaHang = 'NC01'")
@@ -61,14 +38,14 @@ Public Class HoaDonBanTests2
     <Fact>
     Public Sub Job15_AVipCardShowsItsHolderAndGivesItsDiscount()
         Ui.Run(Sub()
-                   Dim f = Bill100k()
+                   Dim f = HoaDonBanTests.Bill100k()
                    Key(f, Keys.F6)
                    Assert.True(f.panTheVip.Visible)
-                   Pick(f.txtMaTheVip1, "P7VIP")
+                   TypeIn(f.txtMaTheVip1, "P7VIP")
                    Raise(f.txtMaTheVip1, "OnValidated", EventArgs.Empty)
                    NoMessages()
                    Assert.Equal({"Chủ thẻ P7", "7 Đường P7", "0907", "8"}, {f.txtTenKH1.aaText, f.txtDiaChi1.aaText, f.txtDienThoai1.aaText, CStr(f.txtMucChietKhau.aaText)})
-                   Assert.Equal("P7VIP 8 8000 92000", Header("MaTheVip", "CK", "TienCK", "TongTien"))
+                   Assert.Equal("P7VIP 8 8000 92000", HoaDonBanTests.Header("MaTheVip", "CK", "TienCK", "TongTien"))
                    f.Close()
                End Sub)
     End Sub
@@ -76,7 +53,7 @@ Public Class HoaDonBanTests2
     <Fact>
     Public Sub Job16_ACustomerAddedThroughTheComboIsListedAndKept()
         Ui.Run(Sub()
-                   Dim f = Bill100k()
+                   Dim f = HoaDonBanTests.Bill100k()
                    Dim add = f.cboMaKH.Controls.OfType(Of LinkLabel)().First()
                    Click(add)
                    Dim kh = Application.OpenForms.OfType(Of S00_DanhMuc.S00F_KhachHang)().Single()
@@ -86,10 +63,10 @@ Public Class HoaDonBanTests2
                    g.Rows(g.Rows.Count - 1).Cells("TenKH").Value = "Khách P7"
                    CType(kh.Controls.Find("btnLuu", True)(0), Button).PerformClick()
                    kh.Close()
-                   Choose(f.cboMaKH, "P7KH")
+                   Pick(f.cboMaKH, "P7KH")
                    Click(f.lnkLuuThongTin)
                    NoMessages()
-                   Assert.Equal("P7KH", Header("MaKH"))
+                   Assert.Equal("P7KH", HoaDonBanTests.Header("MaKH"))
                    f.Close()
                End Sub)
     End Sub
@@ -97,17 +74,17 @@ Public Class HoaDonBanTests2
     <Fact>
     Public Sub Job17_TheExtendedPanelSavesItsFields()
         Ui.Run(Sub()
-                   Dim f = Bill100k()
+                   Dim f = HoaDonBanTests.Bill100k()
                    Key(f, Keys.F2)
                    Assert.True(f.pnlMoRong.Visible)
                    f.txtGhiChu.aaText = "Bàn sinh nhật"
                    f.txtSoKhachHang.aaText = 6
-                   Choose(f.cboNVPVu, "NV03")
-                   Choose(f.cboNVChonMon, "NV02")
+                   Pick(f.cboNVPVu, "NV03")
+                   Pick(f.cboNVChonMon, "NV02")
                    Click(f.lnkLuuThongTin)
                    Assert.False(f.pnlMoRong.Visible)
                    NoMessages()
-                   Assert.Equal("Bàn sinh nhật 6 NV03 NV02", Header("GhiChu", "SoKhachHang", "NVPVu", "NVChonMon"))
+                   Assert.Equal("Bàn sinh nhật 6 NV03 NV02", HoaDonBanTests.Header("GhiChu", "SoKhachHang", "NVPVu", "NVChonMon"))
                    Key(f, Keys.F2)
                    Click(f.LinkLabel2)
                    Assert.False(f.pnlMoRong.Visible)
@@ -118,11 +95,11 @@ Public Class HoaDonBanTests2
     Public Sub Job18_HourlyBillingStartsChargesAndClears()
         Setting("TinhTienGio", "1")
         Ui.Run(Sub()
-                   Dim f = Bill100k()
+                   Dim f = HoaDonBanTests.Bill100k()
                    Answers.Enqueue(DialogResult.Yes)
                    Raise(f.chkTinhGio, "OnClick", EventArgs.Empty)
                    Assert.Equal("Bạn có muốn bắt đầu tính tiền giờ không?", Messages.Single())
-                   Assert.Equal("True " & Now.Hour, Header("TinhGio", "GioVao"))
+                   Assert.Equal("True " & Now.Hour, HoaDonBanTests.Header("TinhGio", "GioVao"))
                    Messages.Clear()
                    ' The entry time is moved an hour back, and 30 extra minutes are charged.
                    Dim vao = Now.AddMinutes(-60)
@@ -134,26 +111,26 @@ Public Class HoaDonBanTests2
                    Dim line = Db.Table("select SoLuong, GiaBan, ThanhTien from S04T_HOADONBAN_ITEM_tmp where ID1 = 'P7_AM' and MaHang = 'TienGio'").Rows.Cast(Of DataRow).Single()
                    Assert.InRange(CDbl(line("SoLuong")), 1.48, 1.52)
                    Assert.Equal({60000.0, Math.Round(CDbl(line("SoLuong")) * 60000)}, {CDbl(line("GiaBan")), CDbl(line("ThanhTien"))})
-                   Assert.Equal(100000 + CDbl(line("ThanhTien")), CDbl(Header("TongTien")))
+                   Assert.Equal(100000 + CDbl(line("ThanhTien")), CDbl(HoaDonBanTests.Header("TongTien")))
                    Answers.Enqueue(DialogResult.Yes)
                    Click(f.LnkChoXoaTienGio)
                    Assert.Equal("Bạn có chắc muốn xóa tính tiền giờ?", Messages.Single())
-                   Assert.Equal("False 100000", Header("TinhGio", "TongTien"))
+                   Assert.Equal("False 100000", HoaDonBanTests.Header("TinhGio", "TongTien"))
                    Assert.Equal(0, CInt(Scalar("select count(*) from S04T_HOADONBAN_ITEM_tmp where ID1 = 'P7_AM' and MaHang = 'TienGio'")))
                    f.Close()
                End Sub)
     End Sub
     ''' <summary>Table P7T1 with CF01 (bar printer QuayBar) and MA01 (kitchen printer Bep), loaded.</summary>
     Private Shared Function BillTwoPrinters() As S04F_HoaDonBan
-        SeedBill("P7_AM", "P7T1", "CF01", "MA01")
+        SeedBill("P7_AM", "P7KV", "P7T1", "CF01", "MA01")
         ClearPrinted()
-        Dim f = Hdb()
-        ClickTable(f, "P7T1")
+        Dim f = Open(New S04F_HoaDonBan())
+        ClickTable(f, "P7KV", "P7T1")
         Return f
     End Function
 
     Private Shared Function States() As String
-        Return String.Join(" ", Db.Table("select TrangThai from S04T_HOADONBAN_ITEM_tmp where ID1 = 'P7_AM' order by MaHang").Rows.Cast(Of DataRow).Select(Function(r) r(0))) & " / " & Header("TrangThai")
+        Return String.Join(" ", Db.Table("select TrangThai from S04T_HOADONBAN_ITEM_tmp where ID1 = 'P7_AM' order by MaHang").Rows.Cast(Of DataRow).Select(Function(r) r(0))) & " / " & HoaDonBanTests.Header("TrangThai")
     End Function
 
     <Fact>
@@ -166,7 +143,7 @@ Public Class HoaDonBanTests2
                    Assert.Contains("CF01", bar) : Assert.DoesNotContain("MA01", bar)
                    Assert.Contains("MA01", bep) : Assert.DoesNotContain("CF01", bep)
                    Assert.Equal("1 1 / 1", States())
-                   Assert.Equal(Drawing.Color.Tomato, TableColor(f, "P7T1"))
+                   Assert.Equal(Drawing.Color.Tomato, TableColour(f, "P7KV", "P7T1"))
                    f.Close()
                End Sub)
     End Sub
@@ -179,7 +156,7 @@ Public Class HoaDonBanTests2
                    AddDish(f, "MA01", -1)
                    Click(f.lnkTraMon)
                    Assert.True(f.pnlTraMon.Visible)
-                   Dim r = GridRow(f.gReturn, "MaHang", "MA01")
+                   Dim r = RowOf(f.gReturn, "MaHang", "MA01")
                    Assert.True(EditCell(f.gReturn, r, "GhiChu", "nguội"))
                    Raise(f.LinkLabel3, "OnClick", EventArgs.Empty)
                    NoMessages()
@@ -208,12 +185,12 @@ Public Class HoaDonBanTests2
                    Assert.Contains(sys_Utility.sys_Utility.DocSoRaChu(20000), slip)
                    Assert.Contains(Format(20000, "#,##0"), slip)
                    Assert.Equal("2 2 / 2", States())
-                   Dim id2 = CStr(Header("ID2"))
+                   Dim id2 = CStr(HoaDonBanTests.Header("ID2"))
                    Assert.NotEqual("P7_AM", id2)
                    Assert.Contains(id2, slip)
-                   Assert.Equal("1", Header("Field1"))
+                   Assert.Equal("1", HoaDonBanTests.Header("Field1"))
                    Assert.False(IsDBNull(Scalar("select GioInBill from S04T_HOADONBAN_INFO_tmp where ID1 = 'P7_AM'")))
-                   Assert.Equal(Drawing.Color.RoyalBlue, TableColor(f, "P7T1"))
+                   Assert.Equal(Drawing.Color.RoyalBlue, TableColour(f, "P7KV", "P7T1"))
                    f.Close()
                End Sub)
     End Sub
@@ -245,10 +222,7 @@ Public Class HoaDonBanTests2
                    Dim f = BillTwoPrinters()
                    AddDish(f, "MA01", -1)
                    Click(f.LnkSuaPhieuTT)
-                   Dim rep = Application.OpenForms.OfType(Of POSReport.frmReport)().Single()
-                   Dim tables = rep.Controls.OfType(Of TabControl)().Single().TabPages.Cast(Of TabPage)().Select(Function(p) CType(CType(p.Controls(0), DataGridView).DataSource, DataTable))
-                   Assert.Contains(tables, Function(t) t.Rows.Cast(Of DataRow)().Any(Function(r) r.ItemArray.Contains("CF01")))
-                   rep.Close()
+                   Assert.Contains(Report().Values, Function(t) t.Rows.Cast(Of DataRow)().Any(Function(r) r.ItemArray.Contains("CF01")))
                    Dim shown As New List(Of String)
                    DialogHandler = Sub(d)
                                        shown.Add(d.Text & ": " & String.Join(" ", d.Controls.OfType(Of ListBox)().SelectMany(Function(l) l.Items.Cast(Of Object)())))

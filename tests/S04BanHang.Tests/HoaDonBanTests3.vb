@@ -1,5 +1,4 @@
 Imports S04_BanHang
-Imports S04BanHang.Tests.P7
 
 ''' <summary>Jobs 23-31 of the sales screen S04F_HoaDonBan: paying, moving tables, the screens it
 ''' opens, new dishes, the quick report, refresh and closing (issue 8).</summary>
@@ -7,17 +6,18 @@ Public Class HoaDonBanTests3
     Implements IDisposable
 
     Public Sub New()
-        SeedFloor()
+        SeedArea("P7KV", 99, "P7QuayThu", "P7T1", "P7T2", "P7T3")
+        SeedShop()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        ClearFloor()
+        Defaults()
     End Sub
 
     Private Shared Function BillOn(ByVal id1 As String, ByVal maBan As String, ParamArray dishes() As String) As S04F_HoaDonBan
-        SeedBill(id1, maBan, dishes)
-        Dim f = Hdb()
-        ClickTable(f, maBan)
+        SeedBill(id1, "P7KV", maBan, dishes)
+        Dim f = Open(New S04F_HoaDonBan())
+        ClickTable(f, "P7KV", maBan)
         Return f
     End Function
 
@@ -45,24 +45,24 @@ Public Class HoaDonBanTests3
                    Assert.Equal(1, Count("S04T_PhieuTraHangKH_ITEM", "P7_J23"))
                    Assert.Equal(1, Count("S04T_PhieuTraHangKH_INFO", "P7_J23"))
                    Assert.Equal({"", ""}, {f.txtMaKV.aaText, f.txtMaBan.aaText})
-                   Assert.NotEqual(Drawing.Color.RoyalBlue, TableColor(f, "P7T1"))
+                   Assert.NotEqual(Drawing.Color.RoyalBlue, TableColour(f, "P7KV", "P7T1"))
                    f.Close()
                End Sub)
     End Sub
 
     <Fact>
     Public Sub APrintedBillLocksDiscountsMovesAndSplits()
-        SeedBill("P7_LK", "P7T1", "CF01")
+        SeedBill("P7_LK", "P7KV", "P7T1", "CF01")
         Exec("update S04T_HOADONBAN_ITEM_tmp set TrangThai = 2 where ID1 = 'P7_LK'")
         Exec("update S04T_HOADONBAN_INFO_tmp set TrangThai = 2 where ID1 = 'P7_LK'")
         Exec("insert into sys_PhanQuyen (UserName, FormName, ControlName, ChoPhep) values ('admin', 'S04F_HoaDonBan', 'LnkSuaCKSauKhiInHD', false)")
         Ui.Run(Sub()
-                   Dim f = Hdb()
-                   ClickTable(f, "P7T1")
+                   Dim f = Open(New S04F_HoaDonBan())
+                   ClickTable(f, "P7KV", "P7T1")
                    Assert.Equal({False, False, False, False}, {f.txtCK.Enabled, f.txtTienCK.Enabled, f.txtPhiPhucVu.Enabled, f.txtTienPhiPhucVu.Enabled})
-                   Assert.Equal(Drawing.Color.RoyalBlue, TableColor(f, "P7T1"))
+                   Assert.Equal(Drawing.Color.RoyalBlue, TableColour(f, "P7KV", "P7T1"))
                    Key(f, Keys.F7)
-                   Pick(f.txtMaTheVip1, "P7VIP")
+                   TypeIn(f.txtMaTheVip1, "P7VIP")
                    Raise(f.txtMaTheVip1, "OnValidated", EventArgs.Empty)
                    Raise(f.lnkChuyenGopBan, "OnClick", EventArgs.Empty)
                    Click(f.lnkTachGopBan)
@@ -76,14 +76,14 @@ Public Class HoaDonBanTests3
     Private Shared Sub MoveTo(ByVal f As S04F_HoaDonBan, ByVal merge As Boolean, ByVal maBan As String)
         Raise(f.lnkChuyenGopBan, "OnClick", EventArgs.Empty)
         If merge Then f.rabGopBan.Checked = True : Raise(f.rabGopBan, "OnClick", EventArgs.Empty)
-        Choose(f.cboKhuVucChuyen, "P7KV")
-        Choose(f.cboBanChuyen, maBan)
+        Pick(f.cboKhuVucChuyen, "P7KV")
+        Pick(f.cboBanChuyen, maBan)
         Click(f.lnkThucHienChuyenBan)
     End Sub
 
     <Fact>
     Public Sub Job24_MoveOrMergeAWholeTable()
-        SeedBill("P7_J24G", "P7T2", "NC01")
+        SeedBill("P7_J24G", "P7KV", "P7T2", "NC01")
         Ui.Run(Sub()
                    Dim f = BillOn("P7_J24", "P7T1", "CF01")
                    MoveTo(f, False, "P7T3")
@@ -104,7 +104,7 @@ Public Class HoaDonBanTests3
         DialogHandler = Sub(d)
                             Assert.IsType(Of T)(d)
                             Exec("insert into S04T_HOADONBAN_ITEM_tmp (ID1, MaHang, TenHang, SoLuong, GiaBan, TienHang, ThanhTien, MaKho) values (@p0, 'NC01', 'NC01', 1, 10000, 10000, 10000, 'KBH')", id1)
-                            RaiseOf(d, eventName, args)
+                            CType(Field(d, eventName & "Event"), [Delegate]).DynamicInvoke(args)
                             d.Close()
                         End Sub
     End Sub
@@ -140,21 +140,21 @@ Public Class HoaDonBanTests3
     <Fact>
     Public Sub Job27_ANewDishIsCreatedWithItsPricesAndSold()
         Ui.Run(Sub()
-                   Dim f = Hdb()
+                   Dim f = Open(New S04F_HoaDonBan())
                    Click(f.lnkTaoMonNhanh)
                    Assert.True(f.pnlTaoMon.Visible)
                    If f.txtMaHang.aaText = "" Then f.txtMaHang.aaText = "P7NEW"
                    Dim code = CStr(f.txtMaHang.aaText)
                    f.txtTenHang_V.aaText = "Món nhanh P7"
                    f.txtDVT.aaText = "Dĩa"
-                   Choose(f.cboNhomHang, "MA")
+                   Pick(f.cboNhomHang, "MA")
                    Assert.True(EditCell(f.gPrice, f.gPrice.Rows.Fixed, "BG01", "35000"))
                    Click(f.lnkTaoMon)
                    Assert.Equal("Đã thêm hàng hóa thành công.", String.Join(" | ", Messages))
                    Assert.False(f.pnlTaoMon.Visible)
                    Assert.Equal(35000.0, CDbl(Scalar("select BG01 from S00T_BangGia where MaHang = @p0", code)))
                    Messages.Clear()
-                   ClickTable(f, "P7T1")
+                   ClickTable(f, "P7KV", "P7T1")
                    AddDish(f, code, 2)
                    NoMessages()
                    Assert.Equal(code & " 2 35000 0 70000 0", String.Join(" ", SavedItems(f.txtID1.aaText).Rows(0).ItemArray))
@@ -198,7 +198,7 @@ Public Class HoaDonBanTests3
     <Fact>
     Public Sub Job29_EndOfShiftOpensItsScreen()
         Ui.Run(Sub()
-                   Dim f = Hdb()
+                   Dim f = Open(New S04F_HoaDonBan())
                    Dim shown As Form = Nothing
                    DialogHandler = Sub(d)
                                        shown = d
@@ -216,12 +216,12 @@ Public Class HoaDonBanTests3
         Ui.Run(Sub()
                    Dim f = BillOn("P7_J30", "P7T1", "CF01")
                    Exec("insert into S04T_HOADONBAN_ITEM_tmp (ID1, MaHang, TenHang, SoLuong, GiaBan, TienHang, ThanhTien, MaKho) values ('P7_J30', 'NC01', 'NC01', 1, 10000, 10000, 10000, 'KBH')")
-                   SeedBill("P7_J30B", "P7T2", "CF02")
-                   Assert.NotEqual(Drawing.Color.Goldenrod, TableColor(f, "P7T2"))
+                   SeedBill("P7_J30B", "P7KV", "P7T2", "CF02")
+                   Assert.NotEqual(Drawing.Color.Goldenrod, TableColour(f, "P7KV", "P7T2"))
                    Key(f, Keys.F5)
                    NoMessages()
                    Assert.Equal("CF01 NC01", Codes(f))
-                   Assert.Equal(Drawing.Color.Goldenrod, TableColor(f, "P7T2"))
+                   Assert.Equal(Drawing.Color.Goldenrod, TableColour(f, "P7KV", "P7T2"))
                    f.Close()
                End Sub)
     End Sub
@@ -232,7 +232,7 @@ Public Class HoaDonBanTests3
         Try
             Ui.Run(Sub()
                        Dim f = BillOn("P7_J31", "P7T1", "CF01")
-                       Assert.True(EditCell(f.gItem, GridRow(f.gItem, "MaHang", "CF01"), "SoLuong", "4"))
+                       Assert.True(EditCell(f.gItem, RowOf(f.gItem, "MaHang", "CF01"), "SoLuong", "4"))
                        f.gItem.Cols("GhiChu").Width = 123
                        f.Close()
                        NoMessages()

@@ -4,9 +4,10 @@ Imports S04_BanHang
 ''' sales screen's "Kết ca".</summary>
 Public Class KetChuyenTests
     Public Sub New()
-        P9.SeedFloor()
-        P9.Bill("P9_A", "P9KV", "T1", "CF01:1")
-        P9.Bill("P9_B", "P9KV", "T2", "CF01:1")
+        SeedArea("P9KV", 99, "", "T1", "T2", "T3")
+        SeedArea("P9KW", 99, "", "W1")
+        SeedBill("P9_A", "P9KV", "T1", "CF01:1")
+        SeedBill("P9_B", "P9KV", "T2", "CF01:1")
         Exec("update S04T_HOADONBAN_INFO_tmp set MaNVLap = 'NV03' where ID1 = 'P9_B'")
     End Sub
 
@@ -15,10 +16,10 @@ Public Class KetChuyenTests
         Ui.Run(Sub()
                    Dim hdb = Open(New S04F_HoaDonBan())
                    Dim current = ""
-                   P9.OnDialog(Sub(d)
+                   OnDialog(Sub(d)
                                    Dim k = CType(d, S04F_KetChuyenCaLamViec)
                                    current = k.cboCaLamViecHienTai.aaValueCode
-                                   P9.Pick(k.cboCaLamViecTiepTheo, "NV02")
+                                   Pick(k.cboCaLamViecTiepTheo, "NV02")
                                    Answers.Enqueue(DialogResult.Yes)
                                    k.btnKetChuyenCaLamViec.PerformClick()
                                End Sub)

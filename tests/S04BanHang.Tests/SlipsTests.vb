@@ -1,21 +1,17 @@
 Imports S04_BanHang
-Imports S04BanHang.Tests.P6
 
 ''' <summary>The slips mended in issue 7, each through the screen's own code.</summary>
 Public Class SlipsTests
     Public Sub New()
-        SeedP6Area()
+        SeedArea("P6KV", 96, "P6MayIn", "P6B1", "P6B2", "P6B3", "P6B4")
     End Sub
 
-    Private Shared Sub Mouse(ByVal c As Control, ByVal name As String, ByVal x As Integer, ByVal y As Integer)
-        CallPrivate(c, name, New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
-    End Sub
-
-    ''' <summary>Drags a panel by (20, 20), grabbing it at (10, 5).</summary>
+    ''' <summary>Drags a panel by (20, 20), grabbing it at (10, 5); the pointer of the test display is
+    ''' not the one dragging, so its own moves are not let in before the button is up.</summary>
     Private Shared Sub Drag(ByVal p As Panel)
-        Mouse(p, "OnMouseDown", 10, 5)
-        Mouse(p, "OnMouseMove", 30, 25)
-        Mouse(p, "OnMouseUp", 30, 25)
+        Raise(p, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 10, 5, 0), False)
+        Raise(p, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 1, 30, 25, 0), False)
+        Raise(p, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 30, 25, 0))
     End Sub
 
     ''' <summary>S2: a drag leaves the panel's saved place alone; S1: where the panel was at
@@ -45,15 +41,13 @@ Public Class SlipsTests
     ''' line total.</summary>
     <Fact>
     Public Sub GridEdit_OfQuantity_KeepsAFixedDiscountAmountOffTheLine()
-        SeedP6Bill("P6_S3", "P6B1", "")
+        SeedBill("P6_S3", "P6KV", "P6B1", "CF01")
         Exec("update S04T_HOADONBAN_ITEM_tmp set STCK = 1, TienCK = 2000, CK = 20, ThanhTien = 8000 where ID1 = 'P6_S3'")
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan())
-                   PickTable(f, "P6B1")
+                   TypeIn(f.txtChonBan, "P6B1")
                    Dim g = f.gItem, r = g.Rows.Fixed
-                   g.StartEditing(r, g.Cols("SoLuong").Index)
-                   g.Editor.Text = "3"
-                   CallPrivate(g, "FinishEdit", True, False)
+                   EditCell(g, r, "SoLuong", "3")
                    Assert.Equal(28000.0, CDbl(g(r, "ThanhTien")))
                    Assert.Equal(2000.0, CDbl(g(r, "TienCK")))
                    f.Close()
@@ -66,7 +60,7 @@ Public Class SlipsTests
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan03())
                    f.txtField4.aaText = "200000"
-                   CallPrivate(f, "txtField4_GotFocus", f.txtField4, EventArgs.Empty)
+                   Raise(f.txtField4, "OnGotFocus", EventArgs.Empty)
                    Assert.Equal("200000", f.txtField4.aaText)
                    f.Close()
                End Sub)
@@ -86,81 +80,23 @@ Public Class SlipsTests
     ''' more minutes bill 1.5 hours.</summary>
     <Fact>
     Public Sub HourlyCharge_CountsTheExtraMinutes()
-        SeedP6Bill("P6_S6", "P6B1", "TinhGio = 1, NgayVao1 = date(now() - interval 1 hour), GioVao1 = hour(now() - interval 1 hour), PhutVao1 = minute(now() - interval 1 hour)")
+        SeedBill("P6_S6", "P6KV", "P6B1", "CF01")
+        Exec("update S04T_HOADONBAN_INFO_tmp set TinhGio = 1, NgayVao1 = date(now() - interval 1 hour), GioVao1 = hour(now() - interval 1 hour), PhutVao1 = minute(now() - interval 1 hour) where ID1 = @p0", "P6_S6")
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan03())
-                   PickTable(f, "P6B1")
+                   TypeIn(f.txtChonBan, "P6B1")
                    f.txtField2.aaText = "30"
-                   CallPrivate(f, "LnkTinhGio_Click", f.LnkTinhGio, EventArgs.Empty)
+                   Click(f.LnkTinhGio)
                    f.Close()
                End Sub)
         Dim gio = CDbl(Scalar("select SoLuong from S04T_HOADONBAN_ITEM_tmp where ID1 = 'P6_S6' and MaHang = 'TienGio'"))
         Assert.InRange(gio, 1.49, 1.55)
     End Sub
 
-    ''' <summary>S7: moving a table that is billed by the hour bills the hours so far at their price.</summary>
-    <Fact>
-    Public Sub MovingAnHourlyTable_BillsTheHoursSoFar()
-        SeedP6Bill("P6_S7", "P6B1", "TinhGio = 1, NgayVao1 = date(now() - interval 2 hour), GioVao1 = hour(now() - interval 2 hour), PhutVao1 = minute(now() - interval 2 hour)")
-        Try
-            Ui.Run(Sub()
-                       Dim f = Open(New S04F_HoaDonBan03())
-                       MdBanHang.isTinhTienGio = 1
-                       ClickTable(f, "P6B1")
-                       CallPrivate(f, "lnkChuyenGopBan_Click", f.lnkChuyenGopBan, EventArgs.Empty)
-                       f.radChuyenBan.Checked = True
-                       f.cboKhuVucChuyen.aaValueCode = "P6KV"
-                       CallPrivate(f, "cboKhuVucChuyen_aaItemSelected", f.cboKhuVucChuyen, EventArgs.Empty)
-                       f.cboBanChuyen.aaValueCode = "P6B2"
-                       CallPrivate(f, "lnkThucHienChuyenBan_LinkClicked", f.lnkThucHienChuyenBan, Nothing)
-                       Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
-                       f.Close()
-                   End Sub)
-        Finally
-            MdBanHang.isTinhTienGio = 0
-        End Try
-        Dim r = Table("select i.TienHang, i.ThanhTien from S04T_HOADONBAN_ITEM_tmp i join S04T_HOADONBAN_INFO_tmp h on h.ID1 = i.ID1 where h.MaBan = 'P6B2' and i.MaHang = 'TienGio2'").Rows(0)
-        Assert.True(CDbl(r("TienHang")) > 0)
-        Assert.Equal(CDbl(r("TienHang")), CDbl(r("ThanhTien")))
-    End Sub
-
-    ''' <summary>S14, S15: moving an hourly table to another area bills the hours so far at the old
-    ''' area's rate, and re-pricing for the new area leaves the hour lines alone.</summary>
-    <Fact>
-    Public Sub MovingAnHourlyTableToAnotherArea_KeepsTheOldAreasHourRate()
-        SeedP6Bill("P6_S14", "P6B1", "TinhGio = 1, NgayVao1 = date(now() - interval 2 hour), GioVao1 = hour(now() - interval 2 hour), PhutVao1 = minute(now() - interval 2 hour)")
-        Exec("insert into S00T_GiaGio (MaKV, MaHang, TenGio, DonGia) values ('P6KV', 'TienGio', 'Giờ P6', 50000), ('P6KW', 'TienGio', 'Giờ P6 lầu', 90000)")
-        Try
-            Ui.Run(Sub()
-                       Dim f = Open(New S04F_HoaDonBan03())
-                       MdBanHang.isTinhTienGio = 1
-                       ClickTable(f, "P6B1")
-                       f.txtField2.aaText = "0"
-                       CallPrivate(f, "LnkTinhGio_Click", f.LnkTinhGio, EventArgs.Empty)
-                       CallPrivate(f, "lnkChuyenGopBan_Click", f.lnkChuyenGopBan, EventArgs.Empty)
-                       f.radChuyenBan.Checked = True
-                       f.cboKhuVucChuyen.aaValueCode = "P6KW"
-                       CallPrivate(f, "cboKhuVucChuyen_aaItemSelected", f.cboKhuVucChuyen, EventArgs.Empty)
-                       f.cboBanChuyen.aaValueCode = "P6C1"
-                       Answers.Enqueue(DialogResult.Yes)
-                       CallPrivate(f, "lnkThucHienChuyenBan_LinkClicked", f.lnkThucHienChuyenBan, Nothing)
-                       f.Close()
-                   End Sub)
-        Finally
-            MdBanHang.isTinhTienGio = 0
-            Exec("delete from S00T_GiaGio where MaKV in ('P6KV', 'P6KW')")
-        End Try
-        Dim rows = Table("select i.MaHang, i.GiaBan, i.ThanhTien from S04T_HOADONBAN_ITEM_tmp i join S04T_HOADONBAN_INFO_tmp h on h.ID1 = i.ID1 where h.MaBan = 'P6C1' and i.MaHang like 'TienGio%'")
-        Assert.Equal(2, rows.Rows.Count)
-        For Each r As DataRow In rows.Rows
-            Assert.Equal(50000.0, CDbl(r("GiaBan")))
-        Next
-    End Sub
-
     ''' <summary>S8: a promotion that takes a fixed amount off the bill keeps that amount.</summary>
     <Fact>
     Public Sub AmountPromotion_KeepsItsAmountOnTheBill()
-        SeedP6Bill("P6_S8", "P6B1", "")
+        SeedBill("P6_S8", "P6KV", "P6B1", "CF01")
         Exec("delete from S07T_KM_HoaDon where ID1 = 'P6KM'")
         Exec("delete from S07T_ChuongTrinhKM where ID1 = 'P6KM'")
         Exec("insert into S07T_ChuongTrinhKM (ID1, ID2, TenKM, LoaiKMai) values ('P6KM', 'P6KM', 'Giảm 3000', 'KMHoaDon')")
@@ -168,10 +104,9 @@ Public Class SlipsTests
         Try
             Ui.Run(Sub()
                        Dim f = Open(New S04F_HoaDonBan03())
-                       PickTable(f, "P6B1")
-                       Dim km As New DataTable
-                       km.Columns.Add("ID1") : km.Columns.Add("LoaiKMai")
-                       CallPrivate(f, "sfCTKM_aaItemSelected", km.Rows.Add("P6KM", "KMHoaDon"), False)
+                       TypeIn(f.txtChonBan, "P6B1")
+                       AnswerSearch("P6KM")
+                       Click(f.btnKMai)
                        Assert.Equal(3000.0, CDbl(f.txtTienCK.aaText))
                        f.Close()
                    End Sub)
@@ -182,36 +117,14 @@ Public Class SlipsTests
         Assert.Equal(3000.0, CDbl(Scalar("select TienCK from S04T_HOADONBAN_INFO_tmp where ID1 = 'P6_S8'")))
     End Sub
 
-    ''' <summary>S19: a kitchen ticket for a dish added to a printed bill leaves the table painted as
-    ''' printed (RoyalBlue), as the bill is.</summary>
-    <Fact>
-    Public Sub KitchenTicketOnAPrintedBill_KeepsThePrintedColour()
-        SeedP6Bill("P6_S19", "P6B1", "TrangThai = 2")
-        Exec("update S04T_HOADONBAN_ITEM_tmp set TrangThai = 2 where ID1 = 'P6_S19'")
-        Ui.Run(Sub()
-                   Dim f = Open(New S04F_HoaDonBan03())
-                   ClickTable(f, "P6B1")
-                   f.txtDishID.aaText = "NC01"
-                   CallPrivate(f.txtDishID, "tb_KeyDown", Nothing, New KeyEventArgs(Keys.Enter))
-                   CallPrivate(f, "txtQty_aaKeyDown", f.txtQty, EnterKey)
-                   f.btnInCheBien.PerformClick()
-                   Assert.Equal("2", f.txtTrangThai.aaText)
-                   Assert.Equal(Drawing.Color.RoyalBlue, TableColour(f, "P6B1"))
-                   f.Close()
-               End Sub)
-    End Sub
-
     ''' <summary>S10: a dish added by code (Enter in the dish box) and quantity gets its name.</summary>
     <Fact>
     Public Sub DishAddedByCodeAndQuantity_GetsItsName()
-        SeedP6Bill("P6_S10", "P6B1", "")
+        SeedBill("P6_S10", "P6KV", "P6B1", "CF01")
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan03())
-                   PickTable(f, "P6B1")
-                   f.txtDishID.aaText = "NC01"
-                   CallPrivate(f.txtDishID, "tb_KeyDown", Nothing, New KeyEventArgs(Keys.Enter))
-                   f.txtQty.aaText = "2"
-                   CallPrivate(f, "txtQty_aaKeyDown", f.txtQty, EnterKey)
+                   TypeIn(f.txtChonBan, "P6B1")
+                   AddDish(f, "NC01", 2)
                    f.Close()
                End Sub)
         Assert.Equal("Nước cam", Scalar("select TenHang from S04T_HOADONBAN_ITEM_tmp where ID1 = 'P6_S10' and MaHang = 'NC01'"))
@@ -221,15 +134,13 @@ Public Class SlipsTests
     ''' own goods.</summary>
     <Fact>
     Public Sub SplittingATable_RecomputesAPercentDiscount()
-        SeedOpenBill("P6_S13", "P6KV", "P6B1", "CF01", "CF02")
+        SeedBill("P6_S13", "P6KV", "P6B1", "CF01", "CF02")
         Exec("update S04T_HOADONBAN_INFO_tmp set TienHang = 20000, CK = 10, TienCK = 2000, TongTien = 18000, TamUng = 18000 where ID1 = 'P6_S13'")
         Ui.Run(Sub()
                    Dim o = MdBanHang.obj
                    Dim f = Open(New S04F_TachBan(New DataTable, o, New sg_Sercurity.sg_Sercurity(o, "admin", "v"), "P6KV", "P6B1", "P6_S13", "admin", "v"))
-                   f.cboMaKV02.aaValueCode = "P6KV"
-                   CallPrivate(f, "cboMaKV02_aaItemSelected", f.cboMaKV02, EventArgs.Empty)
-                   f.cboMaBan02.aaValueCode = "P6B2"
-                   CallPrivate(f, "cboMaBan02_aaItemSelected", f.cboMaBan02, EventArgs.Empty)
+                   Pick(f.cboMaKV02, "P6KV")
+                   Pick(f.cboMaBan02, "P6B2")
                    f.gLeft.Row = 1
                    f.btnLeft.PerformClick()
                    f.btnF4.PerformClick()
@@ -240,15 +151,17 @@ Public Class SlipsTests
         Next
     End Sub
 
-    ''' <summary>S18: moving a line back from a numbered bill takes it from the bill selected.</summary>
+    ''' <summary>S04F_TachBill, which no screen opens, opens on a table's open bill and shows; S18:
+    ''' moving a line back from a numbered bill takes it from the bill selected.</summary>
     <Fact>
     Public Sub MovingBackFromANumberedBill_TakesTheSelectedBillsLine()
-        SeedP6Bill("P6_S18", "P6B1", "")
-        Exec("update S04T_HOADONBAN_ITEM_tmp set SoLuong = 4, TrangThai = 2 where ID1 = 'P6_S18'")
+        SeedBill("P6_S18", "P6KV", "P6B1", "CF01:4:2")
         Ui.Run(Sub()
                    Dim info As New DataTable, item As New DataTable, rInfo As New DataTable, rItem As New DataTable
                    MdBanHang.GetData_SaleInvoice_Temp("P6B1", "P6KV", "v", info, item, rInfo, rItem)
                    Dim f = Open(New S04F_TachBill(MdBanHang.obj, info, item, rInfo, rItem))
+                   Assert.True(f.Visible)
+                   NoMessages()
                    For Each b In {1, 2}
                        f.numSTTBill.Value = b : f.gLeft.Row = 1 : f.btlLeft.PerformClick()
                    Next

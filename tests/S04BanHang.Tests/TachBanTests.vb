@@ -4,7 +4,8 @@ Imports S04_BanHang
 ''' screen's "Tách bàn/Gộp bàn" opens it, on the floor P9KV/P9KW.</summary>
 Public Class TachBanTests
     Public Sub New()
-        P9.SeedFloor()
+        SeedArea("P9KV", 99, "", "T1", "T2", "T3")
+        SeedArea("P9KW", 99, "", "W1")
     End Sub
 
     ''' <summary>The screen on bill id1 of P9KV/ban, with the sales screen's arguments.</summary>
@@ -16,27 +17,32 @@ Public Class TachBanTests
     End Function
 
     Private Shared Sub Target(ByVal f As S04F_TachBan, ByVal kv As String, ByVal ban As String)
-        P9.Pick(f.cboMaKV02, kv)
-        P9.Pick(f.cboMaBan02, ban)
+        Pick(f.cboMaKV02, kv)
+        Pick(f.cboMaBan02, ban)
     End Sub
 
     Private Shared Function Lines(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid) As String
         Return String.Join(" ", Enumerable.Range(g.Rows.Fixed, g.Rows.Count - g.Rows.Fixed).Select(Function(r) g(r, "MaHang") & ":" & g(r, "SoLuong") & "@" & g(r, "GiaBan")))
     End Function
 
+    ''' <summary>The open bills of a table: "ID1 MaHang:SoLuong@GiaBan ..." one line per bill.</summary>
+    Private Shared Function OpenBills(ByVal kv As String, ByVal ban As String) As String
+        Return String.Join(vbLf, Db.Table("select i.ID1, group_concat(concat(b.MaHang, ':', b.SoLuong, '@', b.GiaBan) order by b.ID separator ' ') from S04T_HOADONBAN_INFO_tmp i left join S04T_HOADONBAN_ITEM_tmp b on b.ID1 = i.ID1 where i.MaKV = @p0 and i.MaBan = @p1 group by i.ID1 order by i.IDTuTang", kv, ban).Rows.Cast(Of DataRow)().Select(Function(r) r(0) & " " & r(1)))
+    End Function
+
     <Fact>
     Public Sub Job14_LoadsTheBillAndOffersTheTablesNotYetBilled()
-        P9.Bill("P9_A", "P9KV", "T1", "CF01:2", "CF02:1")
-        P9.Bill("P9_B", "P9KV", "T2", "NC01:1")
+        SeedBill("P9_A", "P9KV", "T1", "CF01:2", "CF02:1")
+        SeedBill("P9_B", "P9KV", "T2", "NC01:1")
         Exec("update S04T_HOADONBAN_INFO_tmp set TrangThai = 2 where ID1 = 'P9_B'")
-        P9.Bill("P9_C", "P9KV", "T3", "MA01:1")
+        SeedBill("P9_C", "P9KV", "T3", "MA01:1")
         Ui.Run(Sub()
                    Dim f = TachBan("P9_A", "T1")
                    Assert.Equal({"P9KV", "T1"}, {f.cboMaKV01.aaValueCode, f.txtMaBan.aaText})
                    Assert.Equal("CF01:2@10000 CF02:1@10000", Lines(f.gLeft))
-                   P9.Pick(f.cboMaKV02, "P9KV")
+                   Pick(f.cboMaKV02, "P9KV")
                    Assert.Equal({"T3"}, f.cboMaBan02.aaDataSource.Rows.Cast(Of DataRow).Select(Function(r) r("Code")))
-                   P9.Pick(f.cboMaBan02, "T3")
+                   Pick(f.cboMaBan02, "T3")
                    Assert.Equal("MA01:1@10000", Lines(f.gRight))
                    NoMessages()
                    f.Close()
@@ -45,7 +51,7 @@ Public Class TachBanTests
 
     <Fact>
     Public Sub Job15_MovesOneUnitAtATime_RepricedForTheNewAreaWhenAsked()
-        P9.Bill("P9_A", "P9KV", "T1", "CF01:2", "CF02:1")
+        SeedBill("P9_A", "P9KV", "T1", "CF01:2", "CF02:1")
         Ui.Run(Sub()
                    Dim f = TachBan("P9_A", "T1")
                    Target(f, "P9KW", "W1")
@@ -67,7 +73,7 @@ Public Class TachBanTests
 
     <Fact>
     Public Sub Job16_MovingAnHourlyBillToAnotherAreaBillsTheHoursSoFar()
-        P9.Bill("P9_A", "P9KV", "T1", "CF01:1")
+        SeedBill("P9_A", "P9KV", "T1", "CF01:1")
         Dim t = Now.AddMinutes(-120)
         Exec("update S04T_HOADONBAN_INFO_tmp set TinhGio = 1, NgayVao1 = @p0, GioVao1 = @p1, PhutVao1 = @p2 where ID1 = 'P9_A'", t.Date, t.Hour, t.Minute)
         Ui.Run(Sub()
@@ -87,9 +93,9 @@ Public Class TachBanTests
 
     <Fact>
     Public Sub Job17_SaveMovesMergesOrSplitsTheBillAndLogsIt()
-        P9.Bill("P9_A", "P9KV", "T1", "CF01:2")
-        P9.Bill("P9_B", "P9KV", "T2", "CF02:1")
-        P9.Bill("P9_C", "P9KV", "T3", "NC01:1")
+        SeedBill("P9_A", "P9KV", "T1", "CF01:2")
+        SeedBill("P9_B", "P9KV", "T2", "CF02:1")
+        SeedBill("P9_C", "P9KV", "T3", "NC01:1")
         Exec("update S04T_HOADONBAN_INFO_tmp set CK = 10, TienCK = 1000, TongTien = 9000 where ID1 = 'P9_C'")
         Ui.Run(Sub()
                    ' Everything to the free table W1: the bill moves.
@@ -102,23 +108,23 @@ Public Class TachBanTests
                    f.btnF4.PerformClick()
                    Assert.False(f.Visible)
                    Assert.Equal("P9_A,,P9KW,W1", reload)
-                   Assert.Equal("P9_A CF01:2@10000", P9.OpenBills("P9KW", "W1"))
-                   Assert.Equal("", P9.OpenBills("P9KV", "T1"))
+                   Assert.Equal("P9_A CF01:2@10000", OpenBills("P9KW", "W1"))
+                   Assert.Equal("", OpenBills("P9KV", "T1"))
                    ' Everything from T2 onto T3's open bill (10% off): merged.
                    f = TachBan("P9_B", "T2")
                    Target(f, "P9KV", "T3")
                    f.btnAllLeft.PerformClick()
                    f.btnF4.PerformClick()
-                   Assert.Equal("", P9.OpenBills("P9KV", "T2"))
-                   Assert.Equal("P9_C NC01:1@10000 CF02:1@10000", P9.OpenBills("P9KV", "T3"))
+                   Assert.Equal("", OpenBills("P9KV", "T2"))
+                   Assert.Equal("P9_C NC01:1@10000 CF02:1@10000", OpenBills("P9KV", "T3"))
                    Assert.Equal("20000|2000|18000", String.Join("|", Db.Table("select TienHang, TienCK, TongTien from S04T_HOADONBAN_INFO_tmp where ID1 = 'P9_C'").Rows(0).ItemArray))
                    ' One unit of T3 to the free T1: split into a new bill.
                    f = TachBan("P9_C", "T3")
                    Target(f, "P9KV", "T1")
                    f.btnLeft.PerformClick()
                    f.btnF4.PerformClick()
-                   Assert.Equal("P9_C CF02:1@10000", P9.OpenBills("P9KV", "T3"))
-                   Dim split = P9.OpenBills("P9KV", "T1")
+                   Assert.Equal("P9_C CF02:1@10000", OpenBills("P9KV", "T3"))
+                   Dim split = OpenBills("P9KV", "T1")
                    Assert.Matches("^BL\d{6}_\d+ NC01:1@10000$", split)
                    Assert.Single(Messages)
                End Sub)

@@ -4,8 +4,9 @@ Imports S04_BanHang
 ''' screen's "Tách Bill" opens it, on bill P9_A of table P9KV/T1.</summary>
 Public Class TachBill02Tests
     Public Sub New()
-        P9.SeedFloor()
-        P9.Bill("P9_A", "P9KV", "T1", "CF01:3", "CF02:1", "NC01:1")
+        SeedArea("P9KV", 99, "", "T1", "T2", "T3")
+        SeedArea("P9KW", 99, "", "W1")
+        SeedBill("P9_A", "P9KV", "T1", "CF01:3", "CF02:1", "NC01:1")
         Exec("update S04T_HOADONBAN_ITEM_tmp set TrangThai = 2 where ID1 = 'P9_A' and MaHang = 'NC01'")
         Exec("delete from sys_PhanQuyen where UserName = 'p9'")
     End Sub
@@ -78,7 +79,7 @@ Public Class TachBill02Tests
                    Dim f = TachBill()
                    f.btlLeft.PerformClick()
                    Dim shown As New List(Of String)
-                   P9.OnDialog(Sub(d)
+                   OnDialog(Sub(d)
                                    shown.AddRange(d.Controls.OfType(Of ListBox)().Single().Items.Cast(Of String)())
                                    d.Close()
                                End Sub)
