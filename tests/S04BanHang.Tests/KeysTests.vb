@@ -1,16 +1,9 @@
 Imports S04_BanHang
 
-''' <summary>Part 10: the keys a cashier presses on the sales screens, raised on the boxes.</summary>
+''' <summary>Part 10: the keys a cashier presses on the sales screens.</summary>
 Public Class KeysTests
-    ''' <summary>A key as the display sends it: its key-down to one box, its key-up to the box
-    ''' that has the focus by then.</summary>
-    Private Sub KeyOn(ByVal box As Control, ByVal method As String, ByVal k As Keys)
-        Raise(box.Controls.OfType(Of TextBox)().First(), method, New KeyEventArgs(k))
-    End Sub
-
-    ''' <summary>Code, Enter, quantity, Enter: the Enter that chooses the dish moves the focus to
-    ''' the quantity box, which gets that Enter's key-up; the dish stays chosen and the quantity's
-    ''' own Enter adds it, with its name, on both sales screens.</summary>
+    ''' <summary>Code, Enter, quantity, Enter (AddDish raises the dish's key-up on the quantity box,
+    ''' where the focus went) adds each dish with its own name on both sales screens.</summary>
     <Fact>
     Public Sub DishCode_Enter_Quantity_Enter_AddsTheDishWithItsName()
         UseModuleConnection()
@@ -20,17 +13,10 @@ Public Class KeysTests
             Try
                 Ui.Run(Sub()
                            Dim f = Open(make())
-                           Dim box = Function(name As String) f.Controls.Find(name, True)(0)
-                           For Each d In {({"CF01", "2"}), ({"NC01", "1"})}
-                               box("txtDishID").Controls.OfType(Of TextBox)().First().Text = d(0)
-                               KeyOn(box("txtDishID"), "OnKeyDown", Keys.Enter)
-                               KeyOn(box("txtQty"), "OnKeyUp", Keys.Enter)
-                               box("txtQty").Controls.OfType(Of TextBox)().First().Text = d(1)
-                               KeyOn(box("txtQty"), "OnKeyDown", Keys.Enter)
-                               KeyOn(box("txtQty"), "OnKeyUp", Keys.Enter)
-                           Next
+                           AddDish(f, "CF01", 2)
+                           AddDish(f, "NC01", 1)
                            NoMessages()
-                           id1 = box("txtID1").Text
+                           id1 = f.Controls.Find("txtID1", True)(0).Text
                            Dim lines = CType(Field(f, "dtItem"), DataTable).Rows.Cast(Of DataRow)().Select(Function(r) r("MaHang") & " " & r("TenHang") & " " & r("SoLuong"))
                            Assert.Equal({"CF01 Cà phê đen 2", "NC01 Nước cam 1"}, lines.ToArray())
                            f.Close()

@@ -162,10 +162,15 @@ Public Module Ui
         Pump()
     End Sub
 
-    ''' <summary>Dish code typed, Enter, then the quantity and Enter, as at the till.</summary>
+    ''' <summary>Dish code typed, Enter, then the quantity and Enter, as at the till: the dish's Enter
+    ''' moves the focus to the quantity box on its key-down, so its key-up reaches that box.</summary>
     Public Sub AddDish(ByVal f As Form, ByVal code As String, ByVal qty As Double)
-        TypeIn(f.Controls.Find("txtDishID", True)(0), code)
+        Dim d = f.Controls.Find("txtDishID", True)(0).Controls.OfType(Of TextBox)().First()
         Dim q = CType(f.Controls.Find("txtQty", True)(0), sg_Controls.sg_TextBox)
+        d.Focus()
+        d.Text = code
+        Raise(d, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Raise(q.Controls.OfType(Of TextBox)().First(), "OnKeyUp", New KeyEventArgs(Keys.Enter))
         q.aaText = qty
         Key(q, Keys.Enter)
     End Sub
