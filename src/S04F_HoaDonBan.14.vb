@@ -82,6 +82,7 @@ Partial Public Class S04F_HoaDonBan
                 gItem(gItem.Row, "TienCK") = tientra * gItem(gItem.Row, "CK") / 100
                 gItem(gItem.Row, "ThanhTien") = tientra - gItem(gItem.Row, "TienCK")
                 gItem(gItem.Row, "STCK") = False
+                TinhTien(chkSTTien.Checked, chkSTTienPVu.Checked)
             End If
         Catch ex As Exception
             MsgBox("Lỗi." + vbCrLf + ex.Message)

@@ -243,6 +243,7 @@ Public Class HoaDonBanTests
                    ClickTable(f, "P7KV", "P7T1")
                    Dim r = RowOf(f.gItem, "MaHang", "CF01")
                    Assert.True(EditCell(f.gItem, r, "CK", "10"))
+                   Assert.Equal(19000, CDbl(f.txtTongTien.aaText))
                    Assert.True(EditCell(f.gItem, r, "SoLuong", "3"))
                    Assert.True(EditCell(f.gItem, r, "GhiChu", "ít đá"))
                    Assert.False(EditCell(f.gItem, r, "GiaBan", "5"))
