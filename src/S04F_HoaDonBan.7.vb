@@ -39,6 +39,10 @@ Partial Public Class S04F_HoaDonBan
             Dim MaBanChuyen As String
             Dim KhuVucChuyen As String
             '--------------------------------------------
+            ' The source table, read before SetDataControl loads the target's bill into txtMaBan and
+            ' txtMaKV.
+            MaBan = txtMaBan.aaText
+            KhuVuc = txtMaKV.aaText
             'get gia ban chung cho cac hang threo thoi diem on off
             If lblKhuVucChon.Text <> cboKhuVucChuyen.aaValueCode Then
                 dtReturnInfoTemp = New DataTable
@@ -117,10 +121,6 @@ Partial Public Class S04F_HoaDonBan
                     dtReturnInfo.Rows.Add(drReturnInfo)
                 End If
 
-                ' These are captured before txtMaBan and txtMaKV are reassigned below, so the log
-                ' gets both the source and the target.
-                MaBan = txtMaBan.aaText
-                KhuVuc = txtMaKV.aaText
                 MaBanChuyen = cboBanChuyen.aaValueCode
                 KhuVucChuyen = cboKhuVucChuyen.aaValueCode
 
@@ -139,8 +139,6 @@ Partial Public Class S04F_HoaDonBan
                 MergeTable(dtItem, dtReturnInfoBanChuyen)
                 MergeTable(dtReturnItem, dtReturnItemBanChuyen)
 
-                MaBan = txtMaBan.aaText
-                KhuVuc = txtMaKV.aaText
                 MaBanChuyen = cboBanChuyen.aaValueCode
                 ' In this branch the area does not change, so the target area is the current one.
                 KhuVucChuyen = txtMaKV.aaText

@@ -43,6 +43,10 @@ Partial Public Class S04F_HoaDonBan03
             Dim strMBTo As String
             Dim strMKPTo As String
 
+            ' The source table, read before SetControlText loads the target's bill into txtMaBan
+            ' and txtMaKV.
+            strMBFrom = txtMaBan.aaText
+            strMKPFrom = txtMaKV.aaText
             If lblKhuVucChon.Text <> cboKhuVucChuyen.aaValueCode Then
 
                 Dim dtInfoTemp As New DataTable
@@ -99,10 +103,6 @@ Partial Public Class S04F_HoaDonBan03
                     dtReturn_Info.Rows.Add(drMerge)
                 End If
 
-                ' The from and to values are read before the lines below overwrite the table, area
-                ' and area-name fields with the target.
-                strMBFrom = txtMaBan.aaText
-                strMKPFrom = txtMaKV.aaText
                 strMBTo = cboBanChuyen.aaValueCode
                 strMKPTo = cboKhuVucChuyen.aaValueCode
 
@@ -124,8 +124,6 @@ Partial Public Class S04F_HoaDonBan03
                 MergeTable(dtItem, dtItemTemp)
                 MergeTable(dtReturn_Item, dtReturnItemTemp)
 
-                strMBFrom = txtMaBan.aaText
-                strMKPFrom = txtMaKV.aaText
                 strMBTo = cboBanChuyen.aaValueCode
                 ' The area does not change in this branch, so the destination area is the current
                 ' one.

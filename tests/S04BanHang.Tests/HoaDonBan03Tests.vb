@@ -458,7 +458,7 @@ Public Class HoaDonBan03Tests
         Assert.Equal("", Lines(KV, "P8B3"))
         Assert.Equal("P8M1:3:0 P8M2:1:0", Lines(KV, "P8B2"))
         Assert.Equal(0L, Stale("P8_J23b"))
-        Assert.Equal(2L, CLng(Scalar("select count(*) from S04T_LogChuyenGopBan where ID1 in ('P8_J23', 'P8_J23b')")))
+        Assert.Equal({"ChuyenBan P8B1>P8B3", "GopBan P8B3>P8B2"}, Db.Table("select concat(Loai, ' ', MaBanCu, '>', MaBanMoi) from S04T_LogChuyenGopBan where ID1 in ('P8_J23', 'P8_J23b') order by ID").Rows.Cast(Of DataRow).Select(Function(r) r(0)))
     End Sub
 
     <Fact>

@@ -94,7 +94,7 @@ Public Class HoaDonBanTests3
                    NoMessages()
                    Assert.Equal(0, Count("S04T_HOADONBAN_INFO_tmp", "P7_J24"))
                    Assert.Equal("CF01 NC01", String.Join(" ", SavedItems("P7_J24G").Rows.Cast(Of DataRow).Select(Function(r) r("MaHang"))))
-                   Assert.Equal("GopBan", Scalar("select Loai from S04T_LogChuyenGopBan where KhuVucCu = 'P7KV' order by ID desc limit 1"))
+                   Assert.Equal("GopBan P7T3>P7T2", Scalar("select concat(Loai, ' ', MaBanCu, '>', MaBanMoi) from S04T_LogChuyenGopBan where KhuVucCu = 'P7KV' order by ID desc limit 1"))
                    f.Close()
                End Sub)
     End Sub
