@@ -43,10 +43,11 @@ Partial Public Class S04F_HoaDonBan03
             Dim strMBTo As String
             Dim strMKPTo As String
 
-            ' The source table, read before SetControlText loads the target's bill into txtMaBan
-            ' and txtMaKV.
+            ' The source table and its return header, read before the target's bill is loaded
+            ' (GetData_SaleInvoice_Temp, then SetControlText into txtMaBan and txtMaKV).
             strMBFrom = txtMaBan.aaText
             strMKPFrom = txtMaKV.aaText
+            Dim dtReturnInfoTemp As DataTable = dtReturn_Info.Copy()
             If lblKhuVucChon.Text <> cboKhuVucChuyen.aaValueCode Then
 
                 Dim dtInfoTemp As New DataTable
@@ -54,7 +55,6 @@ Partial Public Class S04F_HoaDonBan03
                 ' reloads dtInfo, dtItem, dtReturn_Info and dtReturn_Item with the target table's
                 ' draft; these copies are what gets merged into the target.
                 Dim dtItemTemp As DataTable = dtItem.Copy()
-                Dim dtReturnInfoTemp As DataTable = dtReturn_Info.Copy()
                 Dim dtReturnItemTemp As DataTable = dtReturn_Item.Copy()
 
                 Call GetData_SaleInvoice_Temp(cboBanChuyen.aaValueCode, cboKhuVucChuyen.aaValueCode, lg, dtInfo, dtItem, dtReturn_Info, dtReturn_Item)
@@ -89,20 +89,6 @@ Partial Public Class S04F_HoaDonBan03
                 MergeTable(dtItem, dtItemTemp)
                 MergeTable(dtReturn_Item, dtReturnItemTemp)
 
-                ' The target had no return header but the source did, so the source header is
-                ' copied and restamped with the invoice, area and table fields now on the form.
-                ' Without it, the merged return items would have no header.
-                If dtReturn_Item.Rows.Count > 0 AndAlso dtReturn_Info.Rows.Count = 0 AndAlso dtReturnInfoTemp.Rows.Count > 0 Then
-                    Dim drMerge As DataRow = dtReturn_Info.NewRow
-                    drMerge.ItemArray = dtReturnInfoTemp.Rows(0).ItemArray
-                    drMerge("ID1") = txtID1.aaText
-
-                    drMerge("MaKV") = txtMaKV.aaText
-                    drMerge("MaBan") = txtMaBan.aaText
-
-                    dtReturn_Info.Rows.Add(drMerge)
-                End If
-
                 strMBTo = cboBanChuyen.aaValueCode
                 strMKPTo = cboKhuVucChuyen.aaValueCode
 
@@ -131,6 +117,20 @@ Partial Public Class S04F_HoaDonBan03
 
                 txtMaBan.aaText = cboBanChuyen.aaValueCode
 
+            End If
+
+            ' The target had no return header but the source did, so the source header is
+            ' copied and restamped with the invoice, area and table fields now on the form.
+            ' Without it, the merged return items would have no header.
+            If dtReturn_Item.Rows.Count > 0 AndAlso dtReturn_Info.Rows.Count = 0 AndAlso dtReturnInfoTemp.Rows.Count > 0 Then
+                Dim drMerge As DataRow = dtReturn_Info.NewRow
+                drMerge.ItemArray = dtReturnInfoTemp.Rows(0).ItemArray
+                drMerge("ID1") = txtID1.aaText
+
+                drMerge("MaKV") = txtMaKV.aaText
+                drMerge("MaBan") = txtMaBan.aaText
+
+                dtReturn_Info.Rows.Add(drMerge)
             End If
 
             ' Drawing is suspended while both grids are rebound and reformatted, then turned back

@@ -432,12 +432,13 @@ Public Class HoaDonBan03Tests
 
     <Fact>
     Public Sub Job23_MoveThenMergeAWholeTable()
-        SeedBill("P8_J23", KV, "P8B1", "P8M1:1:0")
+        SeedBill("P8_J23", KV, "P8B1", "P8M1:1:0", "P8M2:2:1")
         SeedBill("P8_J23b", KV, "P8B2", "P8M1:2:0", "P8M2:1:0")
         Exec("delete from S04T_LogChuyenGopBan where ID1 in ('P8_J23', 'P8_J23b')")
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan03())
                    ClickTable(f, KV, "P8B1")
+                   AddDish(f, "P8M2", -1)
                    Click(f.lnkChuyenGopBan)
                    Assert.True(f.pnlGopBan.Visible)
                    Pick(f.cboKhuVucChuyen, KV)
@@ -456,7 +457,9 @@ Public Class HoaDonBan03Tests
                End Sub)
         Assert.Equal("", Lines(KV, "P8B1"))
         Assert.Equal("", Lines(KV, "P8B3"))
-        Assert.Equal("P8M1:3:0 P8M2:1:0", Lines(KV, "P8B2"))
+        Assert.Equal("P8M1:3:0 P8M2:1:0 P8M2:1:1", Lines(KV, "P8B2"))
+        Assert.Equal("P8M2:1:1", Lines(KV, "P8B2", "S04T_PhieuTraHangKH_ITEM_tmp"))
+        Assert.Equal("P8B2", Scalar("select MaBan from S04T_PhieuTraHangKH_INFO_tmp where ID1 = 'P8_J23b'"))
         Assert.Equal(0L, Stale("P8_J23b"))
         Assert.Equal({"ChuyenBan P8B1>P8B3", "GopBan P8B3>P8B2"}, Db.Table("select concat(Loai, ' ', MaBanCu, '>', MaBanMoi) from S04T_LogChuyenGopBan where ID1 in ('P8_J23', 'P8_J23b') order by ID").Rows.Cast(Of DataRow).Select(Function(r) r(0)))
     End Sub
