@@ -118,6 +118,11 @@ Partial Public Class S04F_HoaDonBan03
             ' If the table has no pending bill, a new one is started; otherwise its saved
             ' temporary bill is loaded.
             If tblBanDaDat.Select("MaKV = '" & txtMaKV.aaText & "' and MaBan = '" & txtMaBan.aaText & "'").Length = 0 Then
+                ' The new bill starts clean, as a free table clicked on the floor map does.
+                RefreshControl(Me)
+                txtMaBan.aaText = txtChonBan.aaValueCode
+                txtMaKV.aaText = txtChonBan.aaValueName
+                txtAreaName.aaText = txtChonBan.aaField3
 
                 aaGetMaDVCS()
                 aaGetCounter() ' Lấy số chứng từ
@@ -235,10 +240,9 @@ Partial Public Class S04F_HoaDonBan03
                 ' The change due was just reset to 0, so it is recomputed from the cash given.
                 txtTienKhachDua_aaTextChanged(Nothing, Nothing)
 
-                txtDishID.aaValueCode = "" : txtDishID.aaText = "" : txtDishID.Focus()
-                txtQty.aaText = 1
-
             End If
+            txtDishID.aaValueCode = "" : txtDishID.aaText = "" : txtDishID.Focus()
+            txtQty.aaText = 1
 
         Catch ex As Exception
             Throw ex

@@ -33,6 +33,7 @@ Public Class HoaDonBan03Tests
     <Fact>
     Public Sub Job02_QuickPickByCode_F12_LoadsTheTablesBill()
         SeedBill("P8_J2", KV, "P8B3", "P8M2:1:0")
+        Exec("update S04T_HOADONBAN_INFO_tmp set CK = 10, PhiPhucVu = 5, GhiChu = 'x', TrangThai = 1 where ID1 = 'P8_J2'")
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan03())
                    f.txtChonBan.aaText = "x"
@@ -44,8 +45,12 @@ Public Class HoaDonBan03Tests
                    Assert.Equal(KV, f.txtMaKV.aaText)
                    Assert.Equal("P8M2", Column(f.gItem, "MaHang"))
                    Assert.True(f.txtDishID.Focused)
+                   f.txtChonBan.aaText = "P8B4"
+                   Key(f.txtChonBan, Keys.Enter)
+                   AddDish(f, "P8M1", 1)
                    f.Close()
                End Sub)
+        Assert.Equal("0 0  0 10000", String.Join(" ", Db.Table("select CK, PhiPhucVu, GhiChu, TrangThai, TongTien from S04T_HOADONBAN_INFO_tmp where MaKV = @p0 and MaBan = 'P8B4'", KV).Rows(0).ItemArray))
     End Sub
 
     <Fact>
