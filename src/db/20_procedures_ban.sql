@@ -112,7 +112,10 @@ END//
 
 CREATE PROCEDURE CF01S_GetData_KHTraHang_Item_Temp(IN TableID VARCHAR(20), IN AreaID VARCHAR(20), IN lang VARCHAR(10))
 BEGIN
-  SELECT r.* FROM S04T_PhieuTraHangKH_ITEM_tmp r
+  SELECT r.ID, r.ID1, r.MaHang, IF(r.TenHang = '', S00F_Ten(lang, h.TenHang_V, h.TenHang_E), r.TenHang) AS TenHang,
+         IF(r.DVT = '', IFNULL(h.DVT, ''), r.DVT) AS DVT, r.MaKho, r.SoLuong, r.GiaBan, r.GiaTruoc, r.GiaVon, r.TienHang,
+         r.CK, r.TienCK, r.CK2, r.TienCK2, r.ThanhTien, r.STTien, r.STCK, r.KhuyenMai, r.TrangThai, r.Field1, r.Huy, r.GhiChu
+  FROM S04T_PhieuTraHangKH_ITEM_tmp r LEFT JOIN S00T_HangHoa h ON h.MaHang = r.MaHang
   WHERE r.ID1 IN (SELECT i.ID1 FROM S04T_HOADONBAN_INFO_tmp i WHERE i.MaBan = TableID AND i.MaKV = AreaID
                   UNION SELECT h.ID1 FROM S04T_PhieuTraHangKH_INFO_tmp h WHERE h.MaBan = TableID AND h.MaKV = AreaID)
   ORDER BY r.ID;
@@ -171,7 +174,10 @@ END//
 
 CREATE PROCEDURE S04S_GetData_KHTraHang_Item_Tmp(IN ID1 VARCHAR(50), IN lang VARCHAR(10))
 BEGIN
-  SELECT r.* FROM S04T_PhieuTraHangKH_ITEM_tmp r WHERE r.ID1 = ID1 ORDER BY r.ID;
+  SELECT r.ID, r.ID1, r.MaHang, IF(r.TenHang = '', S00F_Ten(lang, h.TenHang_V, h.TenHang_E), r.TenHang) AS TenHang,
+         IF(r.DVT = '', IFNULL(h.DVT, ''), r.DVT) AS DVT, r.MaKho, r.SoLuong, r.GiaBan, r.GiaTruoc, r.GiaVon, r.TienHang,
+         r.CK, r.TienCK, r.CK2, r.TienCK2, r.ThanhTien, r.STTien, r.STCK, r.KhuyenMai, r.TrangThai, r.Field1, r.Huy, r.GhiChu
+  FROM S04T_PhieuTraHangKH_ITEM_tmp r LEFT JOIN S00T_HangHoa h ON h.MaHang = r.MaHang WHERE r.ID1 = ID1 ORDER BY r.ID;
 END//
 
 -- ------------------------------------------------------------------ saved bill by number
@@ -197,7 +203,10 @@ END//
 
 CREATE PROCEDURE S04S_GetKHTraHangItem(IN ID1 VARCHAR(50), IN lang VARCHAR(10))
 BEGIN
-  SELECT r.* FROM S04T_PhieuTraHangKH_ITEM r WHERE r.ID1 = ID1 ORDER BY r.ID;
+  SELECT r.ID, r.ID1, r.MaHang, IF(r.TenHang = '', S00F_Ten(lang, h.TenHang_V, h.TenHang_E), r.TenHang) AS TenHang,
+         IF(r.DVT = '', IFNULL(h.DVT, ''), r.DVT) AS DVT, r.MaKho, r.SoLuong, r.GiaBan, r.GiaTruoc, r.GiaVon, r.TienHang,
+         r.CK, r.TienCK, r.CK2, r.TienCK2, r.ThanhTien, r.STTien, r.STCK, r.KhuyenMai, r.TrangThai, r.Field1, r.Huy, r.GhiChu
+  FROM S04T_PhieuTraHangKH_ITEM r LEFT JOIN S00T_HangHoa h ON h.MaHang = r.MaHang WHERE r.ID1 = ID1 ORDER BY r.ID;
 END//
 
 DELIMITER ;

@@ -89,13 +89,15 @@ BEGIN
 END//
 
 -- Kitchen ticket. Type 0: the header (the caller adds MayIn). Type 1: the lines not yet sent to
--- the kitchen (TrangThai 0) whose group prints on Printer ('' = every printer).
+-- the kitchen (TrangThai 0) whose group prints on Printer ('' = every printer); a line without a
+-- name or unit takes the item's, in the bill's language.
 CREATE PROCEDURE S00S_GetReport_InCheBien(IN ID1 VARCHAR(50), IN lang VARCHAR(10), IN Type INT, IN Printer VARCHAR(255))
 BEGIN
   IF IFNULL(Type, 0) = 0 THEN
     CALL S04S_InPhieuBep_Info(ID1, lang);
   ELSE
-    SELECT b.MaHang AS DishID, b.TenHang AS DishName, b.DVT AS Unit, SUM(b.SoLuong) AS Qty,
+    SELECT b.MaHang AS DishID, IF(b.TenHang = '', S00F_Ten(lang, h.TenHang_V, h.TenHang_E), b.TenHang) AS DishName,
+           IF(b.DVT = '', h.DVT, b.DVT) AS Unit, SUM(b.SoLuong) AS Qty,
            b.GhiChu AS Note, n.MaNhom, S00F_Ten(lang, n.TenNhom_V, n.TenNhom_E) AS TenNhom
     FROM S04V_HOADONBAN_ITEM b
     JOIN S00T_HangHoa h ON h.MaHang = b.MaHang
@@ -109,7 +111,8 @@ BEGIN
 END//
 
 -- Returned-items slip. Type 0: the header with the amount returned. Type 1: the returned lines
--- not printed yet (Field1 and TrangThai not 3) whose group prints on Printer ('' = every printer).
+-- not printed yet (Field1 and TrangThai not 3) whose group prints on Printer ('' = every printer),
+-- a line without a name or unit taking the item's, in the bill's language.
 CREATE PROCEDURE S00S_GetReport_HoaDonBan_TraHang(IN ID1 VARCHAR(50), IN lang VARCHAR(10), IN Type INT, IN Printer VARCHAR(255))
 BEGIN
   DECLARE v_tam INT DEFAULT S00F_HoaDonDangMo(ID1);
@@ -123,7 +126,8 @@ BEGIN
     LEFT JOIN S00T_KhuVuc k ON k.MaKV = i.MaKV
     ORDER BY i.IDTuTang LIMIT 1;
   ELSE
-    SELECT r.MaHang AS DishID, r.TenHang AS DishName, r.DVT AS Unit, r.SoLuong AS Qty, r.GiaBan AS Price,
+    SELECT r.MaHang AS DishID, IF(r.TenHang = '', S00F_Ten(lang, h.TenHang_V, h.TenHang_E), r.TenHang) AS DishName,
+           IF(r.DVT = '', h.DVT, r.DVT) AS Unit, r.SoLuong AS Qty, r.GiaBan AS Price,
            r.ThanhTien AS Amount, r.GhiChu AS Note, S00F_Ten(lang, n.TenNhom_V, n.TenNhom_E) AS TenNhom
     FROM S04V_PhieuTraHangKH_ITEM r
     JOIN S00T_HangHoa h ON h.MaHang = r.MaHang
