@@ -60,7 +60,9 @@ Public Class Form1
 
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-
+        ' The session user that the parameterless screens assume (the sales screens' own
+        ' parameterless constructors set the same).
+        MdBanHang.strUser = "admin"
     End Sub
 
     Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click

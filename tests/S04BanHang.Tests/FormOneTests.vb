@@ -63,6 +63,20 @@ Public Class FormOneTests
     End Sub
 
     <Fact>
+    Public Sub WholesaleInvoice_OpenedFirst_HasTheSessionUsersStaff()
+        MdBanHang.strUser = ""
+        Ui.Run(Sub()
+                   Dim f1 = Open(New Form1)
+                   f1.Button3.PerformClick()
+                   Pump()
+                   Dim si = Opened(Of S04F_HoaDonBanSi)()
+                   Assert.Equal("NV01", si.cboMaNVLap.aaValueCode)
+                   si.Close()
+                   f1.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub RetailListShowsTheMatchingInvoicesAndOpensTheChosenOne()
         Ui.Run(Sub()
                    Ui.DialogHandler = Sub(d)
