@@ -9,7 +9,7 @@ Public Class S04F_BK_HoaDonBanLe
     Public Sub New()
         InitializeComponent()
         obj = New sys_ConData.sys_ConData
-        sec = New sg_Sercurity.sg_Sercurity(obj, strUser, "v")
+        sec = New sg_Sercurity.sg_Sercurity(obj, strUser, lg)
     End Sub
 
     Private Sub S04F_BK_HoaDonBanLe_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
