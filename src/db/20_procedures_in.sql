@@ -6,8 +6,8 @@ DELIMITER //
 -- Payment slip of bill ID1 read from the open (Tam 1) or saved (Tam 0) copy. Type 0: one header
 -- row with the totals the slip prints (TotalAmount goods, CostAmount service charge, DiscAmount
 -- discount, VATAmount tax, TotalPayment to pay, Field4 paid by the customer, PaidAmount deposit);
--- InLai is 1 on a reprint. Type 1: the lines, one per item and price, hourly lines left out
--- (they are printed from S04S_GetData_TienGio_Print).
+-- InLai is 1 on a reprint. Type 1: the lines, one per item and price (a line without a unit takes
+-- the item's), hourly lines left out (they are printed from S04S_GetData_TienGio_Print).
 CREATE PROCEDURE S04S_InPhieuThanhToan(IN ID1 VARCHAR(50), IN lang VARCHAR(10), IN Type INT, IN Reprint INT, IN Tam INT)
 BEGIN
   IF IFNULL(Type, 0) = 0 THEN
@@ -27,10 +27,10 @@ BEGIN
     WHERE i.ID1 = ID1 AND i.Tam = Tam
     ORDER BY i.IDTuTang LIMIT 1;
   ELSE
-    SELECT b.MaHang AS DishID, MIN(b.TenHang) AS DishName, MIN(b.DVT) AS Unit, SUM(b.SoLuong) AS Qty,
+    SELECT b.MaHang AS DishID, MIN(b.TenHang) AS DishName, IFNULL(NULLIF(MIN(b.DVT), ''), MIN(h.DVT)) AS Unit, SUM(b.SoLuong) AS Qty,
            b.GiaBan AS Price, b.CK AS Discount, SUM(b.TienCK) AS DiscAmount, SUM(b.ThanhTien) AS Amount,
            MAX(b.GhiChu) AS Note, S00F_Bool(b.KhuyenMai) AS Gift
-    FROM S04V_HOADONBAN_ITEM b
+    FROM S04V_HOADONBAN_ITEM b LEFT JOIN S00T_HangHoa h ON h.MaHang = b.MaHang
     WHERE b.ID1 = ID1 AND b.Tam = Tam AND b.MaHang NOT IN ('TienGio', 'TienGio2')
     GROUP BY b.MaHang, b.GiaBan, b.CK, b.KhuyenMai
     HAVING SUM(b.SoLuong) <> 0
@@ -169,9 +169,9 @@ BEGIN
     WHERE i.Huy = FALSE AND i.SiLe = TRUE AND IFNULL(i.Field3, i.NgayLap) >= v_tu AND IFNULL(i.Field3, i.NgayLap) < v_den
       AND (v_nv = '' OR i.MaNVLap = v_nv);
   ELSE
-    SELECT b.MaHang, MIN(b.TenHang) AS TenHang, MIN(b.DVT) AS DVT, SUM(b.SoLuong) AS SoLuong,
+    SELECT b.MaHang, MIN(b.TenHang) AS TenHang, IFNULL(NULLIF(MIN(b.DVT), ''), MIN(h.DVT)) AS DVT, SUM(b.SoLuong) AS SoLuong,
            SUM(b.TienHang) AS TienHang, SUM(b.TienCK) AS TienCK, SUM(b.ThanhTien) AS ThanhTien
-    FROM S04T_HOADONBAN_INFO i JOIN S04T_HOADONBAN_ITEM b ON b.ID1 = i.ID1
+    FROM S04T_HOADONBAN_INFO i JOIN S04T_HOADONBAN_ITEM b ON b.ID1 = i.ID1 LEFT JOIN S00T_HangHoa h ON h.MaHang = b.MaHang
     WHERE i.Huy = FALSE AND i.SiLe = TRUE AND IFNULL(i.Field3, i.NgayLap) >= v_tu AND IFNULL(i.Field3, i.NgayLap) < v_den
       AND (v_nv = '' OR i.MaNVLap = v_nv)
     GROUP BY b.MaHang

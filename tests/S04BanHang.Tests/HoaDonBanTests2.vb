@@ -183,7 +183,7 @@ Public Class HoaDonBanTests2
                    Key(f, Keys.F9)
                    NoMessages()
                    Dim slip = Printed("P7QuayThu - rptPhieuThanhToan")
-                   Assert.Contains("CF01", slip) : Assert.Contains("MA01", slip)
+                   Assert.Contains("CF01 | CF01 | Ly |", slip) : Assert.Contains("MA01", slip)
                    Assert.Contains(sys_Utility.sys_Utility.DocSoRaChu(20000), slip)
                    Assert.Contains(Format(20000, "#,##0"), slip)
                    Assert.Equal("2 2 / 2", States())
