@@ -139,6 +139,12 @@ Public Module Db
         Return Db.Table("select MaHang, SoLuong, GiaBan, TrangThai, ThanhTien, CK from " & table & " where ID1 = @p0 order by MaHang, TrangThai", ID1)
     End Function
 
+    ''' <summary>Removes the draft bill ID1 a test opened (its lines and header).</summary>
+    Public Sub DeleteDraft(ByVal ID1 As String)
+        Exec("delete from S04T_HOADONBAN_ITEM_tmp where ID1 = @p0", ID1)
+        Exec("delete from S04T_HOADONBAN_INFO_tmp where ID1 = @p0", ID1)
+    End Sub
+
     ''' <summary>SoCuoiDVCS and SoCuoi of a document counter.</summary>
     Public Function Counter(ByVal loai As String) As Integer()
         Dim r = Db.Table("select SoCuoiDVCS, SoCuoi from sys_Counter where LoaiCT = @p0", loai).Rows(0)

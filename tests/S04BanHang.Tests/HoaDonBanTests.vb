@@ -74,8 +74,7 @@ Public Class HoaDonBanTests
                        f.Close()
                    End Sub)
         Finally
-            Exec("delete from S04T_HOADONBAN_ITEM_tmp where ID1 = @p0", id1)
-            Exec("delete from S04T_HOADONBAN_INFO_tmp where ID1 = @p0", id1)
+            DeleteDraft(id1)
         End Try
         Setting("ChonBanMacDinh", "0")
         Ui.Run(Sub()
