@@ -97,12 +97,13 @@ Namespace S00_DanhMuc
             g.DataSource = dt
         End Sub
 
-        ''' <summary>Builds the grid's columns once and reads the table's defaults (the new rows'
+        ''' <summary>Builds the grid's columns and reads the table's defaults afresh (the new rows'
         ''' values); AUTO_INCREMENT columns and types the grid can't edit are read-only.</summary>
         Private Sub TaoCot()
             obj.Add_NewCommand("select COLUMN_NAME, COLUMN_DEFAULT, EXTRA from information_schema.COLUMNS where TABLE_SCHEMA = database() and TABLE_NAME = @Bang", sys_ConData.sys_ConData.cmdType.text)
             obj.Add_MyParametersCommand("@Bang", SqlDbType.NVarChar, tenBang)
             Dim tuTang As New List(Of String)
+            macDinh.Clear()
             For Each r As DataRow In obj.ExecCommand_ReturnTable(obj.Get_NewCommand()).Rows
                 Dim c As DataColumn = dt.Columns(CStr(r("COLUMN_NAME")))
                 Dim s As String = Convert.ToString(r("COLUMN_DEFAULT"))

@@ -266,8 +266,9 @@ Namespace sg_Controls
             If aaSelectAllFocus Then tb.BeginInvoke(New MethodInvoker(AddressOf tb.SelectAll))
         End Sub
 
-        ' Leaving with a typed code that matches a row chooses that row.
+        ' Leaving with a typed code that matches a row chooses that row; a key pressed here is forgotten.
         Private Sub tb_Leave(ByVal sender As Object, ByVal e As EventArgs) Handles tb.Leave
+            _keyDown = Keys.None
             HideList()
             If _code = "" AndAlso tb.Text.Trim <> "" Then
                 Dim r As DataRow = FindCode(tb.Text.Trim)

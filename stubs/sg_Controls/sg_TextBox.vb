@@ -81,7 +81,9 @@ Namespace sg_Controls
             If aaSelectAllFocus Then tb.BeginInvoke(New MethodInvoker(AddressOf tb.SelectAll))
         End Sub
 
+        ' A key pressed here is forgotten once the focus leaves (see tb_KeyUp).
         Private Sub tb_Leave(ByVal sender As Object, ByVal e As EventArgs) Handles tb.Leave
+            _keyDown = Keys.None
             _editing = False
             ShowText()
         End Sub

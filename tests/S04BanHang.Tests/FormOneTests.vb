@@ -63,6 +63,35 @@ Public Class FormOneTests
     End Sub
 
     <Fact>
+    Public Sub PriceList_AddedThenDeleted_DropsItsColumnAndTheScreenStays()
+        Exec("delete from S00T_DMBangGia where MaBG = 'P13BG'")
+        Exec("alter table S00T_BangGia drop column if exists P13BG")
+        Dim prices01 = Db.Table("select MaHang, BG01 from S00T_BangGia order by MaHang")
+        Ui.Run(Sub()
+                   Dim f1 = Open(New Form1)
+                   f1.Button14.PerformClick()
+                   Pump()
+                   Dim bg = Opened(Of S00_DanhMuc.S00F_BangGia)()
+                   Dim grids = bg.Controls.Find("g", True).Cast(Of DataGridView)()
+                   Dim lists = grids.First(Function(g) g.Columns.Contains("MaBG")), prices = grids.First(Function(g) g.Columns.Contains("MaHang"))
+                   Dim buttons = lists.Parent.Controls.Find("btnThem", True)(0).Parent
+                   Click(buttons.Controls("btnThem"))
+                   lists.CurrentRow.Cells("MaBG").Value = "P13BG"
+                   Click(buttons.Controls("btnLuu"))
+                   Assert.True(prices.Columns.Contains("P13BG"))
+                   lists.CurrentCell = lists.Rows.Cast(Of DataGridViewRow).First(Function(r) Equals(r.Cells("MaBG").Value, "P13BG")).Cells("MaBG")
+                   Answers.Enqueue(DialogResult.Yes)
+                   Click(buttons.Controls("btnXoa"))
+                   Assert.False(prices.Columns.Contains("P13BG"))
+                   Assert.True(bg.Visible)
+                   bg.Close()
+                   f1.Close()
+               End Sub)
+        Assert.Equal(0L, CLng(Scalar("select count(*) from S00T_DMBangGia where MaBG = 'P13BG'")))
+        Assert.Equal(prices01.Rows.Cast(Of DataRow).Select(Function(r) r(0) & r(1)), Db.Table("select MaHang, BG01 from S00T_BangGia order by MaHang").Rows.Cast(Of DataRow).Select(Function(r) r(0) & r(1)))
+    End Sub
+
+    <Fact>
     Public Sub WholesaleInvoice_OpenedFirst_HasTheSessionUsersStaff()
         MdBanHang.strUser = ""
         Ui.Run(Sub()

@@ -126,10 +126,12 @@ Public Class HoaDonBan03Tests
                    AddDish(f, "P8M1", -1)
                    AddDish(f, "P8M2", -1)
                    Assert.Equal("P8M2", Column(f.gReturn, "MaHang"))
+                   ' The next dish after a return is added.
+                   AddDish(f, "P8M1", 1)
                    Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
                    f.Close()
                End Sub)
-        Assert.Equal("P8M1:2:0 P8M2:1:1", Lines(KV, "P8B1"))
+        Assert.Equal("P8M1:3:0 P8M2:1:1", Lines(KV, "P8B1"))
         Assert.Equal("P8M2:1:1", Lines(KV, "P8B1", "S04T_PhieuTraHangKH_ITEM_tmp"))
     End Sub
 

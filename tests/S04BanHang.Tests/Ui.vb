@@ -162,17 +162,19 @@ Public Module Ui
         Pump()
     End Sub
 
-    ''' <summary>Dish code typed, Enter, then the quantity and Enter, as at the till: the dish's Enter
-    ''' moves the focus to the quantity box on its key-down, so its key-up reaches that box.</summary>
+    ''' <summary>Dish code typed, Enter, then the quantity and Enter, as at the till: each Enter's
+    ''' key-up reaches the box its key-down left the focus in (the dish's Enter moves it to the
+    ''' quantity box, a return's Enter back to the dish box).</summary>
     Public Sub AddDish(ByVal f As Form, ByVal code As String, ByVal qty As Double)
         Dim d = f.Controls.Find("txtDishID", True)(0).Controls.OfType(Of TextBox)().First()
-        Dim q = CType(f.Controls.Find("txtQty", True)(0), sg_Controls.sg_TextBox)
+        Dim q = CType(f.Controls.Find("txtQty", True)(0), sg_Controls.sg_TextBox).Controls.OfType(Of TextBox)().First()
         d.Focus()
         d.Text = code
         Raise(d, "OnKeyDown", New KeyEventArgs(Keys.Enter))
-        Raise(q.Controls.OfType(Of TextBox)().First(), "OnKeyUp", New KeyEventArgs(Keys.Enter))
-        q.aaText = qty
-        Key(q, Keys.Enter)
+        Raise(q, "OnKeyUp", New KeyEventArgs(Keys.Enter))
+        q.Text = qty
+        Raise(q, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Raise(If(d.Focused, d, q), "OnKeyUp", New KeyEventArgs(Keys.Enter))
     End Sub
 
     ''' <summary>Puts the grid's cursor on a cell and raises a mouse event there.</summary>
