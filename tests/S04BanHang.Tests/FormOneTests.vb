@@ -66,7 +66,8 @@ Public Class FormOneTests
     Public Sub PriceList_AddedThenDeleted_DropsItsColumnAndTheScreenStays()
         Exec("delete from S00T_DMBangGia where MaBG = 'P13BG'")
         Exec("alter table S00T_BangGia drop column if exists P13BG")
-        Dim prices01 = Db.Table("select MaHang, BG01 from S00T_BangGia order by MaHang")
+        Dim prices01 = Function() String.Join(" ", Db.Table("select MaHang, BG01 from S00T_BangGia order by MaHang").Rows.Cast(Of DataRow).Select(Function(r) r(0) & ":" & r(1)))
+        Dim before = prices01()
         Ui.Run(Sub()
                    Dim f1 = Open(New Form1)
                    f1.Button14.PerformClick()
@@ -88,7 +89,7 @@ Public Class FormOneTests
                    f1.Close()
                End Sub)
         Assert.Equal(0L, CLng(Scalar("select count(*) from S00T_DMBangGia where MaBG = 'P13BG'")))
-        Assert.Equal(prices01.Rows.Cast(Of DataRow).Select(Function(r) r(0) & r(1)), Db.Table("select MaHang, BG01 from S00T_BangGia order by MaHang").Rows.Cast(Of DataRow).Select(Function(r) r(0) & r(1)))
+        Assert.Equal(before, prices01())
     End Sub
 
     <Fact>
