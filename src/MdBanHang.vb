@@ -96,12 +96,12 @@ Module MdBanHang
             If frm.Name = arr_f.Item(i).Name Then
                 bCheck = True
                 For index = 1 To TotalForm
-                    If frm.Name = myForm(i).Name Then
-                        myForm(i).Activate()
-                        Exit Function
+                    If frm.Name = arr_f.Item(i).Name Then
+                        arr_f.Item(i).Activate()
+                        Return bCheck
                     End If
                 Next
-                Exit Function
+                Return bCheck
             End If
         Next
         ' The new form is stored at the slot equal to the number of open forms counted before it
