@@ -36,7 +36,7 @@ Public Class S04F_DKL_HoaDonBanLe
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-        find = 0
+        find = 1
         obj = New sys_ConData.sys_ConData
         sec = New sg_Sercurity.sg_Sercurity(obj, strUser, "v")
         objDanhMuc = New S00_DanhMuc.S00C_DanhMuc(obj, lg)
@@ -60,7 +60,7 @@ Public Class S04F_DKL_HoaDonBanLe
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
         ' Add any initialization after the InitializeComponent() call.
-        find = 0
+        find = 1
         sec = objSec
         lg = strLang
         obj = objData
@@ -110,7 +110,7 @@ Public Class S04F_DKL_HoaDonBanLe
 
             Dim dtKho As DataTable = objDanhMuc.GetCodeName_KhachHang
             rowNullFirst = dtKho.NewRow : rowNullFirst("Code") = "" : rowNullFirst("Name") = ""
-            dtKho.Rows.Add(rowNullFirst)
+            dtKho.Rows.InsertAt(rowNullFirst, 0)
             cboMaKH.aaDataSource = dtKho
 
         Catch ex As Exception
