@@ -27,7 +27,7 @@ Public Class S04F_DKL_HoaDonBanSi
 
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
-        find = 0 'Xem tuoi
+        find = 1 'Xem tuoi
         MdBanHang.obj = New sys_ConData.sys_ConData
         MdBanHang.sec = New sg_Sercurity.sg_Sercurity(MdBanHang.obj, MdBanHang.strUser, "v")
         MdBanHang.objDanhMuc = New S00_DanhMuc.S00C_DanhMuc(MdBanHang.obj, MdBanHang.lg)
@@ -45,7 +45,7 @@ Public Class S04F_DKL_HoaDonBanSi
 
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
-        find = 0 'Xem tuoi
+        find = 1 'Xem tuoi
         MdBanHang.sec = objSec
         MdBanHang.lg = strLang
         MdBanHang.obj = objData
@@ -100,9 +100,8 @@ Public Class S04F_DKL_HoaDonBanSi
             dr_KhachHang = dt_KhachHang.NewRow
             dr_KhachHang.Item("Code") = ""
             dr_KhachHang.Item("Name") = ""
-            ' The customer blank row is added last, while the warehouse and staff blank rows go at
-            ' index 0.
-            dt_KhachHang.Rows.Add(dr_KhachHang)
+            ' The customer blank row goes at index 0, like the warehouse and staff blank rows.
+            dt_KhachHang.Rows.InsertAt(dr_KhachHang, 0)
             cboMaKH.aaDataSource = dt_KhachHang
 
         Catch ex As Exception
