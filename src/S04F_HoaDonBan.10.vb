@@ -224,8 +224,8 @@ Partial Public Class S04F_HoaDonBan
                         txtTienCK.Enabled = True
                     End If
                     ' Card details come from dtDSTheVip. With no card code, the fields are reset
-                    ' to 1900-01-01 and zeros. A code missing from the list leaves the previous
-                    ' values on screen.
+                    ' to 1900-01-01 and zeros. A code missing from the list resets them the same
+                    ' way.
                     If txtMaTheVip.aaText.Trim.Length > 0 Then
                         Dim dr As DataRow()
                         dr = dtDSTheVip.Select("MaThe='" & txtMaTheVip.aaText & "'")
@@ -238,6 +238,15 @@ Partial Public Class S04F_HoaDonBan
                             chkSuDung01.aaChecked = dr(0)("SuDung")
                             txtMucChietKhau.aaText = dr(0)("MucChietKhau").ToString
                             txtDiemTichLuy.aaText = dr(0)("DiemTichLuy").ToString
+                        Else
+                            txtTenKH1.aaText = ""
+                            txtDiaChi1.aaText = ""
+                            txtDienThoai1.aaText = ""
+                            dtpNgayPhatHanh.aaValue = New Date(1900, 1, 1)
+                            dtpNgayHetHan.aaValue = New Date(1900, 1, 1)
+                            chkSuDung01.aaChecked = False
+                            txtMucChietKhau.aaText = 0
+                            txtDiemTichLuy.aaText = 0
                         End If
                     Else
                         txtTenKH1.aaText = ""
@@ -288,6 +297,7 @@ Partial Public Class S04F_HoaDonBan
             End If
             aaReloadChungTu = New S04F_TachBill02(txtID1.aaText, txtID2.aaText, txtMaKV.aaText, txtMaBan.aaText, MdBanHang.obj, MdBanHang.strUser, MdBanHang.lg)
             aaReloadChungTu.ShowDialog()
+            aaReloadChungTu.Dispose()
         Catch ex As Exception
             MessageBox.Show("Lỗi:" & ex.Message, "RalneTix", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
@@ -322,7 +332,8 @@ Partial Public Class S04F_HoaDonBan
             _aaRefreshKhachHang = New S00_DanhMuc.S00F_KhachHang(MdBanHang.obj, MdBanHang.sec, MdBanHang.lg, MdBanHang.strUser, "KH")
             _aaRefreshKhachHang.Show()
         Catch ex As Exception
-            ' Errors here are dropped without a message.
+            ' Errors here are reported in a message.
+            MessageBox.Show("Lỗi:" & ex.Message, "RalneTix", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
         End Try
     End Sub
@@ -357,6 +368,7 @@ Partial Public Class S04F_HoaDonBan
             End If
             fTachBan = New S04F_TachBan(dtChietKhauHangHoa, MdBanHang.obj, MdBanHang.sec, txtMaKV.aaText, txtMaBan.aaText, txtID1.aaText, MdBanHang.strUser, MdBanHang.lg)
             fTachBan.ShowDialog()
+            fTachBan.Dispose()
         Catch ex As Exception
             MsgBox("Lỗi." & vbCrLf & ex.Message, , "RalneTix")
             Exit Sub
