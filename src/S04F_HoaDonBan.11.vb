@@ -180,6 +180,7 @@ Partial Public Class S04F_HoaDonBan
                             End If
                         Next
                     End If
+                    rp.Dispose()
 
                 End If
 
@@ -250,6 +251,7 @@ Partial Public Class S04F_HoaDonBan
                             rp.Print()
                         Next
                     End If
+                    rp.Dispose()
                 End If
             Next
         Catch ex As Exception
@@ -311,7 +313,7 @@ Partial Public Class S04F_HoaDonBan
                 ' This branch is used when the deposit is larger than TotalPayment. The
                 ' "remaining" line is then negative, for example deposit 500,000 and payment
                 ' 350,000 prints -150,000.
-                If (dtDetail.Rows(0)("Field4") <> 0) And (CDbl(dtDetail.Rows(0)("Field4")) - dtDetail.Rows(0)("TotalPayment")) > 0 Then
+                If Not IsDBNull(dtDetail.Rows(0)("Field4")) AndAlso (dtDetail.Rows(0)("Field4") <> 0) AndAlso (CDbl(dtDetail.Rows(0)("Field4")) - dtDetail.Rows(0)("TotalPayment")) > 0 Then
                     tongcong = tongcong & strDatCoc & " " & Format(CDbl(dtDetail.Rows(0)("Field4")), "#,##0") & vbNewLine
                     Dim TienTraLai As Double = dtDetail.Rows(0)("TotalPayment") - CDbl(dtDetail.Rows(0)("Field4"))
                     tongcong = tongcong & strConLai & " " & Format(TienTraLai, "#,##0") & vbNewLine
@@ -326,9 +328,9 @@ Partial Public Class S04F_HoaDonBan
                 End If
             End If
 
-            ' tongcong always holds at least the first total line, so Length - 1 is never
-            ' negative. This drops the last character of the final line break.
-            dtDetail.Rows(0)("TongCong") = tongcong.Substring(0, tongcong.Length - 1)
+            ' tongcong always holds at least the first total line, so Length - 2 is never
+            ' negative. This drops the final line break.
+            dtDetail.Rows(0)("TongCong") = tongcong.Substring(0, tongcong.Length - vbNewLine.Length)
             ' The amount in words comes from the form's total text, not from dtDetail. CULng
             ' rounds any fraction and throws on negative or non-numeric text.
             dtDetail.Rows(0)("TienBangChu") = sys_Utility.sys_Utility.DocSoRaChu(CULng(txtTongTien.aaText))
@@ -367,7 +369,7 @@ Partial Public Class S04F_HoaDonBan
                 Me.Cursor = Cursors.Default
                 Return False
             Else
-                Dim rp As New FastReport.Report
+                Using rp As New FastReport.Report
                 For n As Integer = 1 To SoLanInPhieu
                     Dim pathReport As String
                     pathReport = Application.StartupPath & "\BaoCao\Reports\" & PhieuTTMacDinh
@@ -382,6 +384,7 @@ Partial Public Class S04F_HoaDonBan
                     rp.PrintSettings.ShowDialog = False
                     rp.Print()
                 Next
+                End Using
             End If
             Me.Cursor = Cursors.Default
             Return True

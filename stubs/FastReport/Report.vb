@@ -8,6 +8,7 @@ Imports System.Text
 Namespace FastReport
 
     Public Class Report
+        Inherits System.ComponentModel.Component
 
         Private reportPath As String = ""
         Private templateSources As New List(Of String)
