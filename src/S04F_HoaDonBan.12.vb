@@ -230,7 +230,7 @@ Partial Public Class S04F_HoaDonBan
     Private Sub gDish_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles gDish.Click
         Try
             ' Clicking a group row shows no prices.
-            If gDish.Row > 0 And gDish.Rows(gDish.Row).IsNode Then Exit Sub
+            If gDish.Row < 0 OrElse (gDish.Row > 0 AndAlso gDish.Rows(gDish.Row).IsNode) Then Exit Sub
             Dim rowIndex As Row
             rowIndex = gDish.Rows(gDish.Row())
             ' This also covers row 0, which the check above skips.
