@@ -78,7 +78,8 @@ Partial Public Class S04F_HoaDonBan
                                 dtItem.Rows.Add(drItem)
                                 drItem.Item("ID1") = txtID1.aaText 'ma phieu
                                 drItem.Item("MaHang") = MaHang
-                                drItem.Item("TenHang") = gDish(gDish.Row, "TenHang") 'ten hang
+                                Dim drMon As DataRow() = dtNhomHangHangHoa.Select("MaHang = '" & MaHang & "'")
+                                drItem.Item("TenHang") = If(drMon.Length > 0, drMon(0)("TenHang"), gDish(gDish.Row, "TenHang")) 'ten hang
                                 ' A new component line starts with the quantity set for it in the
                                 ' set menu.
                                 drItem.Item("SoLuong") = drGoiMonNhanh(j).Item("SoLuong") 'so luong
