@@ -346,7 +346,7 @@ Partial Public Class S04F_HoaDonBan
                     Next
                     .Rows(r1).Height = 24
                 Next
-                gTable.Styles.EmptyArea.BackColor = Color.Transparent
+                .Styles.EmptyArea.BackColor = Color.Transparent
                 .Redraw = True
             End With
 
