@@ -94,10 +94,16 @@ Partial Public Class S04F_HoaDonBan
 
                                 drItem1("GiaBan") = fGiaBan
                                 Dim dThanhTienTruocCK As Double = drItem1("GiaBan") * drItem1("SoLuong")
-                                ' CK is a percent of the line total. For example, GiaBan 50000,
+                                ' CK is a percent of the line total, unless STCK marks TienCK as a
+                                ' fixed amount; CK then follows. For example, GiaBan 50000,
                                 ' SoLuong 2 and CK 10 give 100000 before discount, TienCK 10000
                                 ' and ThanhTien 90000.
-                                drItem1("TienCK") = (dThanhTienTruocCK * drItem1("CK")) / 100
+                                drItem1("TienHang") = dThanhTienTruocCK
+                                If drItem1("STCK") = False Then
+                                    drItem1("TienCK") = (dThanhTienTruocCK * drItem1("CK")) / 100
+                                ElseIf dThanhTienTruocCK <> 0 Then
+                                    drItem1("CK") = (drItem1("TienCK") * 100) / dThanhTienTruocCK
+                                End If
                                 drItem1("ThanhTien") = dThanhTienTruocCK - drItem1("TienCK")
 
                             End If
