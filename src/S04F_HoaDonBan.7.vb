@@ -99,6 +99,7 @@ Partial Public Class S04F_HoaDonBan
                         ' ThanhTien 90000.
                         dr("GiaBan") = newPrice
                         ThanhTien = dr("GiaBan") * dr("SoLuong")
+                        dr("TienHang") = ThanhTien
                         dr("TienCK") = ThanhTien * dr("CK") / 100
                         dr("ThanhTien") = ThanhTien - dr("TienCK")
                     Next
@@ -170,6 +171,7 @@ Partial Public Class S04F_HoaDonBan
                             If IsDBNull(gTable(i, j)) = False AndAlso gTable(i, j).ToString <> String.Empty AndAlso gTable(i, j) = txtMaBan.aaText Then
                                 iTableRow = i
                                 iTableCol = j
+                                isChuyenGop = True
                                 Exit Sub
                             End If
                         Next
@@ -189,7 +191,7 @@ Partial Public Class S04F_HoaDonBan
             Dim drFind() As DataRow
             Dim rHot As Integer = -1
             For Each dr As DataRow In dtTemp.Rows
-                drFind = dtMerge.Select("MaHang = " + "'" + dr("MaHang") + "' and TrangThai = " + dr("TrangThai").ToString + " and GiaBan =" + dr("GiaBan").ToString + " and TienCK = " + dr("TienCK").ToString + "")
+                drFind = dtMerge.Select("MaHang = " + "'" + dr("MaHang") + "' and TrangThai = " + dr("TrangThai").ToString + " and GiaBan =" + Convert.ToString(dr("GiaBan"), Globalization.CultureInfo.InvariantCulture) + " and TienCK = " + Convert.ToString(dr("TienCK"), Globalization.CultureInfo.InvariantCulture) + "")
                 If drFind.Length > 0 Then
                     rHot = dtMerge.Rows.IndexOf(drFind(0))
                     ' Example: 2 plus 3 at GiaBan 20000 with CK 5 gives SoLuong 5, TienHang
