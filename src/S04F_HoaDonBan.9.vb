@@ -25,8 +25,8 @@ Partial Public Class S04F_HoaDonBan
     End Sub
 
     ''' <summary>
-    ''' This runs on Validated, not on Leave, and every error is swallowed. A typed value is treated
-    ''' as a percentage, so the amount flag is cleared before recalculating.
+    ''' This runs on Validated, not on Leave, and every error is shown in a message. A typed value
+    ''' is treated as a percentage, so the amount flag is cleared before recalculating.
     ''' </summary>
     Private Sub txtCK_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCK.Validated
         Try
@@ -35,7 +35,7 @@ Partial Public Class S04F_HoaDonBan
             LuuHoaDon_Tmp(False)
             LuuHoaDon_Tmp_AfterSave(False)
         Catch ex As Exception
-
+            MsgBox("Lỗi." & vbCrLf & ex.Message)
         End Try
     End Sub
 
@@ -92,7 +92,7 @@ Partial Public Class S04F_HoaDonBan
             LuuHoaDon_Tmp(False)
             LuuHoaDon_Tmp_AfterSave(False)
         Catch ex As Exception
-
+            MsgBox("Lỗi." & vbCrLf & ex.Message)
         End Try
     End Sub
 
@@ -193,7 +193,7 @@ Partial Public Class S04F_HoaDonBan
         Dim drCheck() As DataRow
         ' This only checks codes already loaded in dtNhomHangHangHoa, and it runs before the
         ' blank-field checks.
-        drCheck = dtNhomHangHangHoa.Select("MaHang ='" & txtMaHang.aaText & "'")
+        drCheck = dtNhomHangHangHoa.Select("MaHang ='" & txtMaHang.aaText.Replace("'", "''") & "'")
         If drCheck.Length > 0 Then
             MsgBox("Mã hàng hóa đã tồn tại, hãy nhập mã hàng hóa khác..", MsgBoxStyle.Information, "RalneTix")
             txtMaHang.aaText = ""
