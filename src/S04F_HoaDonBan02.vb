@@ -145,7 +145,7 @@ Partial Public Class S04F_HoaDonBan
 
 
             'Set form
-            MdBanHang.sec.aaSet_Control(Me, "v")
+            MdBanHang.sec.aaSet_Control(Me, MdBanHang.lg)
             MdBanHang.sec.aaSetPermission(Me)
             ' This local table shadows the dtInfo field, so company details never reach the field
             ' set up in the constructor.
