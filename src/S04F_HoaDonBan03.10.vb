@@ -225,10 +225,10 @@ Partial Public Class S04F_HoaDonBan03
     Private Sub SetupFilePhieuThanhToan()
         Try
             Dim dt As New DataTable
-            ' Labels are taken by row position, 0 to 6. The defaults below apply only when the
-            ' file has no rows, so a file with one to six rows fails on the missing index.
-            dt.ReadXml(Application.StartupPath & "\xmlThanhToan.xml")
-            If dt.Rows.Count > 0 Then
+            ' Labels are taken by row position, 0 to 6. The defaults below apply when the
+            ' file is missing or has fewer than seven rows.
+            If IO.File.Exists(Application.StartupPath & "\xmlThanhToan.xml") Then dt.ReadXml(Application.StartupPath & "\xmlThanhToan.xml")
+            If dt.Rows.Count >= 7 Then
                 strThanhTien = dt.Rows(0)("Ten")
                 strPhiPhucVu = dt.Rows(1)("Ten")
                 strGiamGia = dt.Rows(2)("Ten")
@@ -430,7 +430,7 @@ Partial Public Class S04F_HoaDonBan03
 
             gTable.Redraw = True
 
-            If gTable.Row > 0 And gTable.Col > 0 Then
+            If gTable.Row > 0 And gTable.Col > 0 AndAlso gTable.GetCellStyle(gTable.Row, gTable.Col) IsNot Nothing Then
                 ' The highlight takes the current cell's colour, so a selected table still shows
                 ' its status colour.
                 gTable.Styles.Highlight.BackColor = gTable.GetCellStyle(gTable.Row, gTable.Col).BackColor
