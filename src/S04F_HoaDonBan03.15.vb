@@ -186,7 +186,7 @@ Partial Public Class S04F_HoaDonBan03
                             drE("STCK") = 0
                             drE("MaKho") = "KBH"
                             drE("Huy") = 0
-                            drE("ThanhTien") = IIf(IsDBNull(dr("GiaBan")), 0, dr("GiaBan") * drE("SoLuong"))
+                            drE("ThanhTien") = IIf(IsDBNull(dr("GiaBan")), 0, dr("GiaBan")) * drE("SoLuong")
                             drE("GhiChu") = ""
                             ' The return line keeps the state of the item row it came from.
                             drE("TrangThai") = dr("TrangThai")
@@ -331,7 +331,7 @@ Partial Public Class S04F_HoaDonBan03
             aaReloadChungTu.ShowDialog()
 
         Catch ex As Exception
-
+            MessageBox.Show("Lỗi:" & ex.Message, "Thong Bao", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
 
     End Sub
