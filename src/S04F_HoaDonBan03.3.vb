@@ -27,7 +27,7 @@ Partial Public Class S04F_HoaDonBan03
 
 
                 ' Row 0 and node rows are skipped, so only item rows can be added.
-                If gDish.Row > 0 And gDish.Rows(gDish.Row).IsNode = False Then
+                If gDish.Row > 0 AndAlso gDish.Rows(gDish.Row).IsNode = False Then
 
 
                     Dim sMaHang As String = gDish(gDish.Row, "MaHang")
