@@ -174,14 +174,14 @@ Partial Public Class S04F_HoaDonBan03
                                 Next
 
                                 ' A new return line takes the price and status of the source row.
-                                ' ThanhTien equals the price because the line starts at one unit.
+                                ' ThanhTien equals the moved quantity times the price.
                                 If aCheck = False Then
                                     Dim dr As DataRow = dtReturn_Item.NewRow
 
                                     dr("ID1") = dtInfo.Rows(0).Item("ID1")
                                     dr("MaHang") = DishID
                                     dr("TenHang") = DishName
-                                    dr("SoLuong") = 1
+                                    dr("SoLuong") = SL_Tra
                                     dr("GiaBan") = IIf(IsDBNull(drMaHang.Item("GiaBan")) = True, 0, drMaHang.Item("GiaBan"))
                                     dr("GiaVon") = 0
                                     dr("GiaTruoc") = 0
@@ -198,7 +198,7 @@ Partial Public Class S04F_HoaDonBan03
                                     dr("STCK") = 0
                                     dr("MaKho") = "KBH"
                                     dr("Huy") = 0
-                                    dr("ThanhTien") = IIf(IsDBNull(drMaHang.Item("GiaBan")) = True, 0, drMaHang.Item("GiaBan"))
+                                    dr("ThanhTien") = dr("TienHang")
 
                                     dr("GhiChu") = ""
                                     dr("TrangThai") = drMaHang.Item("TrangThai")
