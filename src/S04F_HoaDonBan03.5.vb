@@ -14,14 +14,16 @@ Partial Public Class S04F_HoaDonBan03
         '-------------
         Try
             ' Before switching tables, the open bill is saved, but only if it has an ID and at
-            ' least one sold or returned item. Any error here is swallowed so that the new table
-            ' still opens.
+            ' least one sold or returned item. If that save fails, the error is shown and the
+            ' current bill stays open.
             If txtID1.aaText <> "" AndAlso (dtInfo.Rows.Count > 0 And (dtItem.Rows.Count > 0 Or dtReturn_Item.Rows.Count > 0)) Then
                 GetControlText(drInfo, Me)
                 SaveInvoiceTemp(False)
                 AfterToSave_InvoiceTemp(2)
             End If
         Catch ex As Exception
+            MsgBox("Lỗi:" & vbCrLf & ex.Message)
+            Exit Sub
         End Try
 
         Try
@@ -61,8 +63,6 @@ Partial Public Class S04F_HoaDonBan03
                     txtAreaName.aaText = gTable.Item(gTable.Row, "TenKV")
                     aaGetMaDVCS()
                     aaGetCounter()
-                    dtInfo.Rows(0)("ID1") = txtID1.aaText
-                    dtInfo.Rows(0)("ID2") = txtID2.aaText
                     'Reset Temp table
                     f_CT = True
                     ' The info table is rebuilt as exactly one blank row, and drInfo must point at
@@ -70,6 +70,8 @@ Partial Public Class S04F_HoaDonBan03
                     dtInfo.Rows.Clear()
                     drInfo = dtInfo.NewRow
                     dtInfo.Rows.Add(drInfo)
+                    drInfo("ID1") = txtID1.aaText
+                    drInfo("ID2") = txtID2.aaText
                     dtItem.Rows.Clear()
                     dtReturn_Info.Rows.Clear()
                     dtReturn_Item.Rows.Clear()
