@@ -183,10 +183,12 @@ Partial Public Class S04F_HoaDonBan03
                 Dim drs As DataRow
 
                 For i As Integer = 0 To dtItem.Rows.Count - 1
+                    If dtItem.Rows(i).RowState = DataRowState.Deleted Then Continue For
                     ' A dish merges into an existing line only if that line is still status 0 and
-                    ' has the same unit price. GetPrice depends on area and current time, so the
-                    ' same dish at a different price starts a new line.
-                    If dtItem.Rows(i)("MaHang") = DishID And dtItem.Rows(i)("TrangThai") = 0 And Price = dtItem.Rows(i).Item("GiaBan") Then
+                    ' has the same unit price; a return merges into any status 0 line of the dish.
+                    ' GetPrice depends on area and current time, so the same dish added at a
+                    ' different price starts a new line.
+                    If dtItem.Rows(i)("MaHang") = DishID And dtItem.Rows(i)("TrangThai") = 0 And (Price = dtItem.Rows(i).Item("GiaBan") Or CDbl(txtQty.aaText) < 0) Then
                         drs = dtItem.Rows(i)
                         Qty = drs("SoLuong")
                         drs("SoLuong") = drs("SoLuong") + txtQty.aaText
@@ -292,7 +294,7 @@ Partial Public Class S04F_HoaDonBan03
                 ' If the bill ends up with no items and no returns, the stored invoice is deleted
                 ' and the form is reset to a single blank info row. The table colour is then set
                 ' with -1.
-                If dtReturn_Item.Rows.Count = 0 And dtItem.Rows.Count = 0 Then
+                If dtReturn_Item.Rows.Count = 0 And dtItem.Select().Length = 0 Then
                     MdBanHang.DeleteSaleInvoice(txtID1.aaText)
                     dtInfo.Rows.Clear()
                     dtItem.Rows.Clear()
