@@ -202,13 +202,16 @@ Partial Public Class S04F_HoaDonBan03
                         obj.BeginTransaction()
                         obj.Add_NewCommand("select * from S04T_HOADONBAN_INFO_tmp")
                         obj.UpdateTable(obj.Get_NewCommand(), dtInfo)
-                        obj.Add_NewCommand("select IDENT_CURRENT('S04T_HOADONBAN_INFO_tmp')")
+                        obj.Add_NewCommand("select @@IDENTITY")
                         intIDTuTang = obj.ExecCommand_Scalar(obj.Get_NewCommand())
                         obj.CommitTransaction()
                         obj.BeginTransaction()
                         obj.Add_NewCommand("Select * from S04T_HOADONBAN_INFO_tmp where IDTuTang = @IDTuTang")
                         obj.Add_MyParametersCommand("@IDTuTang", SqlDbType.BigInt, intIDTuTang)
                         dtInfo = obj.ExecCommand_ReturnTable(obj.Get_NewCommand)
+                        If dtInfo.Rows.Count > 0 Then
+                            drInfo = dtInfo.Rows(0)
+                        End If
                         If f_CT Then
                             aaGetMaDVCS()
                             aaGetCounter()
@@ -329,9 +332,10 @@ Partial Public Class S04F_HoaDonBan03
                 End If
 
             Catch ex As Exception
-                ' A failure in the database steps is rolled back here and not rethrown, so the
-                ' caller gets no error and the form keeps its unsaved tables.
+                ' A failure in the database steps is rolled back here and rethrown, so the
+                ' caller gets the error and the form keeps its unsaved tables.
                 obj.RollBackTransaction()
+                Throw ex
             End Try
         Catch ex As Exception
             Throw ex
@@ -533,7 +537,7 @@ Partial Public Class S04F_HoaDonBan03
 
             obj.CommitTransaction()
         Catch ex As Exception
-            ' This method rolls back and rethrows, unlike SaveInvoiceTemp, so SaveInvoice stops
+            ' This method rolls back and rethrows, like SaveInvoiceTemp, so SaveInvoice stops
             ' before clearing the form.
             obj.RollBackTransaction()
             Throw ex
