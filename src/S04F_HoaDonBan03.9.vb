@@ -105,7 +105,7 @@ Partial Public Class S04F_HoaDonBan03
                 dtTienGio.TableName = "TienGio"
                 ds.Tables.Add(dtTienGio)
             End If
-            Dim rpt As New FastReport.Report
+            Using rpt As New FastReport.Report
             Dim Duongdantinh As String = ""
             ' The report is reloaded and re-registered for each copy. With SoLanInPhieu at 0 or
             ' below, nothing prints and True is still returned.
@@ -121,6 +121,7 @@ Partial Public Class S04F_HoaDonBan03
                 rpt.PrintSettings.ShowDialog = False
                 rpt.Print()
             Next
+            End Using
             Me.Cursor = Windows.Forms.Cursors.Default
             Beep()
             Return True
@@ -162,7 +163,7 @@ Partial Public Class S04F_HoaDonBan03
                     Dim ds As New DataSet
                     ds.Tables.Add(dtData1)
                     ds.Tables.Add(dtData)
-                    Dim rpt As New FastReport.Report
+                    Using rpt As New FastReport.Report
                     Dim Duongdantinh As String = ""
                     For y As Integer = 1 To SoLanInCheBien
                         Duongdantinh = Application.StartupPath & "\BaoCao\Reports\" & "rptPhieuCheBien.frx"
@@ -182,6 +183,7 @@ Partial Public Class S04F_HoaDonBan03
                         End If
 
                     Next
+                    End Using
                 End If
             Next
             Me.Cursor = Windows.Forms.Cursors.Default
@@ -222,7 +224,7 @@ Partial Public Class S04F_HoaDonBan03
                 If dtData1.Rows.Count > 0 Then
                     ds.Tables.Add(dtData)
                     ds.Tables.Add(dtData1)
-                    Dim rpt As New FastReport.Report
+                    Using rpt As New FastReport.Report
                     Dim Duongdantinh As String = ""
                     For y As Integer = 1 To SoLanInTraMon
                         Duongdantinh = Application.StartupPath & "\BaoCao\Reports\" & "rptTraMon.frx"
@@ -235,6 +237,7 @@ Partial Public Class S04F_HoaDonBan03
                         rpt.PrintSettings.ShowDialog = False
                         rpt.Print()
                     Next
+                    End Using
                 End If
             Next
             Beep()
