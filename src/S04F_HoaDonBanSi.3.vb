@@ -338,7 +338,7 @@ Partial Public Class S04F_HoaDonBanSi
             If Row = 0 Then Row = 4
         End If
 
-        If dtItem.Rows.Count <= 0 Then
+        If dtItem.Select().Length <= 0 Then
             mgs &= "Lưới dữ liệu không có chi tiết."
         Else
             Dim i As Integer
@@ -413,10 +413,10 @@ Partial Public Class S04F_HoaDonBanSi
                     GetDataForSave()
 
                     obj.Add_NewCommand("select * from S04T_HOADONBAN_INFO", cmdType.Text)
-                    obj.UpdateTable(obj.Get_NewCommand(), dtInfo)
+                    obj.UpdateTable(obj.Get_NewCommand(), dtInfo.Copy())
 
                     obj.Add_NewCommand("select * from S04T_HOADONBAN_ITEM", cmdType.Text)
-					obj.UpdateTable(obj.Get_NewCommand(), dtItem)
+					obj.UpdateTable(obj.Get_NewCommand(), dtItem.Copy())
 
                     ' The counters advance only after both table updates succeed. A failure in
                     ' either table skips the increment.
@@ -428,6 +428,8 @@ Partial Public Class S04F_HoaDonBanSi
                     End If
 
                     obj.CommitTransaction()
+                    dtInfo.AcceptChanges()
+                    dtItem.AcceptChanges()
                     Exit For
                 Catch ex As Exception
                     ' Failed add-new attempts wait 1.5 s, including the last one before it
