@@ -98,6 +98,7 @@ Partial Public Class S04F_HoaDonBanSi
                     Call TinhTongTien()
                 Else
                     g.Item(g.Row, "STTien") = False
+                    Call TinhTongTien()
                 End If
 
             End If
