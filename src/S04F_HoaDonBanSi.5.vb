@@ -26,8 +26,14 @@ Partial Public Class S04F_HoaDonBanSi
             ' If the code left in the editor matches no Code in dtHangHoa, the name and unit are
             ' cleared and editing returns to the column left of MaHang, so the row never keeps an
             ' unknown item.
-            If dtHangHoa.Select("Code = '" & g.Editor.Text & "'").Length = 0 Then
-                g.Editor.Text = ""
+            Dim code As String
+            If g.Editor IsNot Nothing Then
+                code = g.Editor.Text
+            Else
+                code = Convert.ToString(g.Item(g.Row, "MaHang"))
+            End If
+            If dtHangHoa.Select("Code = '" & code.Replace("'", "''") & "'").Length = 0 Then
+                If g.Editor IsNot Nothing Then g.Editor.Text = "" Else g.Item(g.Row, "MaHang") = ""
                 g.Item(g.Row, "TenHang") = ""
                 g.Item(g.Row, "DVT") = ""
                 g.StartEditing(g.Row, g.Cols("MaHang").Index - 1)
@@ -64,7 +70,7 @@ Partial Public Class S04F_HoaDonBanSi
     End Sub
     Private Sub sfKho_aaFormClose() Handles sfKho.aaFormClose
         Try
-            If dtKhoHang.Select("Code = '" & g.Editor.Text & "'").Length = 0 Then
+            If dtKhoHang.Select("Code = '" & g.Editor.Text.Replace("'", "''") & "'").Length = 0 Then
                 g.Editor.Text = ""
                 g.Item(g.Row, "TenKho") = ""
                 g.StartEditing(g.Row, g.Cols("MaKho").Index - 1)
@@ -140,12 +146,14 @@ Partial Public Class S04F_HoaDonBanSi
                 End If
             End If
             cboMaKH.Focus()
-            ' These defaults run in both branches, so they also overwrite the date, payment type
-            ' and employee of a loaded invoice. "01/01/1900" reads as 1 January under both
-            ' day-first and month-first cultures.
-            dtpNgayHoaDon.aaValue = CDate("01/01/1900")
-            cboLoaiThanhToan.aaValueCode = "TM"
-            cboMaNVLap.aaValueCode = MdBanHang.GetEmpID_byUser(MdBanHang.obj, MdBanHang.strUser, MdBanHang.lg)
+            ' These defaults run only for a new invoice, so a loaded invoice keeps its date,
+            ' payment type and employee. "01/01/1900" reads as 1 January under both day-first and
+            ' month-first cultures.
+            If mode = CStatus_Form.Status_Form.AddNew Then
+                dtpNgayHoaDon.aaValue = CDate("01/01/1900")
+                cboLoaiThanhToan.aaValueCode = "TM"
+                cboMaNVLap.aaValueCode = MdBanHang.GetEmpID_byUser(MdBanHang.obj, MdBanHang.strUser, MdBanHang.lg)
+            End If
 
         Catch ex As Exception
             Throw ex
