@@ -161,7 +161,7 @@ Partial Public Class S04F_HoaDonBan
                     ' on 100000 gives CK 10.
                     If dtItem.Rows(RowItem)("STCK") = False Then
                         dtItem.Rows(RowItem)("TienCK") = dtItem.Rows(RowItem)("TienHang") * dtItem.Rows(RowItem)("CK") / 100
-                    Else
+                    ElseIf dtItem.Rows(RowItem)("TienHang") <> 0 Then
                         dtItem.Rows(RowItem)("CK") = dtItem.Rows(RowItem)("TienCK") * 100 / dtItem.Rows(RowItem)("TienHang")
                     End If
                     dtItem.Rows(RowItem)("ThanhTien") = dtItem.Rows(RowItem)("TienHang") - dtItem.Rows(RowItem)("TienCK")
@@ -360,7 +360,7 @@ Partial Public Class S04F_HoaDonBan
                     dtItem.Rows(RowItem)("TienHang") = dtItem.Rows(RowItem)("SoLuong") * dtItem.Rows(RowItem)("GiaBan")
                     If dtItem.Rows(RowItem)("STCK") = False Then
                         dtItem.Rows(RowItem)("TienCK") = dtItem.Rows(RowItem)("TienHang") * dtItem.Rows(RowItem)("CK") / 100
-                    Else
+                    ElseIf dtItem.Rows(RowItem)("TienHang") <> 0 Then
                         dtItem.Rows(RowItem)("CK") = dtItem.Rows(RowItem)("TienCK") * 100 / dtItem.Rows(RowItem)("TienHang")
                     End If
                     dtItem.Rows(RowItem)("ThanhTien") = dtItem.Rows(RowItem)("TienHang") - dtItem.Rows(RowItem)("TienCK")
