@@ -337,6 +337,7 @@ Public Class S04F_TachBill02
     End Sub
 
     Private Sub btnF9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnF9.Click
+        Dim oldTrangThai As Object = Nothing
         Try
             If dtItemRight.Rows.Count = 0 Then Exit Sub
             ' A header not yet at TrangThai 2 gets a fresh HDBanLe number here, but the counter is
@@ -363,6 +364,7 @@ Public Class S04F_TachBill02
                 End If
                 ' Setting TrangThai to 2 makes the next F9 reuse this number instead of drawing a
                 ' new one.
+                oldTrangThai = dtInfo.Rows(0)("TrangThai")
                 dtInfo.Rows(0)("TrangThai") = 2
                 For Each dr As DataRow In dtItemRight.Rows
                     dr("TrangThai") = 2
@@ -413,14 +415,17 @@ Public Class S04F_TachBill02
 
                     .CommitTransaction()
                 End With
+                oldTrangThai = Nothing
                 ' Reloading rebuilds both grids from the saved rows, which leaves the right grid
                 ' empty again.
                 LoadData()
+                TongTien()
                 ' isTachBill is passed out through aaReloadChungTu when the form closes.
                 isTachBill = True
             End If
         Catch ex As Exception
             o.RollBackTransaction()
+            If oldTrangThai IsNot Nothing Then dtInfo.Rows(0)("TrangThai") = oldTrangThai
             MessageBox.Show("Lỗi:" & ex.Message, "Thong Bao", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
     End Sub
@@ -464,7 +469,7 @@ Public Class S04F_TachBill02
                 dtItemPrint.TableName = "Item"
                 ds.Tables.Add(dtItemPrint)
 
-                Dim rpt As New FastReport.Report
+                Using rpt As New FastReport.Report
                 Dim rptFile As String = Application.StartupPath + "\BaoCao\Reports\" + PhieuTachBillMacDinh
                 rpt.Load(rptFile)
                 rpt.RegisterData(ds)
@@ -481,6 +486,7 @@ Public Class S04F_TachBill02
                 rpt.PrintSettings.ShowDialog = False
 
                 rpt.Print()
+                End Using
 
             End If
             Me.Cursor = Cursors.Default
@@ -526,7 +532,7 @@ Public Class S04F_TachBill02
                 dtItemPrint.TableName = "Item"
                 ds.Tables.Add(dtItemPrint)
 
-                Dim rpt As New FastReport.Report
+                Using rpt As New FastReport.Report
                 Dim rptFile As String = Application.StartupPath + "\BaoCao\Reports\" + PhieuTachBillMacDinh
                 rpt.Load(rptFile)
                 rpt.RegisterData(ds)
@@ -536,6 +542,7 @@ Public Class S04F_TachBill02
                 ' This opens the report designer on the same data the print would use, so the
                 ' layout can be edited against real rows.
                 rpt.Design()
+                End Using
             End If
             Me.Cursor = Cursors.Default
         Catch ex As Exception
