@@ -410,9 +410,10 @@ Partial Public Class S04F_HoaDonBan
                             '@1: Ghi dữ liệu vào các cột có sẵn trong table
                             drItem("ID1") = txtID1.aaText
                             drItem("MaHang") = MaMon
-                            ' Set component rows take the name shown in txtDishID, which is the
-                            ' set's name, while MaHang holds the component code.
-                            drItem("TenHang") = txtDishID.aaValueName
+                            ' Set component rows take the component's own name from the dish list,
+                            ' or the set's name shown in txtDishID when the list lacks it.
+                            Dim drMon As DataRow() = dtNhomHangHangHoa.Select("MaHang = '" & MaMon & "'")
+                            drItem("TenHang") = If(drMon.Length > 0, drMon(0)("TenHang"), txtDishID.aaValueName)
                             drItem("SoLuong") = drGoiMonNhanh(i)("SoLuong")
                             drItem("GiaBan") = Gia
                             drItem("GiaTruoc") = 0
