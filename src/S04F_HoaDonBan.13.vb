@@ -26,7 +26,7 @@ Partial Public Class S04F_HoaDonBan
                     End If
                 End If
                 ' Row 0 and group node rows are not dishes, so they are ignored.
-                If gDish.Row > 0 And gDish.Rows(gDish.Row).IsNode = False Then
+                If gDish.Row > 0 AndAlso gDish.Rows(gDish.Row).IsNode = False Then
                     Dim MaHang As String
                     MaHang = gDish(gDish.Row, "MaHang")
                     drGoiMonNhanh = dtGoiMonNhanh.Select("MaHang = '" & MaHang & "'")

@@ -274,7 +274,7 @@ Partial Public Class S04F_HoaDonBan03
     Private Sub gDish_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles gDish.Click
         Try
             ' Group rows show no price list.
-            If gDish.Row > 0 And gDish.Rows(gDish.Row).IsNode Then
+            If gDish.Row < 0 OrElse (gDish.Row > 0 AndAlso gDish.Rows(gDish.Row).IsNode) Then
                 Exit Sub
             End If
             Dim row As Row = gDish.Rows(gDish.Row)

@@ -329,7 +329,7 @@ Partial Public Class S04F_HoaDonBan03
 
             aaReloadChungTu = New S04F_TachBill02(txtID1.aaText, txtID2.aaText, txtMaKV.aaText, txtMaBan.aaText, MdBanHang.obj, MdBanHang.strUser, MdBanHang.lg)
             aaReloadChungTu.ShowDialog()
-
+            aaReloadChungTu.Dispose()
         Catch ex As Exception
             MessageBox.Show("Lỗi:" & ex.Message, "Thong Bao", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try

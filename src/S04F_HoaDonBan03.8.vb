@@ -129,7 +129,7 @@ Partial Public Class S04F_HoaDonBan03
                 gDish.Rows(i).Height = 24
             Next
 
-            gTable.Styles.EmptyArea.BackColor = Color.Transparent
+            gDish.Styles.EmptyArea.BackColor = Color.Transparent
 
             gDish.Redraw = True
 

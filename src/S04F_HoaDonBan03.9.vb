@@ -66,7 +66,7 @@ Partial Public Class S04F_HoaDonBan03
             If GhiNhanCongNo = 1 Then
                 ' A deposit larger than the payment prints a negative remainder. Example: deposit
                 ' 500,000 and payment 350,000 print 500,000 and -150,000.
-                If dtIn1.Rows(0)("Field4") <> 0 And CDbl(dtIn1.Rows(0)("Field4")) - dtIn1.Rows(0)("TotalPayment") > 0 Then
+                If Not IsDBNull(dtIn1.Rows(0)("Field4")) AndAlso dtIn1.Rows(0)("Field4") <> 0 AndAlso CDbl(dtIn1.Rows(0)("Field4")) - dtIn1.Rows(0)("TotalPayment") > 0 Then
                     Strtemp &= strDatCoc & " " & Format(CDbl(dtIn1.Rows(0)("Field4")), "#,##0") & vbCrLf
                     Dim ConLai As Double = dtIn1.Rows(0)("TotalPayment") - CDbl(dtIn1.Rows(0)("Field4"))
                     Strtemp &= strConLai & " " & Format(ConLai, "#,##0") & vbCrLf
