@@ -73,7 +73,7 @@ Partial Public Class S04F_HoaDonBan
                     obj.Add_NewCommand("select * from S04T_HOADONBAN_INFO_tmp", CmdType.text)
                     obj.UpdateTable(obj.Get_NewCommand, dtInfo)
 
-                    obj.Add_NewCommand("select IDENT_CURRENT('S04T_HOADONBAN_INFO_tmp')", CmdType.text)
+                    obj.Add_NewCommand("select @@IDENTITY", CmdType.text)
                     intIDTuTang = obj.ExecCommand_Scalar(obj.Get_NewCommand)
                     obj.CommitTransaction()
 

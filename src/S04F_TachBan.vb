@@ -791,7 +791,7 @@ Public Class S04F_TachBan
                     ' Reads back the bill just inserted by its identity value and appends that
                     ' value to ID1, so code ABC with IDTuTang 57 becomes ABC_57. The target items
                     ' are re-pointed to this ID1 before the update below stores it.
-                    obj.Add_NewCommand("select IDENT_CURRENT('S04T_HOADONBAN_INFO_tmp')", sys_ConData.sys_ConData.cmdType.text)
+                    obj.Add_NewCommand("select @@IDENTITY", sys_ConData.sys_ConData.cmdType.text)
                     intIDTuTang = obj.ExecCommand_Scalar(obj.Get_NewCommand)
 
                     obj.Add_NewCommand("Select top 1 * from S04T_HOADONBAN_INFO_tmp where IDTuTang = @IDTuTang", sys_ConData.sys_ConData.cmdType.text)

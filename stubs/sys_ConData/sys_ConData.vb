@@ -1,7 +1,7 @@
 ' Replacement for the maker's data-access library sys_ConData, written for this project from its
 ' callers. SQL Server can't be had here: every command goes to this machine's MariaDB through
 ' MySqlConnector. The SQL in src/ stays as written; the T-SQL forms it uses (DELETE without FROM,
-' TOP n, two-argument isnull, IDENT_CURRENT, "select alias = expr", exec and a bare procedure name
+' TOP n, two-argument isnull, "select alias = expr", exec and a bare procedure name
 ' as a batch, the dbo. prefix) are turned into MariaDB here, and nothing more.
 Imports System.Configuration
 Imports System.Text.RegularExpressions
@@ -152,7 +152,6 @@ Namespace sys_ConData
             If Regex.IsMatch(s, "^\w+$") AndAlso Not Regex.IsMatch(s, "^(select|commit|rollback)$", RegexOptions.IgnoreCase) Then Return "call " & s & "()"
             s = Regex.Replace(s, "^delete\s+(?!from\b)", "delete from ", RegexOptions.IgnoreCase)
             s = Regex.Replace(s, "\bisnull\s*\(", "ifnull(", RegexOptions.IgnoreCase)
-            s = Regex.Replace(s, "IDENT_CURRENT\s*\(\s*'(\w+)'\s*\)", "(select AUTO_INCREMENT - 1 from information_schema.TABLES where TABLE_SCHEMA = database() and TABLE_NAME = '$1')", RegexOptions.IgnoreCase)
             m = Regex.Match(s, "^select\s+top\s+(\d+)\s+", RegexOptions.IgnoreCase)
             If m.Success Then s = "select " & s.Substring(m.Length) & " limit " & m.Groups(1).Value
             m = Regex.Match(s, "^select\s+(.*?)\s+from\s", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
