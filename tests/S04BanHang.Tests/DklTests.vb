@@ -39,6 +39,8 @@ Public Class DklTests
                        Assert.Equal(month & "|" & today & "|AA|12|HS9|NV01|NV02|CF01|KBH|0|09|Khách|KhachLe", got)
                        got = Filter(make(), Sub(d) Raise(d, "OnKeyDown", New KeyEventArgs(Keys.Escape)))
                        Assert.Equal(month & "|" & today & "||||||||1|||", got)
+                       ' Closed by its window, the dialog reports a cancel too.
+                       Assert.Equal(month & "|" & today & "||||||||1|||", Filter(make(), Sub(d) d.Close()))
                    Next
                    NoMessages()
                End Sub)

@@ -120,6 +120,7 @@ Public Class HoaDonBan03Tests
     <Fact>
     Public Sub Job07_NegativeQuantity_ReducesANewLine_ReturnsAKitchenPrintedOne()
         SeedBill("P8_J7", KV, "P8B1", "P8M1:3:0", "P8M2:2:1")
+        SeedBill("P8_J7b", KV, "P8B2", "P8M2:2:0")
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan03())
                    ClickTable(f, KV, "P8B1")
@@ -128,9 +129,13 @@ Public Class HoaDonBan03Tests
                    Assert.Equal("P8M2", Column(f.gReturn, "MaHang"))
                    ' The next dish after a return is added.
                    AddDish(f, "P8M1", 1)
+                   ' P8B2's open P8M2 line was priced 10,000 and P8M2 now sells at 15,000: -1 still reduces it.
+                   ClickTable(f, KV, "P8B2")
+                   AddDish(f, "P8M2", -1)
                    Assert.True(Messages.Count = 0, String.Join(" | ", Messages))
                    f.Close()
                End Sub)
+        Assert.Equal("P8M2:1:0", Lines(KV, "P8B2"))
         Assert.Equal("P8M1:3:0 P8M2:1:1", Lines(KV, "P8B1"))
         Assert.Equal("P8M2:1:1", Lines(KV, "P8B1", "S04T_PhieuTraHangKH_ITEM_tmp"))
     End Sub

@@ -147,6 +147,13 @@ Public Class HoaDonBanSiTests
                    Assert.Equal("Lưu thành công!", Messages.Single())
                    Assert.Equal("12|240000", String.Join("|", Db.Table("select SoLuong, ThanhTien from S04T_HOADONBAN_ITEM where ID1 = 'P9_SI'").Rows.Cast(Of DataRow).Single().ItemArray))
                    Assert.Equal({"P9HS", "240000"}, Db.Table("select ID2, TongTien from S04T_HOADONBAN_INFO where MaKH = 'P9KH'").Rows.Cast(Of DataRow).Single().ItemArray.Select(Function(v) CStr(v)))
+                   ' With its only line deleted (the Delete key), the invoice is not saved.
+                   f.btnF2.PerformClick()
+                   f.g.Row = f.g.Rows.Fixed
+                   Raise(f.g.Controls.OfType(Of DataGridView)().First(), "OnKeyDown", New KeyEventArgs(Keys.Delete))
+                   f.btnF4.PerformClick()
+                   Assert.Equal("Lưới dữ liệu không có chi tiết.", Messages.Last())
+                   Assert.Equal(1L, Scalar("select count(*) from S04T_HOADONBAN_ITEM where ID1 = 'P9_SI'"))
                    f.Close()
                End Sub)
     End Sub

@@ -100,6 +100,7 @@ Public Class HoaDonBanTests
                    ' CF01 3 x 20,000 merged into one line; the set gave CF01 x1 (merged) and P7M1 x2 at 10% off.
                    Assert.Equal("CF01 4 20000 80000 0|P7M1 2 10000 18000 10", String.Join("|", it.Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r("MaHang"), r("SoLuong"), r("GiaBan"), r("ThanhTien"), r("CK")))))
                    Assert.Equal(98000, CDbl(h("TongTien")))
+                   Assert.Equal("Món P7", Scalar("select TenHang from S04T_HOADONBAN_ITEM_tmp where ID1 = @p0 and MaHang = 'P7M1'", h("ID1")))
                    Assert.Equal(0, CInt(h("TrangThai")))
                    Assert.Equal(Drawing.Color.Goldenrod, TableColour(f, "P7KV", "P7T1"))
                    f.Close()
@@ -117,6 +118,10 @@ Public Class HoaDonBanTests
                    NoMessages()
                    Dim it = SavedItems(OpenBill("P7T1")("ID1"))
                    Assert.Equal({"CF02", "2", "50000"}, {it.Rows(0)("MaHang"), CStr(it.Rows(0)("SoLuong")), CStr(it.Rows(0)("ThanhTien"))})
+                   ' A set menu's new component line is named after the component, not the set.
+                   f.gDish.Row = RowOf(f.gDish, "MaHang", "P7SET")
+                   Raise(f.gDish, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))
+                   Assert.Equal("Món P7", Scalar("select TenHang from S04T_HOADONBAN_ITEM_tmp where ID1 = @p0 and MaHang = 'P7M1'", OpenBill("P7T1")("ID1")))
                    f.Close()
                End Sub)
     End Sub

@@ -68,6 +68,7 @@ Public Class TachBill02Tests
                    Assert.Equal("CF01:2:0 NC01:1:2 CF01:1:2 CF02:1:2", String.Join(" ", Db.Table("select MaHang, SoLuong, TrangThai from S04T_HOADONBAN_ITEM_tmp where ID1 = 'P9_A' order by ID").Rows.Cast(Of DataRow).Select(Function(r) String.Join(":", r.ItemArray))))
                    Assert.NotEqual(next2, New sys_COUNTER.sys_cCounter(MdBanHang.obj).aaGetCounter("HDBanLe"))
                    Assert.Equal("", Lines(f.gRight))
+                   Assert.Equal(0, CDbl(f.txtTongTien.aaText))
                    f.Close()
                    Assert.Equal("P9_A,P9KV,T1,True", reload)
                End Sub)
