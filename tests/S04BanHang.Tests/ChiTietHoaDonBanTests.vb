@@ -1,7 +1,7 @@
 Imports S04_BanHang
 
-''' <summary>Jobs 11-13 of the invoice detail S04F_ChiTietHoaDonBan (issue 10), on the saved retail
-''' bill P9_LE as the retail list opens it.</summary>
+''' <summary>The invoice detail S04F_ChiTietHoaDonBan, on the saved retail bill P9_LE as the
+''' retail list opens it.</summary>
 Public Class ChiTietHoaDonBanTests
     Public Sub New()
         UseModuleConnection()

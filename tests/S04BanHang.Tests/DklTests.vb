@@ -1,7 +1,7 @@
 Imports S04_BanHang
 
-''' <summary>Job 22 of the invoice filter dialogs S04F_DKL_HoaDonBanLe/Si (issue 10), shown as the
-''' list screens show them.</summary>
+''' <summary>The invoice filter dialogs S04F_DKL_HoaDonBanLe/Si, shown as the list screens show
+''' them.</summary>
 Public Class DklTests
     Public Sub New()
         UseModuleConnection()

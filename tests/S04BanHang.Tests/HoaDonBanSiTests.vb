@@ -1,6 +1,6 @@
 Imports S04_BanHang
 
-''' <summary>Jobs 1-10 of the wholesale invoice S04F_HoaDonBanSi (issue 10), for customer P9KH.</summary>
+''' <summary>The wholesale invoice S04F_HoaDonBanSi, for customer P9KH.</summary>
 Public Class HoaDonBanSiTests
     Public Sub New()
         UseModuleConnection()

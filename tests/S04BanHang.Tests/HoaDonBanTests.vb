@@ -1,7 +1,7 @@
 Imports S04_BanHang
 
-''' <summary>Jobs 1-13 of the sales screen S04F_HoaDonBan: choosing tables, ordering and the
-''' amounts of the bill (issue 8).</summary>
+''' <summary>The sales screen S04F_HoaDonBan: choosing tables, ordering and the amounts of the
+''' bill.</summary>
 Public Class HoaDonBanTests
     Implements IDisposable
 

@@ -1,7 +1,7 @@
 Imports S04_BanHang
 
-''' <summary>Jobs 14-22 of the sales screen S04F_HoaDonBan: promotions, VIP card, customer,
-''' extended information, hourly billing and the prints (issue 8).</summary>
+''' <summary>The sales screen S04F_HoaDonBan: promotions, VIP card, customer, extended
+''' information, hourly billing and the prints.</summary>
 Public Class HoaDonBanTests2
     Implements IDisposable
 

@@ -1,7 +1,7 @@
 Imports S04_BanHang
 
-''' <summary>Jobs 23-31 of the sales screen S04F_HoaDonBan: paying, moving tables, the screens it
-''' opens, new dishes, the quick report, refresh and closing (issue 8).</summary>
+''' <summary>The sales screen S04F_HoaDonBan: paying, moving tables, the screens it opens, new
+''' dishes, the quick report, refresh and closing.</summary>
 Public Class HoaDonBanTests3
     Implements IDisposable
 

@@ -1,7 +1,7 @@
 Imports S04_BanHang
 
-''' <summary>Job 21 of the end-of-shift screen S04F_KetChuyenCaLamViec (issue 10), opened from the
-''' sales screen's "Kết ca".</summary>
+''' <summary>The end-of-shift screen S04F_KetChuyenCaLamViec, opened from the sales screen's
+''' "Kết ca".</summary>
 Public Class KetChuyenTests
     Public Sub New()
         SeedArea("P9KV", 99, "", "T1", "T2", "T3")

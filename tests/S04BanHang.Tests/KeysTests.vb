@@ -1,6 +1,6 @@
 Imports S04_BanHang
 
-''' <summary>Part 10: the keys a cashier presses on the sales screens.</summary>
+''' <summary>The keys a cashier presses on the sales screens.</summary>
 Public Class KeysTests
     ''' <summary>Code, Enter, quantity, Enter (AddDish raises the dish's key-up on the quantity box,
     ''' where the focus went) adds each dish with its own name on both sales screens.</summary>

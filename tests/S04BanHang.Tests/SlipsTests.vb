@@ -1,6 +1,6 @@
 Imports S04_BanHang
 
-''' <summary>The slips mended in issue 7, each through the screen's own code.</summary>
+''' <summary>The printed slips, each through the screen's own code.</summary>
 Public Class SlipsTests
     Public Sub New()
         SeedArea("P6KV", 96, "P6MayIn", "P6B1", "P6B2", "P6B3", "P6B4")

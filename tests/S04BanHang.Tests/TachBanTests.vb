@@ -1,7 +1,7 @@
 Imports S04_BanHang
 
-''' <summary>Jobs 14-17 of the move/split screen S04F_TachBan (issue 10), opened as the sales
-''' screen's "Tách bàn/Gộp bàn" opens it, on the floor P9KV/P9KW.</summary>
+''' <summary>The move/split screen S04F_TachBan, opened as the sales screen's "Tách bàn/Gộp bàn"
+''' opens it, on the floor P9KV/P9KW.</summary>
 Public Class TachBanTests
     Public Sub New()
         SeedArea("P9KV", 99, "", "T1", "T2", "T3")

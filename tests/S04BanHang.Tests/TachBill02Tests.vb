@@ -1,7 +1,7 @@
 Imports S04_BanHang
 
-''' <summary>Jobs 18-20 of the split-bill screen S04F_TachBill02 (issue 10), opened as the sales
-''' screen's "Tách Bill" opens it, on bill P9_A of table P9KV/T1.</summary>
+''' <summary>The split-bill screen S04F_TachBill02, opened as the sales screen's "Tách Bill"
+''' opens it, on bill P9_A of table P9KV/T1.</summary>
 Public Class TachBill02Tests
     Public Sub New()
         SeedArea("P9KV", 99, "", "T1", "T2", "T3")
