@@ -21,7 +21,7 @@ Public Class ChiTietHoaDonBanTests
     End Function
 
     <Fact>
-    Public Sub Job11_ASavedBillShowsReadOnlyWithItsTimes()
+    Public Sub ASavedBillShowsReadOnlyWithItsTimes()
         Ui.Run(Sub()
                    Dim f = Detail()
                    NoMessages()
@@ -38,7 +38,7 @@ Public Class ChiTietHoaDonBanTests
     End Sub
 
     <Fact>
-    Public Sub Job12_VoidMarksTheFourTablesAndCloses()
+    Public Sub VoidMarksTheFourTablesAndCloses()
         Ui.Run(Sub()
                    Dim f = Detail()
                    Answers.Enqueue(DialogResult.Yes)
@@ -52,7 +52,7 @@ Public Class ChiTietHoaDonBanTests
     End Sub
 
     <Fact>
-    Public Sub Job13_ReprintGivesTheReportViewerThePaymentSlip()
+    Public Sub ReprintGivesTheReportViewerThePaymentSlip()
         Ui.Run(Sub()
                    Dim f = Detail()
                    f.btnF9.PerformClick()

@@ -21,7 +21,7 @@ Public Class DklTests
     End Function
 
     <Fact>
-    Public Sub Job22_TheCriteriaGoToTheListOnAccept_AndACancelSaysSo()
+    Public Sub TheCriteriaGoToTheListOnAccept_AndACancelSaysSo()
         Dim o = MdBanHang.obj, sec = New sg_Sercurity.sg_Sercurity(o, "admin", "v")
         Dim month = New Date(Now.Year, Now.Month, 1).ToString("yyyy-MM-dd"), today = Now.ToString("yyyy-MM-dd")
         Ui.Run(Sub()

@@ -11,7 +11,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job01_ChooseTable_NewBillOrTheTablesOpenBill_CashierIsTheLoggedUser()
+    Public Sub ChooseTable_NewBillOrTheTablesOpenBill_CashierIsTheLoggedUser()
         SeedBill("P8_J1", KV, "P8B2", "P8M1:2:1")
         Exec("update S04T_HOADONBAN_INFO_tmp set MaNVLap = 'NV02' where ID1 = 'P8_J1'")
         Ui.Run(Sub()
@@ -31,7 +31,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job02_QuickPickByCode_F12_LoadsTheTablesBill()
+    Public Sub QuickPickByCode_F12_LoadsTheTablesBill()
         SeedBill("P8_J2", KV, "P8B3", "P8M2:1:0")
         Exec("update S04T_HOADONBAN_INFO_tmp set CK = 10, PhiPhucVu = 5, GhiChu = 'x', TrangThai = 1 where ID1 = 'P8_J2'")
         Ui.Run(Sub()
@@ -54,7 +54,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job03_DishWithNoTableChosen_GoesToTheFirstFreeTable()
+    Public Sub DishWithNoTableChosen_GoesToTheFirstFreeTable()
         SeedBill("P8_J3", KV, "P8B1", "P8M2:1:0")
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan03())
@@ -66,7 +66,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job04_DishByCodeAndQuantity_SamePriceMerges()
+    Public Sub DishByCodeAndQuantity_SamePriceMerges()
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan03())
                    ClickTable(f, KV, "P8B1")
@@ -84,7 +84,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job05_DoubleClickOnTheMenu_AddsOneAtTheCurrentPrice()
+    Public Sub DoubleClickOnTheMenu_AddsOneAtTheCurrentPrice()
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan03())
                    ClickTable(f, KV, "P8B1")
@@ -100,7 +100,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job06_MenuPricesAndGroups()
+    Public Sub MenuPricesAndGroups()
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan03())
                    Press(f.gDish, RowOf(f.gDish, "MaHang", "P8M1"), 3, "Click")
@@ -118,7 +118,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job07_NegativeQuantity_ReducesANewLine_ReturnsAKitchenPrintedOne()
+    Public Sub NegativeQuantity_ReducesANewLine_ReturnsAKitchenPrintedOne()
         SeedBill("P8_J7", KV, "P8B1", "P8M1:3:0", "P8M2:2:1")
         SeedBill("P8_J7b", KV, "P8B2", "P8M2:2:0")
         Ui.Run(Sub()
@@ -141,7 +141,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job08_RightDoubleClick_TakesOneBack_AFractionOpensTheQuantityPanel()
+    Public Sub RightDoubleClick_TakesOneBack_AFractionOpensTheQuantityPanel()
         SeedBill("P8_J8", KV, "P8B1", "P8M1:2:0", "P8M2:2:2", "P8M2:1.5:1")
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan03())
@@ -160,7 +160,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job09_ReturnAChosenQuantity_FromThePanel()
+    Public Sub ReturnAChosenQuantity_FromThePanel()
         SeedBill("P8_J9", KV, "P8B1", "P8M1:1.5:1")
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan03())
@@ -179,7 +179,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job10_EditALine_RecomputesItAndTheTotals()
+    Public Sub EditALine_RecomputesItAndTheTotals()
         SeedBill("P8_J10", KV, "P8B1", "P8M1:1:0")
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan03())
@@ -197,7 +197,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job11_BillDiscountServiceChargeAndTax()
+    Public Sub BillDiscountServiceChargeAndTax()
         SeedBill("P8_J11", KV, "P8B1", "P8M1:2:0")
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan03())
@@ -215,7 +215,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job12_CashGiven_ShowsTheChange()
+    Public Sub CashGiven_ShowsTheChange()
         SeedBill("P8_J12", KV, "P8B1", "P8M1:2:0")
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan03())
@@ -232,7 +232,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job13_PromotionProgram_BillDiscount()
+    Public Sub PromotionProgram_BillDiscount()
         SeedBill("P8_J13", KV, "P8B1", "P8M1:2:0")
         Exec("delete from S07T_KM_HoaDon where ID1 = 'P8KM'")
         Exec("delete from S07T_ChuongTrinhKM where ID1 = 'P8KM'")
@@ -255,7 +255,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job14_VipCard_ItsDiscountApplies()
+    Public Sub VipCard_ItsDiscountApplies()
         SeedBill("P8_J14", KV, "P8B1", "P8M1:2:0")
         Exec("delete from S07T_TheVip where MaThe = 'P8VIP'")
         Exec("insert into S07T_TheVip (MaThe, TenKH, MucChietKhau) values ('P8VIP', 'Khách VIP P8', 15)")
@@ -275,7 +275,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job15_Customer_AddedThroughTheLink_ThenPicked()
+    Public Sub Customer_AddedThroughTheLink_ThenPicked()
         SeedBill("P8_J15", KV, "P8B1", "P8M1:2:0")
         Exec("delete from S00T_KhachHang where MaKH = 'P8KH'")
         Ui.Run(Sub()
@@ -296,7 +296,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job16_ExtendedInformation_SavedFromThePanel()
+    Public Sub ExtendedInformation_SavedFromThePanel()
         SeedBill("P8_J16", KV, "P8B1", "P8M1:2:0")
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan03())
@@ -314,7 +314,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job17_HourlyBilling_StartThenCompute()
+    Public Sub HourlyBilling_StartThenCompute()
         Exec("update S00T_HeThong set GiaTri = '1' where MaTS = 'TinhTienGio'")
         Try
             Ui.Run(Sub()
@@ -344,7 +344,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job18_KitchenTicket_PrintsAndMarksTheLinesSent()
+    Public Sub KitchenTicket_PrintsAndMarksTheLinesSent()
         SeedBill("P8_J18", KV, "P8B1", "P8M1:2:0")
         ClearPrinted()
         Ui.Run(Sub()
@@ -362,7 +362,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job19_ReturnSlip_PrintsAndMarksTheReturnsState3()
+    Public Sub ReturnSlip_PrintsAndMarksTheReturnsState3()
         SeedBill("P8_J19", KV, "P8B1", "P8M2:2:1")
         ClearPrinted()
         Ui.Run(Sub()
@@ -384,7 +384,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job20_PrintTheBill_F9()
+    Public Sub PrintTheBill_F9()
         SeedBill("P8_J20", KV, "P8B1", "P8M1:2:0", "P8M2:1:1")
         Exec("update S04T_HOADONBAN_INFO_tmp set MaNVLap = 'NV02' where ID1 = 'P8_J20'")
         ClearPrinted()
@@ -405,7 +405,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job21_PreviewThePaymentSlip()
+    Public Sub PreviewThePaymentSlip()
         SeedBill("P8_J21", KV, "P8B1", "P8M1:2:0")
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan03())
@@ -421,7 +421,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job22_PayAndClose_F4_MovesThePrintedBillToTheSavedTables()
+    Public Sub PayAndClose_F4_MovesThePrintedBillToTheSavedTables()
         SeedBill("P8_J22", KV, "P8B1", "P8M1:2:2")
         SeedBill("P8_J22b", KV, "P8B2", "P8M1:1:0")
         Ui.Run(Sub()
@@ -443,7 +443,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job23_MoveThenMergeAWholeTable()
+    Public Sub MoveThenMergeAWholeTable()
         SeedBill("P8_J23", KV, "P8B1", "P8M1:1:0", "P8M2:2:1")
         SeedBill("P8_J23b", KV, "P8B2", "P8M1:2:0", "P8M2:1:0")
         Exec("delete from S04T_LogChuyenGopBan where ID1 in ('P8_J23', 'P8_J23b')")
@@ -477,7 +477,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job24_SplitBill_OpensTheSplitScreen_AndReloadsAfterItPrints()
+    Public Sub SplitBill_OpensTheSplitScreen_AndReloadsAfterItPrints()
         SeedBill("P8_J24", KV, "P8B1", "P8M1:2:0")
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan03())
@@ -501,7 +501,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job25_CreateADishOnTheFly_GoodsCounter()
+    Public Sub CreateADishOnTheFly_GoodsCounter()
         Exec("delete from S00T_HangHoa where TenHang_V = 'Món P8 mới'")
         Dim so = CInt(Scalar("select SoCuoi from sys_Counter where LoaiCT = 'HangHoa'"))
         Dim ma As String = ""
@@ -533,7 +533,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job26_QuickReport_PrintsTheDaysSums()
+    Public Sub QuickReport_PrintsTheDaysSums()
         Exec("insert into S04T_HOADONBAN_INFO (ID1, ID2, MaKV, MaBan, TrangThai, Field3, NgayLap, MaNVLap, TongTien, LoaiThanhToan) values ('P8_J26', 'P8_J26', @p0, 'P8B1', 2, now(), now(), 'NV01', 12345, 'TM')", KV)
         Exec("insert into S04T_HOADONBAN_ITEM (ID1, MaHang, TenHang, SoLuong, ThanhTien) values ('P8_J26', 'P8M1', 'Món P8 một', 1, 12345)")
         ClearPrinted()
@@ -550,7 +550,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job27_Refresh_F5_RebuildsTheFloorAndItsColours()
+    Public Sub Refresh_F5_RebuildsTheFloorAndItsColours()
         Exec("delete from S00T_Ban where MaKV = @p0 and MaBan = 'P8B5'", KV)
         Try
             Ui.Run(Sub()
@@ -568,7 +568,7 @@ Public Class HoaDonBan03Tests
     End Sub
 
     <Fact>
-    Public Sub Job28_Closing_SavesPanelPositionsAndGridLayouts()
+    Public Sub Closing_SavesPanelPositionsAndGridLayouts()
         Exec("delete from sys_DinhDangLuoi where MaLuoi like 'S04F_HoaDonBan.%'")
         SeedBill("P8_J28", KV, "P8B1", "P8M1:1:0")
         Try

@@ -30,7 +30,7 @@ Public Class HoaDonBanSiTests
     End Sub
 
     <Fact>
-    Public Sub Job01_NewInvoiceTakesTheNextNumbersAndTheLoggedInStaff()
+    Public Sub NewInvoiceTakesTheNextNumbersAndTheLoggedInStaff()
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBanSi())
                    AddLine(f, "CF01", "1")
@@ -47,7 +47,7 @@ Public Class HoaDonBanSiTests
     End Sub
 
     <Fact>
-    Public Sub Job02_LinesTakeTheSearchedItemAndWarehouse_DiscountsAndAFreeTick()
+    Public Sub LinesTakeTheSearchedItemAndWarehouse_DiscountsAndAFreeTick()
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBanSi())
                    AddLine(f, "CF02", "10")
@@ -73,7 +73,7 @@ Public Class HoaDonBanSiTests
     End Sub
 
     <Fact>
-    Public Sub Job02_ACodeLeftWithoutAChoiceInTheSearchIsDropped()
+    Public Sub ACodeLeftWithoutAChoiceInTheSearchIsDropped()
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBanSi())
                    f.g.StartEditing(f.g.Rows.Count, f.g.Cols("MaHang").Index)
@@ -87,7 +87,7 @@ Public Class HoaDonBanSiTests
     End Sub
 
     <Fact>
-    Public Sub Job03_TheCustomerFillsAddressAndPhone()
+    Public Sub TheCustomerFillsAddressAndPhone()
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBanSi())
                    Pick(f.cboMaKH, "P9KH")
@@ -99,7 +99,7 @@ Public Class HoaDonBanSiTests
     End Sub
 
     <Fact>
-    Public Sub Job04_TotalsTakeTaxExtraCostAndTheDiscountAsPercentOrAmount()
+    Public Sub TotalsTakeTaxExtraCostAndTheDiscountAsPercentOrAmount()
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBanSi())
                    AddLine(f, "MA01", "5")
@@ -115,7 +115,7 @@ Public Class HoaDonBanSiTests
     End Sub
 
     <Fact>
-    Public Sub Job05_SaveChecksThenWritesAWholesaleInvoiceAndAdvancesTheCounters()
+    Public Sub SaveChecksThenWritesAWholesaleInvoiceAndAdvancesTheCounters()
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBanSi())
                    AddLine(f, "CF02", "10")
@@ -137,7 +137,7 @@ Public Class HoaDonBanSiTests
     End Sub
 
     <Fact>
-    Public Sub Job06_EditASavedInvoiceAndSaveAgain()
+    Public Sub EditASavedInvoiceAndSaveAgain()
         Ui.Run(Sub()
                    Dim f = SavedInvoice()
                    f.btnF2.PerformClick()
@@ -159,7 +159,7 @@ Public Class HoaDonBanSiTests
     End Sub
 
     <Fact>
-    Public Sub Job07_VoidMarksTheInvoiceAndItsLinesAndCloses()
+    Public Sub VoidMarksTheInvoiceAndItsLinesAndCloses()
         Ui.Run(Sub()
                    Dim f = SavedInvoice()
                    Answers.Enqueue(DialogResult.Yes)
@@ -171,7 +171,7 @@ Public Class HoaDonBanSiTests
     End Sub
 
     <Fact>
-    Public Sub Job08_PrintGivesTheReportViewerTheInvoice()
+    Public Sub PrintGivesTheReportViewerTheInvoice()
         Ui.Run(Sub()
                    Dim f = SavedInvoice()
                    f.btnF9.PerformClick()
@@ -185,7 +185,7 @@ Public Class HoaDonBanSiTests
     End Sub
 
     <Fact>
-    Public Sub Job09_RefreshReadsTheLookUpsAgain()
+    Public Sub RefreshReadsTheLookUpsAgain()
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBanSi())
                    Exec("insert into S00T_KhachHang (MaKH, TenKH) values ('P9KH2', 'Khách mới')")
@@ -197,7 +197,7 @@ Public Class HoaDonBanSiTests
     End Sub
 
     <Fact>
-    Public Sub Job10_ASavedInvoiceOpensReadOnly_AndALockedOneCannotBeEditedWithoutTheRight()
+    Public Sub ASavedInvoiceOpensReadOnly_AndALockedOneCannotBeEditedWithoutTheRight()
         Ui.Run(Sub()
                    Dim f = SavedInvoice()
                    Assert.Equal({"P9HS", "P9KH", "200000"}, {f.txtID2.aaText, f.cboMaKH.aaValueCode, f.txtTongTien.aaText})

@@ -20,7 +20,7 @@ Public Class HoaDonBanTests
     End Function
 
     <Fact>
-    Public Sub Job01_ChoosingATableStartsOrLoadsItsBill()
+    Public Sub ChoosingATableStartsOrLoadsItsBill()
         SeedBill("P7_J1", "P7KV", "P7T2", "CF01")
         Setting("TinhTienGio", "1") : Setting("TinhGioKhiChonBan", "1")
         Ui.Run(Sub()
@@ -41,7 +41,7 @@ Public Class HoaDonBanTests
     End Sub
 
     <Fact>
-    Public Sub Job02_QuickPickATableByItsCode()
+    Public Sub QuickPickATableByItsCode()
         SeedBill("P7_J2", "P7KV", "P7T2", "CF01")
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan())
@@ -60,7 +60,7 @@ Public Class HoaDonBanTests
     End Sub
 
     <Fact>
-    Public Sub Job03_ADishWithNoTableGoesToAFreeTableOrAsksForOne()
+    Public Sub ADishWithNoTableGoesToAFreeTableOrAsksForOne()
         Dim id1 = ""
         Try
             Ui.Run(Sub()
@@ -87,7 +87,7 @@ Public Class HoaDonBanTests
     End Sub
 
     <Fact>
-    Public Sub Job04_AddingADishByCodeSavesTheDraft()
+    Public Sub AddingADishByCodeSavesTheDraft()
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan())
                    ClickTable(f, "P7KV", "P7T1")
@@ -108,7 +108,7 @@ Public Class HoaDonBanTests
     End Sub
 
     <Fact>
-    Public Sub Job05_DoubleClickingADishInTheMenuAddsOne()
+    Public Sub DoubleClickingADishInTheMenuAddsOne()
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan())
                    ClickTable(f, "P7KV", "P7T1")
@@ -127,7 +127,7 @@ Public Class HoaDonBanTests
     End Sub
 
     <Fact>
-    Public Sub Job06_BrowsingTheMenuShowsPricesAndFoldsGroups()
+    Public Sub BrowsingTheMenuShowsPricesAndFoldsGroups()
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan())
                    f.gDish.Row = RowOf(f.gDish, "MaHang", "CF02")
@@ -151,7 +151,7 @@ Public Class HoaDonBanTests
     End Function
 
     <Fact>
-    Public Sub Job07_ANegativeQuantityTakesDishesBack()
+    Public Sub ANegativeQuantityTakesDishesBack()
         SeedBill("P7_J7", "P7KV", "P7T1", "CF01", "MA01")
         Exec("update S04T_HOADONBAN_ITEM_tmp set SoLuong = 3, TienHang = 30000, ThanhTien = 30000 where ID1 = 'P7_J7' and MaHang = 'CF01'")
         Exec("update S04T_HOADONBAN_ITEM_tmp set TrangThai = 1 where ID1 = 'P7_J7' and MaHang = 'MA01'")
@@ -193,7 +193,7 @@ Public Class HoaDonBanTests
     End Sub
 
     <Fact>
-    Public Sub Job08_RightDoubleClickReturnsOneUnit()
+    Public Sub RightDoubleClickReturnsOneUnit()
         SeedBill("P7_J8", "P7KV", "P7T1", "CF02")
         Exec("update S04T_HOADONBAN_ITEM_tmp set SoLuong = 2, TienHang = 20000, ThanhTien = 20000 where ID1 = 'P7_J8'")
         Ui.Run(Sub()
@@ -209,7 +209,7 @@ Public Class HoaDonBanTests
     End Sub
 
     <Fact>
-    Public Sub Job08_ReturnRulesForBilledAndPartLines()
+    Public Sub ReturnRulesForBilledAndPartLines()
         SeedBill("P7_R8", "P7KV", "P7T1", "CF01", "MA01")
         Exec("update S04T_HOADONBAN_ITEM_tmp set SoLuong = 0.5, TienHang = 5000, ThanhTien = 5000 where ID1 = 'P7_R8' and MaHang = 'CF01'")
         Exec("update S04T_HOADONBAN_ITEM_tmp set TrangThai = 2 where ID1 = 'P7_R8' and MaHang = 'MA01'")
@@ -239,7 +239,7 @@ Public Class HoaDonBanTests
     End Sub
 
     <Fact>
-    Public Sub Job09_EditingAnOrderLineRecomputesItAndLocksByState()
+    Public Sub EditingAnOrderLineRecomputesItAndLocksByState()
         SeedBill("P7_J9", "P7KV", "P7T1", "CF01", "MA01")
         Exec("update S04T_HOADONBAN_ITEM_tmp set TrangThai = 2 where ID1 = 'P7_J9' and MaHang = 'MA01'")
         Ui.Run(Sub()
@@ -276,7 +276,7 @@ Public Class HoaDonBanTests
     End Function
 
     <Fact>
-    Public Sub Job10_BillDiscountAsPercentOrAmount()
+    Public Sub BillDiscountAsPercentOrAmount()
         Ui.Run(Sub()
                    Dim f = Bill100k()
                    Enter(f.txtCK, 10)
@@ -289,7 +289,7 @@ Public Class HoaDonBanTests
     End Sub
 
     <Fact>
-    Public Sub Job11_ServiceChargeAsPercentOrAmount()
+    Public Sub ServiceChargeAsPercentOrAmount()
         Ui.Run(Sub()
                    Dim f = Bill100k()
                    Enter(f.txtPhiPhucVu, 5)
@@ -302,7 +302,7 @@ Public Class HoaDonBanTests
     End Sub
 
     <Fact>
-    Public Sub Job12_TaxRate()
+    Public Sub TaxRate()
         Ui.Run(Sub()
                    Dim f = Bill100k()
                    Pick(f.cboThueSuat, "10")
@@ -313,7 +313,7 @@ Public Class HoaDonBanTests
     End Sub
 
     <Fact>
-    Public Sub Job13_CashGivenAndChange()
+    Public Sub CashGivenAndChange()
         Ui.Run(Sub()
                    Dim f = Bill100k()
                    Enter(f.txtField4, 150000)

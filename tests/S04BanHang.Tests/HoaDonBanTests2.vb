@@ -15,7 +15,7 @@ Public Class HoaDonBanTests2
     End Sub
 
     <Fact>
-    Public Sub Job14_APromotionGivesABillDiscountOrGifts()
+    Public Sub APromotionGivesABillDiscountOrGifts()
         Ui.Run(Sub()
                    Dim f = HoaDonBanTests.Bill100k()
                    AnswerSearch("P7KM2")
@@ -36,7 +36,7 @@ Public Class HoaDonBanTests2
     End Sub
 
     <Fact>
-    Public Sub Job15_AVipCardShowsItsHolderAndGivesItsDiscount()
+    Public Sub AVipCardShowsItsHolderAndGivesItsDiscount()
         Ui.Run(Sub()
                    Dim f = HoaDonBanTests.Bill100k()
                    Key(f, Keys.F6)
@@ -51,7 +51,7 @@ Public Class HoaDonBanTests2
     End Sub
 
     <Fact>
-    Public Sub Job16_ACustomerAddedThroughTheComboIsListedAndKept()
+    Public Sub ACustomerAddedThroughTheComboIsListedAndKept()
         Ui.Run(Sub()
                    Dim f = HoaDonBanTests.Bill100k()
                    Dim add = f.cboMaKH.Controls.OfType(Of LinkLabel)().First()
@@ -72,7 +72,7 @@ Public Class HoaDonBanTests2
     End Sub
 
     <Fact>
-    Public Sub Job17_TheExtendedPanelSavesItsFields()
+    Public Sub TheExtendedPanelSavesItsFields()
         Ui.Run(Sub()
                    Dim f = HoaDonBanTests.Bill100k()
                    Key(f, Keys.F2)
@@ -92,7 +92,7 @@ Public Class HoaDonBanTests2
                End Sub)
     End Sub
     <Fact>
-    Public Sub Job18_HourlyBillingStartsChargesAndClears()
+    Public Sub HourlyBillingStartsChargesAndClears()
         Setting("TinhTienGio", "1")
         Ui.Run(Sub()
                    Dim f = HoaDonBanTests.Bill100k()
@@ -134,7 +134,7 @@ Public Class HoaDonBanTests2
     End Function
 
     <Fact>
-    Public Sub Job19_KitchenTicketsGoToEachGroupsPrinter()
+    Public Sub KitchenTicketsGoToEachGroupsPrinter()
         Ui.Run(Sub()
                    Dim f = BillTwoPrinters()
                    Key(f, Keys.F3)
@@ -150,7 +150,7 @@ Public Class HoaDonBanTests2
     End Sub
 
     <Fact>
-    Public Sub Job20_TheReturnedItemsListAndSlip()
+    Public Sub TheReturnedItemsListAndSlip()
         Ui.Run(Sub()
                    Dim f = BillTwoPrinters()
                    Key(f, Keys.F3)
@@ -172,7 +172,7 @@ Public Class HoaDonBanTests2
     End Sub
 
     <Fact>
-    Public Sub Job21_PrintingTheBillNumbersItAndPrintsThePaymentSlip()
+    Public Sub PrintingTheBillNumbersItAndPrintsThePaymentSlip()
         Exec("insert into sys_PhanQuyen (UserName, FormName, ControlName, ChoPhep) values ('admin', 'S04F_HoaDonBan', 'LnkInCheBienRoiInThanhToan', true)")
         Ui.Run(Sub()
                    Dim f = BillTwoPrinters()
@@ -198,7 +198,7 @@ Public Class HoaDonBanTests2
     End Sub
 
     <Fact>
-    Public Sub Job21_TheAskBeforePrintingAndCloseOnPrintSettings()
+    Public Sub TheAskBeforePrintingAndCloseOnPrintSettings()
         Setting("Message_InHoaDon", "1") : Setting("LuuPhieuKhiInHD", "1")
         Ui.Run(Sub()
                    Dim f = BillTwoPrinters()
@@ -219,7 +219,7 @@ Public Class HoaDonBanTests2
     End Sub
 
     <Fact>
-    Public Sub Job22_PreviewTheSlipAndOpenTheTemplates()
+    Public Sub PreviewTheSlipAndOpenTheTemplates()
         Ui.Run(Sub()
                    Dim f = BillTwoPrinters()
                    AddDish(f, "MA01", -1)

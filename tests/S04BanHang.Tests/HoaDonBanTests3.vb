@@ -26,7 +26,7 @@ Public Class HoaDonBanTests3
     End Function
 
     <Fact>
-    Public Sub Job23_PayingMovesTheBillToTheSavedTables()
+    Public Sub PayingMovesTheBillToTheSavedTables()
         Ui.Run(Sub()
                    Dim f = BillOn("P7_J23", "P7T1", "CF01", "MA01")
                    AddDish(f, "MA01", -1)
@@ -82,7 +82,7 @@ Public Class HoaDonBanTests3
     End Sub
 
     <Fact>
-    Public Sub Job24_MoveOrMergeAWholeTable()
+    Public Sub MoveOrMergeAWholeTable()
         SeedBill("P7_J24G", "P7KV", "P7T2", "NC01")
         Ui.Run(Sub()
                    Dim f = BillOn("P7_J24", "P7T1", "CF01")
@@ -114,7 +114,7 @@ Public Class HoaDonBanTests3
     End Function
 
     <Fact>
-    Public Sub Job25_TheSplitTableScreenOpensAndTheBillReloadsAfter()
+    Public Sub TheSplitTableScreenOpensAndTheBillReloadsAfter()
         Ui.Run(Sub()
                    Dim f = BillOn("P7_J25", "P7T1", "CF01")
                    OtherScreen(Of S04F_TachBan)("P7_J25", "aaReloadChungTu", "P7_J25", "", "P7KV", "Khu P7", "P7T1")
@@ -126,7 +126,7 @@ Public Class HoaDonBanTests3
     End Sub
 
     <Fact>
-    Public Sub Job26_TheSplitBillScreenOpensAndTheBillReloadsAfter()
+    Public Sub TheSplitBillScreenOpensAndTheBillReloadsAfter()
         Ui.Run(Sub()
                    Dim f = BillOn("P7_J26", "P7T1", "CF01")
                    OtherScreen(Of S04F_TachBill02)("P7_J26", "aaReloadChungTu", "P7_J26", "P7KV", "P7T1", True)
@@ -138,7 +138,7 @@ Public Class HoaDonBanTests3
     End Sub
 
     <Fact>
-    Public Sub Job27_ANewDishIsCreatedWithItsPricesAndSold()
+    Public Sub ANewDishIsCreatedWithItsPricesAndSold()
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan())
                    Click(f.lnkTaoMonNhanh)
@@ -171,7 +171,7 @@ Public Class HoaDonBanTests3
     End Function
 
     <Fact>
-    Public Sub Job28_TheQuickSalesReportAddsUpTheDaysBills()
+    Public Sub TheQuickSalesReportAddsUpTheDaysBills()
         ClearPrinted()
         Ui.Run(Sub()
                    Dim f = BillOn("P7_J28", "P7T1", "CF01", "MA01")
@@ -196,7 +196,7 @@ Public Class HoaDonBanTests3
     End Sub
 
     <Fact>
-    Public Sub Job29_EndOfShiftOpensItsScreen()
+    Public Sub EndOfShiftOpensItsScreen()
         Ui.Run(Sub()
                    Dim f = Open(New S04F_HoaDonBan())
                    Dim shown As Form = Nothing
@@ -212,7 +212,7 @@ Public Class HoaDonBanTests3
     End Sub
 
     <Fact>
-    Public Sub Job30_RefreshReloadsTheBillAndTheFloor()
+    Public Sub RefreshReloadsTheBillAndTheFloor()
         Ui.Run(Sub()
                    Dim f = BillOn("P7_J30", "P7T1", "CF01")
                    Exec("insert into S04T_HOADONBAN_ITEM_tmp (ID1, MaHang, TenHang, SoLuong, GiaBan, TienHang, ThanhTien, MaKho) values ('P7_J30', 'NC01', 'NC01', 1, 10000, 10000, 10000, 'KBH')")
@@ -227,7 +227,7 @@ Public Class HoaDonBanTests3
     End Sub
 
     <Fact>
-    Public Sub Job31_ClosingSavesTheBillAndTheGridLayouts()
+    Public Sub ClosingSavesTheBillAndTheGridLayouts()
         Dim width = Scalar("select DoRong from sys_DinhDangLuoi where MaLuoi = 'S04F_HoaDonBan.gItem' and TenCot = 'GhiChu'")
         Try
             Ui.Run(Sub()

@@ -12,7 +12,7 @@ Public Class KetChuyenTests
     End Sub
 
     <Fact>
-    Public Sub Job21_HandsTheCashiersOpenBillsToTheNextShiftAndClosesTheSalesScreen()
+    Public Sub HandsTheCashiersOpenBillsToTheNextShiftAndClosesTheSalesScreen()
         Ui.Run(Sub()
                    Dim hdb = Open(New S04F_HoaDonBan())
                    Dim current = ""

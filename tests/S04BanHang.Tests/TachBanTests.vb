@@ -31,7 +31,7 @@ Public Class TachBanTests
     End Function
 
     <Fact>
-    Public Sub Job14_LoadsTheBillAndOffersTheTablesNotYetBilled()
+    Public Sub LoadsTheBillAndOffersTheTablesNotYetBilled()
         SeedBill("P9_A", "P9KV", "T1", "CF01:2", "CF02:1")
         SeedBill("P9_B", "P9KV", "T2", "NC01:1")
         Exec("update S04T_HOADONBAN_INFO_tmp set TrangThai = 2 where ID1 = 'P9_B'")
@@ -50,7 +50,7 @@ Public Class TachBanTests
     End Sub
 
     <Fact>
-    Public Sub Job15_MovesOneUnitAtATime_RepricedForTheNewAreaWhenAsked()
+    Public Sub MovesOneUnitAtATime_RepricedForTheNewAreaWhenAsked()
         SeedBill("P9_A", "P9KV", "T1", "CF01:2", "CF02:1")
         Ui.Run(Sub()
                    Dim f = TachBan("P9_A", "T1")
@@ -72,7 +72,7 @@ Public Class TachBanTests
     End Sub
 
     <Fact>
-    Public Sub Job16_MovingAnHourlyBillToAnotherAreaBillsTheHoursSoFar()
+    Public Sub MovingAnHourlyBillToAnotherAreaBillsTheHoursSoFar()
         SeedBill("P9_A", "P9KV", "T1", "CF01:1")
         Dim t = Now.AddMinutes(-120)
         Exec("update S04T_HOADONBAN_INFO_tmp set TinhGio = 1, NgayVao1 = @p0, GioVao1 = @p1, PhutVao1 = @p2 where ID1 = 'P9_A'", t.Date, t.Hour, t.Minute)
@@ -92,7 +92,7 @@ Public Class TachBanTests
     End Sub
 
     <Fact>
-    Public Sub Job17_SaveMovesMergesOrSplitsTheBillAndLogsIt()
+    Public Sub SaveMovesMergesOrSplitsTheBillAndLogsIt()
         SeedBill("P9_A", "P9KV", "T1", "CF01:2")
         SeedBill("P9_B", "P9KV", "T2", "CF02:1")
         SeedBill("P9_C", "P9KV", "T3", "NC01:1")

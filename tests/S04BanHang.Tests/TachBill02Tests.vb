@@ -20,7 +20,7 @@ Public Class TachBill02Tests
     End Function
 
     <Fact>
-    Public Sub Job18_PicksLinesForThePartialBillAndPutsThemBack()
+    Public Sub PicksLinesForThePartialBillAndPutsThemBack()
         Ui.Run(Sub()
                    Dim f = TachBill()
                    f.btlLeft.PerformClick()
@@ -47,7 +47,7 @@ Public Class TachBill02Tests
     End Sub
 
     <Fact>
-    Public Sub Job19_PrintsAndRecordsThePartialBill()
+    Public Sub PrintsAndRecordsThePartialBill()
         ClearPrinted()
         Ui.Run(Sub()
                    Dim f = TachBill()
@@ -75,7 +75,7 @@ Public Class TachBill02Tests
     End Sub
 
     <Fact>
-    Public Sub Job20_TheTemplateOpensInTheDesignerWithThePartialBill()
+    Public Sub TheTemplateOpensInTheDesignerWithThePartialBill()
         Ui.Run(Sub()
                    Dim f = TachBill()
                    f.btlLeft.PerformClick()
