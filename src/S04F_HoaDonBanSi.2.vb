@@ -52,13 +52,13 @@ Partial Public Class S04F_HoaDonBanSi
         dtKhoHang = New DataTable
         dtKhoMacDinh = New DataTable
         fCT = New sys_COUNTER.sys_cCounter(obj)
-        mode = 0
+        mode = sys_InheritsForm.CStatus_Form.Status_Form.AddNew
         sf = New sys_Utility.FormSearch
         sfKho = New sys_Utility.FormSearch
     End Sub
 
     ''' <summary>
-    ''' Opens an empty form for a new invoice: mode 0 and no invoice ID.
+    ''' Opens an empty form for a new invoice: mode AddNew and no invoice ID.
     ''' </summary>
     Public Sub New(ByVal objData As sys_ConData.sys_ConData, ByVal objSec As sg_Sercurity.sg_Sercurity, ByVal strLang As String, ByVal User As String)
         InitializeComponent()
@@ -67,7 +67,7 @@ Partial Public Class S04F_HoaDonBanSi
         objDanhMuc = New S00_DanhMuc.S00C_DanhMuc(obj, strLang)
         lg = strLang
         strUser = User
-        mode = 0
+        mode = sys_InheritsForm.CStatus_Form.Status_Form.AddNew
         strID1 = ""
         fCT = New sys_COUNTER.sys_cCounter()
         dtInfo = New DataTable
@@ -80,7 +80,7 @@ Partial Public Class S04F_HoaDonBanSi
     End Sub
 
     ''' <summary>
-    ''' ID1 identifies an existing invoice. Mode 4 makes Load open it read-only.
+    ''' ID1 identifies an existing invoice. Mode ReadOnly makes Load open it read-only.
     ''' </summary>
     Public Sub New(ByVal ID1 As String, ByVal objData As sys_ConData.sys_ConData, ByVal objSec As sg_Sercurity.sg_Sercurity, ByVal strLang As String, ByVal User As String)
         InitializeComponent()
@@ -90,7 +90,7 @@ Partial Public Class S04F_HoaDonBanSi
         objDanhMuc = New S00_DanhMuc.S00C_DanhMuc(obj, strLang)
         lg = strLang
         strUser = User
-        mode = 4
+        mode = sys_InheritsForm.CStatus_Form.Status_Form.ReadOnly
         fCT = New sys_COUNTER.sys_cCounter()
         dtInfo = New DataTable
         dtItem = New DataTable
@@ -121,11 +121,11 @@ Partial Public Class S04F_HoaDonBanSi
             'Thiết lập ngôn ngữ và phân quyền 
             sec.aaSet_Control(Me, lg)
 
-            ' Any mode other than 0 or 4 skips both branches and leaves the form as Setupform and
-            ' aaSet_Control left it.
-            If mode = 0 Then
+            ' Any mode other than AddNew or ReadOnly skips both branches and leaves the form as
+            ' Setupform and aaSet_Control left it.
+            If mode = sys_InheritsForm.CStatus_Form.Status_Form.AddNew Then
                 NewMode()
-            ElseIf mode = 4 Then
+            ElseIf mode = sys_InheritsForm.CStatus_Form.Status_Form.ReadOnly Then
                 ReadOnlyMode()
             End If
 
@@ -142,7 +142,7 @@ Partial Public Class S04F_HoaDonBanSi
     ''' availability as the buttons. Handlers are called with Nothing for sender and e and must not
     ''' rely on them.
     ''' </summary>
-    Private Sub MyFrom_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub MyForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
         If e.KeyCode = Keys.F2 Then
             If btnF2.Enabled And btnF2.Visible Then
