@@ -23,7 +23,7 @@ Public Class S04F_DKL_HoaDonBanLe
     ''' Every close raises aaEventFinding, including Bỏ qua, Esc and the close after a load error,
     ''' so handlers must check bFind before running a search.
     ''' </summary>
-    Private Sub S00F_DKL_BangGia_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub S04F_DKL_HoaDonBanLe_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Cursor = Cursors.WaitCursor
         RaiseEvent aaEventFinding(dtpTuNgay.aaValue, dtpDenNgay.aaValue, txtSoSerial.aaText, txtSoHoaDon.aaText, _
                                   txtSoPhieu.aaText, CStr(cboMaNVLap.aaValueCode), CStr(cboMaNVKD.aaValueCode), txtMaHang.aaText, _
@@ -78,7 +78,7 @@ Public Class S04F_DKL_HoaDonBanLe
         objDanhMuc = New S00_DanhMuc.S00C_DanhMuc(obj, lg)
     End Sub
 
-    Private Sub MyFrom_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub MyForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' Shortcuts act only while the button is enabled and visible, so hiding or disabling a
         ' button blocks its key too.
         If e.KeyCode = Keys.Escape AndAlso (btnBoQua.Enabled And btnBoQua.Visible) Then btnBoQua_Click(Nothing, Nothing)

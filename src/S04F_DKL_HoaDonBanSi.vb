@@ -18,7 +18,7 @@ Public Class S04F_DKL_HoaDonBanSi
     ''' Runs on every close: Nhận, Bỏ qua, Esc, or the close after a load error. The caller must use
     ''' bFind to tell a search from a cancel.
     ''' </summary>
-    Private Sub S00F_DKL_BangGia_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub S04F_DKL_HoaDonBanSi_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Me.Cursor = Cursors.WaitCursor
         RaiseEvent aaEventFinding(dtpTuNgay.aaValue, dtpDenNgay.aaValue, txtSoSerial.aaText, txtSoHoaDon.aaText, txtSoPhieu.aaText, CStr(cboMaNVLap.aaValueCode), CStr(cboMaNVKD.aaValueCode), txtMaHang.aaText, CStr(cboKhoHang.aaValueCode), find, txtDienThoai.aaText, txtTenKH.aaText, CStr(cboMaKH.aaValueCode))
         Me.Cursor = Cursors.Default
@@ -62,7 +62,7 @@ Public Class S04F_DKL_HoaDonBanSi
         MdBanHang.obj = objData
         MdBanHang.objDanhMuc = New S00_DanhMuc.S00C_DanhMuc(MdBanHang.obj, MdBanHang.lg)
     End Sub
-    Private Sub MyFrom_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub MyForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Escape AndAlso btnBoQua.Enabled And btnBoQua.Visible Then
             btnBoQua_Click(Nothing, Nothing)
         End If

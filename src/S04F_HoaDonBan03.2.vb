@@ -69,7 +69,7 @@ Partial Public Class S04F_HoaDonBan03
         sys_Utility.sys_Utility.SaveFormatGrid(gDish, "S04F_HoaDonBan.gDish")
     End Sub
 
-    Private Sub S04F_HoaDonBan_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub S04F_HoaDonBan03_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' Alt+F3 is checked first and exits, so it only moves focus to the dish box and never
         ' triggers the F3 kitchen print.
         If e.Alt And e.KeyCode = Keys.F3 Then
@@ -120,7 +120,7 @@ Partial Public Class S04F_HoaDonBan03
     End Sub
 
 
-    Private Sub S04F_HoaDonBan_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub S04F_HoaDonBan03_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
 
 
