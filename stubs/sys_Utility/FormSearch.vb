@@ -5,7 +5,7 @@
 ' list shows the rows whose searched columns contain the typed text; Enter or a double click
 ' chooses the selected rows (aaItemSelected once per row, Multi when several), Esc closes, and
 ' aaFormClose is raised when the dialog closes without a choice (the caller then drops the code
-' typed in its cell, S04F_HoaDonBanSi.5.vb).
+' typed in its cell, S04F_HoaDonBanSi.SearchAndModes.vb).
 Namespace sys_Utility
 
     Public Class FormSearch

@@ -8,7 +8,7 @@ Public Class ServicesTests
         Exec("delete from sys_PhanQuyen where UserName = 'p6user'")
     End Sub
 
-    ''' <summary>S04F_HoaDonBan.3.vb:126/133: a loaded bill's header shows in the controls named
+    ''' <summary>S04F_HoaDonBan.BillData.vb:126/133: a loaded bill's header shows in the controls named
     ''' after its columns, and edits go back into the row at the next draft save.</summary>
     <Fact>
     Public Sub HeaderRow_RoundTripsThroughTheControls()
@@ -72,7 +72,7 @@ Public Class ServicesTests
         Next
     End Sub
 
-    ''' <summary>S04F_HoaDonBan.11.vb:334: the payment slip carries the total in Vietnamese words.</summary>
+    ''' <summary>S04F_HoaDonBan.Printing.vb:336: the payment slip carries the total in Vietnamese words.</summary>
     <Fact>
     Public Sub PaymentSlip_PrintsTheTotalInWords()
         SeedBill("P6_CH", "P6KV", "P6B1", "CF01")
