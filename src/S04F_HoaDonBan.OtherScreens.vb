@@ -223,31 +223,21 @@ Partial Public Class S04F_HoaDonBan
                         txtCK.Enabled = True
                         txtTienCK.Enabled = True
                     End If
-                    ' Card details come from dtDSTheVip. With no card code, the fields are reset
-                    ' to 1900-01-01 and zeros. A code missing from the list resets them the same
-                    ' way.
+                    ' Card details come from dtDSTheVip. With no card code, or a code missing
+                    ' from the list, the fields are reset to 1900-01-01 and zeros.
+                    Dim dr As DataRow() = {}
                     If txtMaTheVip.aaText.Trim.Length > 0 Then
-                        Dim dr As DataRow()
                         dr = dtDSTheVip.Select("MaThe='" & txtMaTheVip.aaText & "'")
-                        If dr.Length > 0 Then
-                            txtTenKH1.aaText = dr(0)("TenKH").ToString
-                            txtDiaChi1.aaText = dr(0)("DiaChi").ToString
-                            txtDienThoai1.aaText = dr(0)("DienThoai").ToString
-                            dtpNgayPhatHanh.aaValue = dr(0)("NgayPhatHanh")
-                            dtpNgayHetHan.aaValue = dr(0)("NgayHetHan")
-                            chkSuDung01.aaChecked = dr(0)("SuDung")
-                            txtMucChietKhau.aaText = dr(0)("MucChietKhau").ToString
-                            txtDiemTichLuy.aaText = dr(0)("DiemTichLuy").ToString
-                        Else
-                            txtTenKH1.aaText = ""
-                            txtDiaChi1.aaText = ""
-                            txtDienThoai1.aaText = ""
-                            dtpNgayPhatHanh.aaValue = New Date(1900, 1, 1)
-                            dtpNgayHetHan.aaValue = New Date(1900, 1, 1)
-                            chkSuDung01.aaChecked = False
-                            txtMucChietKhau.aaText = 0
-                            txtDiemTichLuy.aaText = 0
-                        End If
+                    End If
+                    If dr.Length > 0 Then
+                        txtTenKH1.aaText = dr(0)("TenKH").ToString
+                        txtDiaChi1.aaText = dr(0)("DiaChi").ToString
+                        txtDienThoai1.aaText = dr(0)("DienThoai").ToString
+                        dtpNgayPhatHanh.aaValue = dr(0)("NgayPhatHanh")
+                        dtpNgayHetHan.aaValue = dr(0)("NgayHetHan")
+                        chkSuDung01.aaChecked = dr(0)("SuDung")
+                        txtMucChietKhau.aaText = dr(0)("MucChietKhau").ToString
+                        txtDiemTichLuy.aaText = dr(0)("DiemTichLuy").ToString
                     Else
                         txtTenKH1.aaText = ""
                         txtDiaChi1.aaText = ""
