@@ -133,20 +133,21 @@ Partial Public Class S04F_HoaDonBan
                     End If
 
                     'Lấy thông tin khách hàng theo mã thẻ VIP
+                    ' Only the first card with this code is used. If nothing matches, the customer
+                    ' fields are reset as for a bill without a card.
+                    Dim Rows As DataRow() = {}
                     If txtMaTheVip.aaText.Trim.Length > 0 Then
-                        ' Only the first card with this code is used. If nothing matches, the
-                        ' customer fields keep their previous values.
-                        Dim Rows As DataRow() = dtDSTheVip.Select("MaThe='" & txtMaTheVip.aaText & "'")
-                        If Rows.Length > 0 Then
-                            txtTenKH1.aaText = Rows(0)("TenKH").ToString()
-                            txtDiaChi1.aaText = Rows(0)("DiaChi").ToString
-                            txtDienThoai1.aaText = Rows(0)("DienThoai").ToString()
-                            dtpNgayPhatHanh.aaValue = CType(Rows(0)("NgayPhatHanh"), Date)
-                            dtpNgayHetHan.aaValue = CType(Rows(0)("NgayHetHan"), Date)
-                            chkSuDung01.aaChecked = CType(Rows(0)("SuDung"), Boolean)
-                            txtMucChietKhau.aaText = Rows(0)("MucChietKhau").ToString()
-                            txtDiemTichLuy.aaText = Rows(0)("DiemTichLuy").ToString()
-                        End If
+                        Rows = dtDSTheVip.Select("MaThe='" & txtMaTheVip.aaText & "'")
+                    End If
+                    If Rows.Length > 0 Then
+                        txtTenKH1.aaText = Rows(0)("TenKH").ToString()
+                        txtDiaChi1.aaText = Rows(0)("DiaChi").ToString
+                        txtDienThoai1.aaText = Rows(0)("DienThoai").ToString()
+                        dtpNgayPhatHanh.aaValue = CType(Rows(0)("NgayPhatHanh"), Date)
+                        dtpNgayHetHan.aaValue = CType(Rows(0)("NgayHetHan"), Date)
+                        chkSuDung01.aaChecked = CType(Rows(0)("SuDung"), Boolean)
+                        txtMucChietKhau.aaText = Rows(0)("MucChietKhau").ToString()
+                        txtDiemTichLuy.aaText = Rows(0)("DiemTichLuy").ToString()
                     Else
                         txtTenKH1.aaText = ""
                         txtDiaChi1.aaText = ""
