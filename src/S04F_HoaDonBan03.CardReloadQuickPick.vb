@@ -182,18 +182,19 @@ Partial Public Class S04F_HoaDonBan03
 
                 ' The card details are refreshed from dtDSTheVip, but txtCK is left alone, so the
                 ' discount stored on the bill is kept.
+                Dim R As DataRow() = {}
                 If txtMaTheVip.aaText.Trim.Length > 0 Then
-                    Dim R As DataRow() = dtDSTheVip.Select("MaThe='" & txtMaTheVip.aaText & "'")
-                    If R.Length > 0 Then
-                        txtTenKH1.aaText = R(0)("TenKH").ToString
-                        txtDiaChi1.aaText = R(0)("DiaChi").ToString
-                        txtDienThoai1.aaText = R(0)("DienThoai").ToString
-                        dtpNgayPhatHanh.aaValue = R(0)("NgayPhatHanh")
-                        dtpNgayHetHan.aaValue = R(0)("NgayHetHan")
-                        chkSuDung01.aaChecked = R(0)("SuDung")
-                        txtMucChietKhau.aaText = R(0)("MucChietKhau").ToString
-                        txtDiemTichLuy.aaText = R(0)("DiemTichLuy").ToString
-                    End If
+                    R = dtDSTheVip.Select("MaThe='" & txtMaTheVip.aaText & "'")
+                End If
+                If R.Length > 0 Then
+                    txtTenKH1.aaText = R(0)("TenKH").ToString
+                    txtDiaChi1.aaText = R(0)("DiaChi").ToString
+                    txtDienThoai1.aaText = R(0)("DienThoai").ToString
+                    dtpNgayPhatHanh.aaValue = R(0)("NgayPhatHanh")
+                    dtpNgayHetHan.aaValue = R(0)("NgayHetHan")
+                    chkSuDung01.aaChecked = R(0)("SuDung")
+                    txtMucChietKhau.aaText = R(0)("MucChietKhau").ToString
+                    txtDiemTichLuy.aaText = R(0)("DiemTichLuy").ToString
                 Else
                     txtTenKH1.aaText = ""
                     txtDiaChi1.aaText = ""

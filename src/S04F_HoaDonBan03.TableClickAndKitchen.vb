@@ -163,18 +163,19 @@ Partial Public Class S04F_HoaDonBan03
                     End If
                    
                     '---------Lay thong tin the VIP
+                    Dim drTheVIP() As DataRow = {}
                     If txtMaTheVip.aaText.Trim.Length > 0 Then
-                        Dim drTheVIP() As DataRow = dtDSTheVip.Select("MaThe='" & txtMaTheVip.aaText & "'")
-                        If drTheVIP.Length > 0 Then
-                            txtTenKH1.aaText = drTheVIP(0)("TenKH").ToString()
-                            txtDiaChi1.aaText = drTheVIP(0)("DiaChi").ToString()
-                            txtDienThoai1.aaText = drTheVIP(0)("DienThoai").ToString()
-                            dtpNgayPhatHanh.aaValue = CDate(drTheVIP(0)("NgayPhatHanh"))
-                            dtpNgayHetHan.aaValue = CDate(drTheVIP(0)("NgayHetHan"))
-                            chkSuDung01.aaChecked = CBool(drTheVIP(0)("SuDung"))
-                            txtMucChietKhau.aaText = drTheVIP(0)("MucChietKhau").ToString()
-                            txtDiemTichLuy.aaText = drTheVIP(0)("DiemTichLuy").ToString()
-                        End If
+                        drTheVIP = dtDSTheVip.Select("MaThe='" & txtMaTheVip.aaText & "'")
+                    End If
+                    If drTheVIP.Length > 0 Then
+                        txtTenKH1.aaText = drTheVIP(0)("TenKH").ToString()
+                        txtDiaChi1.aaText = drTheVIP(0)("DiaChi").ToString()
+                        txtDienThoai1.aaText = drTheVIP(0)("DienThoai").ToString()
+                        dtpNgayPhatHanh.aaValue = CDate(drTheVIP(0)("NgayPhatHanh"))
+                        dtpNgayHetHan.aaValue = CDate(drTheVIP(0)("NgayHetHan"))
+                        chkSuDung01.aaChecked = CBool(drTheVIP(0)("SuDung"))
+                        txtMucChietKhau.aaText = drTheVIP(0)("MucChietKhau").ToString()
+                        txtDiemTichLuy.aaText = drTheVIP(0)("DiemTichLuy").ToString()
                     Else
                         txtTenKH1.aaText = ""
                         txtDiaChi1.aaText = ""
