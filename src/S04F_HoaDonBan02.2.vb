@@ -419,8 +419,10 @@ Partial Public Class S04F_HoaDonBan
                 dtBaoCao.Rows.Add(drNew)
             End If
             dtBaoCao.TableName = "Info"
+            dtBaoCao2.TableName = "Item"
             dt.TableName = "DiaChi"
             ds.Tables.Add(dtBaoCao)
+            ds.Tables.Add(dtBaoCao2)
 
             ds.Tables.Add(dt)
 

@@ -184,8 +184,10 @@ Partial Public Class S04F_HoaDonBan03
             End If
 
             dataPart1.TableName = "Info"
+            dataPart2.TableName = "Item"
             dtInfo.TableName = "DiaChi"
             dataReport.Tables.Add(dataPart1)
+            dataReport.Tables.Add(dataPart2)
             dataReport.Tables.Add(dtInfo)
             Dim strPathReportFile As String
             Dim rptSum_Category_PL As New FastReport.Report

@@ -546,6 +546,8 @@ Public Class HoaDonBan03Tests
         Dim s = Printed("MacDinh - rptGetReport_Fast")
         Assert.Contains("[Info]", s)
         Assert.Contains("NV01 | Quản trị", s)
+        Assert.Contains("[Item]", s)
+        Assert.Contains("P8M1 | Món P8 một", s)
         Assert.Contains("[DiaChi]", s)
     End Sub
 

@@ -190,6 +190,7 @@ Public Class HoaDonBanTests3
                    Assert.Equal("Bạn có muốn xuất báo cáo nhanh không?", String.Join(" | ", Messages))
                    Dim rep = Printed("MacDinh - rptGetReport_Fast")
                    Assert.Equal(before + 20000, CDbl(PrintedValue(rep, "Info", "TongTien")))
+                   Assert.Contains("[Item]", rep)
                    Assert.Contains("Quán S04", rep)
                    f.Close()
                End Sub)
