@@ -29,6 +29,7 @@ Public Class S04F_TachBan
     ''' 0 means not yet asked, 1 keeps old prices, 2 prices items for the target area.
     ''' </summary>
     Dim intTinhGiaMoi As Integer = 0
+    Dim bLoiChuyen As Boolean = False
     ''' <summary>
     ''' Kept between clicks.
     ''' </summary>
@@ -496,6 +497,7 @@ Public Class S04F_TachBan
             End If
 
         Catch ex As Exception
+            bLoiChuyen = True
             MessageBox.Show("Lỗi:" & ex.Message, "Thong Bao", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         End Try
@@ -510,10 +512,12 @@ Public Class S04F_TachBan
         End If
         ' Each click moves one unit or one row, and the loop stops once gLeft has no data row
         ' selected. If the price question was cancelled, intTinhGiaMoi stays 0 and nothing moves,
-        ' so the exit check keeps the loop from spinning forever.
+        ' and a move that failed moves nothing either, so the exit check keeps the loop from
+        ' spinning forever.
+        bLoiChuyen = False
         While gLeft.Row > 0
             btlLeft_Click(Nothing, Nothing)
-            If intTinhGiaMoi = 0 And cboMaKV01.aaValueCode <> cboMaKV02.aaValueCode Then
+            If bLoiChuyen Or (intTinhGiaMoi = 0 And cboMaKV01.aaValueCode <> cboMaKV02.aaValueCode) Then
                 Exit Sub
             End If
         End While
@@ -616,11 +620,21 @@ Public Class S04F_TachBan
                 ' same bill.
                 dtInfo1.Rows(0)("MaKV") = cboMaKV02.aaValueCode
                 dtInfo1.Rows(0)("MaBan") = cboMaBan02.aaValueCode
+                ' The return slip follows the bill, and the totals follow the moved items, which
+                ' may have taken the new area's prices.
+                For Each dr In dtReturnInfo1.Rows
+                    dr("MaKV") = cboMaKV02.aaValueCode
+                    dr("MaBan") = cboMaBan02.aaValueCode
+                Next
+                TinhTongTien(dtInfo1, dtItem2, dtReturnInfo1, dtReturnItem1)
 
                 obj.BeginTransaction()
 
                 obj.Add_NewCommand("Select * from S04T_HOADONBAN_INFO_tmp", sys_ConData.sys_ConData.cmdType.text)
                 obj.UpdateTable(obj.Get_NewCommand, dtInfo1)
+
+                obj.Add_NewCommand("Select * from S04T_PhieuTraHangKH_INFO_tmp", sys_ConData.sys_ConData.cmdType.text)
+                obj.UpdateTable(obj.Get_NewCommand, dtReturnInfo1)
 
                 For Each dr In dtItem2.Rows
                     dr("ID1") = dtInfo1.Rows(0)("ID1")

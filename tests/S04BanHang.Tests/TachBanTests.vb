@@ -97,19 +97,23 @@ Public Class TachBanTests
         SeedBill("P9_B", "P9KV", "T2", "CF02:1")
         SeedBill("P9_C", "P9KV", "T3", "NC01:1")
         Exec("update S04T_HOADONBAN_INFO_tmp set CK = 10, TienCK = 1000, TongTien = 9000 where ID1 = 'P9_C'")
+        Exec("insert into S04T_PhieuTraHangKH_INFO_tmp (ID1, ID2, MaKV, MaBan) values ('P9_A', 'P9_A', 'P9KV', 'T1')")
         Ui.Run(Sub()
-                   ' Everything to the free table W1: the bill moves.
+                   ' Everything to the free table W1, at its prices: the bill moves with its return
+                   ' slip, and its totals follow the new prices.
                    Dim f = TachBan("P9_A", "T1")
                    Dim reload = ""
                    AddHandler f.aaReloadChungTu, Sub(a, b, kv, tenKV, ban) reload = String.Join(",", {a, b, kv, ban})
                    Target(f, "P9KW", "W1")
-                   Answers.Enqueue(DialogResult.No)
+                   Answers.Enqueue(DialogResult.Yes)
                    f.btnAllLeft.PerformClick()
                    f.btnF4.PerformClick()
                    Assert.False(f.Visible)
                    Assert.Equal("P9_A,,P9KW,W1", reload)
-                   Assert.Equal("P9_A CF01:2@10000", OpenBills("P9KW", "W1"))
+                   Assert.Equal("P9_A CF01:2@20000", OpenBills("P9KW", "W1"))
                    Assert.Equal("", OpenBills("P9KV", "T1"))
+                   Assert.Equal("40000|40000", String.Join("|", Db.Table("select TienHang, TongTien from S04T_HOADONBAN_INFO_tmp where ID1 = 'P9_A'").Rows(0).ItemArray))
+                   Assert.Equal("P9KW W1", String.Join(" ", Db.Table("select MaKV, MaBan from S04T_PhieuTraHangKH_INFO_tmp where ID1 = 'P9_A'").Rows(0).ItemArray))
                    ' Everything from T2 onto T3's open bill (10% off): merged.
                    f = TachBan("P9_B", "T2")
                    Target(f, "P9KV", "T3")
