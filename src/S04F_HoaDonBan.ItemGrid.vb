@@ -53,9 +53,11 @@ Partial Public Class S04F_HoaDonBan
                     gItem(gItem.Row, "TienCK") = tienck
                 Else
                     ' TienCK stays as entered, so a quantity or price change rescales the percent
-                    ' instead of the amount.
+                    ' instead of the amount. A zero amount leaves the percent as it was.
                     tienck = gItem(gItem.Row, "TienCK")
-                    gItem(gItem.Row, "CK") = gItem(gItem.Row, "TienCK") * 100 / tientra
+                    If tientra <> 0 Then
+                        gItem(gItem.Row, "CK") = gItem(gItem.Row, "TienCK") * 100 / tientra
+                    End If
                 End If
                 gItem(gItem.Row, "ThanhTien") = tientra - tienck
                 Try

@@ -257,6 +257,10 @@ Public Class HoaDonBanTests
                    NoMessages()
                    Assert.Equal({"3", "3000", "27000", "ít đá"}, {CStr(f.gItem(r, "SoLuong")), CStr(f.gItem(r, "TienCK")), CStr(f.gItem(r, "ThanhTien")), CStr(f.gItem(r, "GhiChu"))})
                    Assert.Equal(37000, CDbl(f.txtTongTien.aaText))
+                   ' A fixed discount amount keeps its percent when the quantity goes to 0.
+                   Assert.True(EditCell(f.gItem, r, "TienCK", "6000"))
+                   Assert.True(EditCell(f.gItem, r, "SoLuong", "0"))
+                   Assert.Equal("20", CStr(f.gItem(r, "CK")))
                    f.Close()
                End Sub)
     End Sub
