@@ -168,6 +168,7 @@ Partial Public Class S04F_HoaDonBan03
                         If gTable(R, cIndex) = txtMaBan.aaText Then
                             iRow = R
                             iCol = cIndex
+                            isChuyenGop = True
                             Exit Sub
                         End If
                     Next
