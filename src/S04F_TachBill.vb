@@ -95,6 +95,7 @@ Public Class S04F_TachBill
                 dr("ID2") = dtInfo.Rows(0)("ID2")                   '*** phục vụ tính khuyến mãi 
             Next
             MdBanHang.obj.CommitTransaction()
+            flagInHoaDon = True
             btnF4.Enabled = False           '*** Cho phep xu ly mot lan 
         Catch ex As Exception
             '*** Bo qua xu ly 
