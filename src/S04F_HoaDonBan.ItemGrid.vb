@@ -53,7 +53,7 @@ Partial Public Class S04F_HoaDonBan
                     gItem(gItem.Row, "TienCK") = tienck
                 Else
                     ' TienCK stays as entered, so a quantity or price change rescales the percent
-                    ' instead of the amount. A zero amount leaves the percent as it was.
+                    ' instead of the amount. With quantity or price 0 the percent stays as it was.
                     tienck = gItem(gItem.Row, "TienCK")
                     If tientra <> 0 Then
                         gItem(gItem.Row, "CK") = gItem(gItem.Row, "TienCK") * 100 / tientra
